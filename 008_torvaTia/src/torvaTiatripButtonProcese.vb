@@ -1,0 +1,11 @@
+''' <summary>
+''' Toolbar button that carries a reference to the control it acts for.
+''' </summary>
+Public Class torvaTiatripButtonProcese : Inherits System.Windows.Forms.ToolStripButton
+#Region "torvaTiatripProcese"
+  ''' <summary>
+  ''' Typed as Object; callers cast it to the type they expect.
+  ''' </summary>
+  Public Property ControlParinte() As Object
+#End Region
+End Class
