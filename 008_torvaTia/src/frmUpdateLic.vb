@@ -39,12 +39,12 @@ Public Class frmUpdateLic
     End Sub
 
     Private Sub btnLoad_Click(sender As Object, e As EventArgs) Handles btnLoad.Click
-        Dim dlgTxt As New Microsoft.Win32.OpenFileDialog
+        Dim dlgTxt As New OpenFileDialog
 
         ' Set filter options and filter index.
         dlgTxt.Filter = "Licenta IS|*.is"
         dlgTxt.Title = "Select a is lic file"
-        Dim userClickedOK As Boolean = dlgTxt.ShowDialog
+        Dim userClickedOK As Boolean = dlgTxt.ShowDialog = DialogResult.OK
         If (Not (userClickedOK = False)) Then
             txtLic.Text = My.Computer.FileSystem.ReadAllText(dlgTxt.FileName)
         End If

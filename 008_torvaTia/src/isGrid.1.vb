@@ -12,7 +12,6 @@ Partial Public Class isGrid
     Public WithEvents btnUpdate As System.Windows.Forms.ToolStripButton
     Public WithEvents lblCount As System.Windows.Forms.ToolStripLabel
     Public WithEvents spcGrid As System.Windows.Forms.SplitContainer
-    Private Property dtpkDGV As System.Windows.Forms.DateTimePicker
 
 #End Region
 

@@ -36,7 +36,7 @@ Partial Class isGrid
     ''' Vizualizeare du Table
     ''' </summary>
     ''' <remarks></remarks>
-    Private dvGrid As New DataView
+    Public dvGrid As New DataView
     ''' <summary>
     ''' Numarul total de randuri in gridul curent, fara filtru
     ''' </summary>
@@ -46,12 +46,12 @@ Partial Class isGrid
     ''' Id-ul liniei curente
     ''' </summary>
     ''' <remarks></remarks>
-    Private IdLinie As Integer = -1
+    Public IdLinie As Integer = -1
     ''' <summary>
     ''' Gridul este on implementare
     ''' </summary>
     ''' <remarks></remarks>
-    Private GridOnImplementare As Boolean = False
+    Public GridOnImplementare As Boolean = False
     ''' <summary>
     ''' Flag pentru autoUpdate 
     ''' </summary>
@@ -66,12 +66,12 @@ Partial Class isGrid
     ''' Mesaj validat de user in exterior
     ''' </summary>
     ''' <remarks></remarks>
-    Private MesajValidareExterior As String = ""
+    Public MesajValidareExterior As String = ""
     ''' <summary>
     ''' Open Getrow
     ''' </summary>
     ''' <remarks></remarks>
-    Private OpenGetRow As Boolean = False
+    Public OpenGetRow As Boolean = False
     ''' <summary>
     ''' Data startului
     ''' </summary>
@@ -169,12 +169,12 @@ Partial Class isGrid
     ''' Suspend Delete Events
     ''' </summary>
     ''' <remarks></remarks>
-    Private SuspendDel As Boolean = False
+    Public SuspendDel As Boolean = False
     ''' <summary>
     ''' Suspend Add Events
     ''' </summary>
     ''' <remarks></remarks>
-    Private SuspendAdd As Boolean = False
+    Public SuspendAdd As Boolean = False
 
 
     ''' <summary>
@@ -198,7 +198,7 @@ Partial Class isGrid
     ''' Nr de randuri care au suferit modificari
     ''' </summary>
     ''' <remarks></remarks>
-    Private arrModifRows As New List(Of Integer)
+    Public arrModifRows As New List(Of Integer)
 
     ''' <summary>
     ''' Multiple rows editing instance
@@ -755,7 +755,7 @@ Partial Class isGrid
     ''' BackgroundWorker for OnImplemmentare
     ''' </summary>
     ''' <remarks></remarks>
-    Dim bkw As New System.ComponentModel.BackgroundWorker
+    Private WithEvents bkw As New System.ComponentModel.BackgroundWorker
 
 
 #End Region

@@ -171,7 +171,6 @@ Partial Public Class isGrid
 
 #Region "|--------------------------------------------Proceduri de POPULARE Grid----------------------------------|"
 
-    Private WithEvents bkw As BackgroundWorker
     ''' <summary>
     ''' Reloads the whole table: clears rows, reads the schema, then fills in pages. SuspentEvent
     ''' stays True throughout so CrrCellChanged ignores the row and cell moves the reload causes.

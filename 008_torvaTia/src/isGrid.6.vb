@@ -13,6 +13,14 @@ Partial Public Class isGrid
     Public Delegate Sub _RefreshedEventHandler()
     Public Delegate Sub _SavedEventHandler(ByVal Sender As isGrid)
     Public Delegate Sub _SavingEventHandler(ByRef Cancel As Boolean)
+    Public Delegate Sub OnEditareChangeEventHandler(ByVal sender As Object)
+    Public Delegate Sub CurrentRowChangedEventHandler(ByRef dgvRow As DataGridViewRow)
+    Public Delegate Sub ChangeStareEventHandler(ByVal StariFinal As Integer, ByRef CancelSetStare As Boolean)
+    Public Delegate Sub DubluClickEventHandler(ByVal drGrid As DataRow, ByRef Cancel As Boolean)
+    Public Delegate Sub SavingEventHandler(ByRef Cancel As Boolean)
+    Public Delegate Sub SavedEventHandler(ByVal Sender As isGrid)
+    Public Delegate Sub CanceledEventHandler(ByVal Sender As isGrid)
+    Public Delegate Sub RefreshedEventHandler()
 
 #End Region
     Private Sub Grid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Grid.KeyDown
@@ -160,7 +168,7 @@ Partial Public Class isGrid
     Private Sub Grid_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Grid.DoubleClick
         Dim Cancel As Boolean = True
         If Not IsNothing(CurrentDataRow) Then
-            RaiseEvent DubluClick(CurrentDataRow, Cancel)
+            RaiseEvent _DubluClick(CurrentDataRow, Cancel)
             If Not Cancel Then
                 Dim frmF As New isForm(ispIdInterogare, CurrentDataRow(NumePKint.Replace(".", "_")), Me)
                 frmF.ShowDialog()
@@ -337,7 +345,7 @@ Partial Public Class isGrid
     End Sub
 
     Private Sub SetStare_ChangeStare(ByVal StariFinal As Integer, ByRef CancelSetStare As Boolean) Handles SetStare.ChangeStare
-        RaiseEvent ChangeStare(StariFinal, CancelSetStare)
+        RaiseEvent _ChangeStare(StariFinal, CancelSetStare)
     End Sub
 
     Private Sub propColGrid_PropertyValueChanged(ByVal s As Object, ByVal e As System.Windows.Forms.PropertyValueChangedEventArgs) Handles propColGrid.PropertyValueChanged

@@ -10,6 +10,12 @@ Imports appShared
 
 
 Namespace IST_PUB
+''' <summary>Interogarile listelor din care frmAddFromList alege (frmNod).</summary>
+Public Enum Liste
+    Interogari = 4
+    Icons = 501250
+    Acces = 501251
+End Enum
 Public Class Utile
 
     Private dv As New DataView()
@@ -28,6 +34,14 @@ Public Class Utile
         Alfabetic
         CNP
         DataNastere
+        CodPostal
+        ContBanca
+        CUI
+        IBAN
+        [Decimal]
+        Decimal3Zec
+        [Integer]
+        Variab
     End Enum
 
     ''' <summary>
@@ -1018,7 +1032,7 @@ Public Class Utile
         MsgBox("Utile")
     End Sub
 
-    Public Sub CallMet(ByVal FullCalifiedMethode As String, ByVal param() As Object)
+    Public Sub CallMet(ByVal FullCalifiedMethode As String, ByVal ParamArray param() As Object)
 
         Dim nameAssembly As String = ""
         Dim nameClass As String = ""
@@ -1056,7 +1070,7 @@ Public Class Utile
     End Sub
 
 
-    Public Sub CallMet(ByVal obj As Object, ByVal MethName As String, ByVal param() As Object)
+    Public Sub CallMet(ByVal obj As Object, ByVal MethName As String, ByVal ParamArray param() As Object)
         If param.Length = 0 Then
             CallByName(obj, MethName.Replace("#", ""), CallType.Method)
         Else
