@@ -192,7 +192,7 @@ Public Class Salarii
 
     End Sub
     Public Sub SetNotaSalarii(ByVal DataStat As Date, ByRef subnota As Integer, ByVal cDebit As Integer, _
-                              ByVal cCredit As Integer, ByVal credit As Double, ByVal denumire As String)
+                              ByVal cCredit As Integer, ByVal credit As Double, ByVal denumire As String) Implements ISalarii.SetNotaSalarii
         Call SetNotaSalarii(DataStat, subnota, cDebit, New Integer() {cCredit}, New Double() {credit}, New String() {denumire})
     End Sub
 
@@ -203,7 +203,7 @@ Public Class Salarii
     ''' as many items as credit.
     ''' </summary>
     Public Sub SetNotaSalarii(ByVal DataStat As Date, ByRef subnota As Integer, ByVal cDebit As Integer, _
-                               ByVal cCredit() As Integer, ByVal credit() As Double, ByVal denumire() As String)
+                               ByVal cCredit() As Integer, ByVal credit() As Double, ByVal denumire() As String) Implements ISalarii.SetNotaSalarii
         Dim Dante As New DataTable("SalNotaContabila")
         ist.GetSchema(Dante)
         Dim drNou As DataRow

@@ -676,7 +676,7 @@ Public Class Salarii
     ''' <summary>
     ''' Single-credit form of the entry below.
     ''' </summary>
-    Sub SetNotaSalarii(DataStat As DateTime, ByRef subnota As Integer, cDebit As Integer, cCredit As Integer, credit As Double, denumire As String)
+    Sub SetNotaSalarii(DataStat As DateTime, ByRef subnota As Integer, cDebit As Integer, cCredit As Integer, credit As Double, denumire As String) Implements Interfaces.ISalarii.SetNotaSalarii
         SetNotaSalarii(DataStat, subnota, cDebit, New Integer() {cCredit}, New Double() {credit}, New String() {denumire})
     End Sub
     ''' <summary>
@@ -684,7 +684,7 @@ Public Class Salarii
     ''' writes one credit row per element, then one debit row for the sum of the RotRON-rounded
     ''' credits, all under one SubNota, so every sub-entry balances. Zero amounts are still written.
     ''' </summary>
-    Sub SetNotaSalarii(DataStat As DateTime, ByRef subnota As Integer, cDebit As Integer, cCredit() As Integer, credit() As Double, denumire() As String)
+    Sub SetNotaSalarii(DataStat As DateTime, ByRef subnota As Integer, cDebit As Integer, cCredit() As Integer, credit() As Double, denumire() As String) Implements Interfaces.ISalarii.SetNotaSalarii
         Dim dt As New DataTable("SalNotaContabila")
         ist.GetSchema(dt)
         Dim drn As DataRow

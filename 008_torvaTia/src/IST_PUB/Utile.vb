@@ -106,6 +106,17 @@ Public Class Utile
         Ora = 2
         DataOra = 3
         GUI = 4
+        ' Alte nume sub care apelantii cer aceleasi formate.
+        DataOnly = Data
+        DateOnly = Data
+        [Date] = Data
+        DataScurta = Data
+        DataHandPunct = Data
+        ZiCurentaFormatUniversal = Data
+        _pDataSistem = Data
+        DataToTextFrom00 = Data
+        DataToTextFrom033 = Data
+        DataSiOraSQL = DataOra
     End Enum
 
     Public Enum _SelectScalar
@@ -113,6 +124,14 @@ Public Class Utile
         MAX
         MIN
         FIRST
+        Id
+        Value
+        DOAR_CONTINUT
+        ColoanaValoare
+        Suma
+        MaxValue
+        MaxOfColumnValue
+        UltimPlusUn
     End Enum
 
     Public Enum _TipRaport
@@ -2084,10 +2103,18 @@ Public Class Utile
         sqlCmd.CommandType = CommandType.Text
         sqlCmd.Connection = thisConnection
 
+        ' Id, Value, DOAR_CONTINUT si ColoanaValoare cer valoarea campului; UltimPlusUn urmatorul Id.
+        Dim functie As String = scalar.ToString
+        Select Case scalar
+            Case _SelectScalar.Id, _SelectScalar.Value, _SelectScalar.DOAR_CONTINUT, _SelectScalar.ColoanaValoare : functie = ""
+            Case _SelectScalar.Suma : functie = "SUM"
+            Case _SelectScalar.MaxValue, _SelectScalar.MaxOfColumnValue : functie = "MAX"
+            Case _SelectScalar.UltimPlusUn : functie = "1 + MAX"
+        End Select
         If conditiaWHERE = "" Then
-            sqlCmd.CommandText = "SELECT " & scalar.ToString & " (" & camp & ") FROM " & tabel
+            sqlCmd.CommandText = "SELECT " & functie & " (" & camp & ") FROM " & tabel
         Else
-            sqlCmd.CommandText = "SELECT " & scalar.ToString & " (" & camp & ") FROM " & tabel & " WHERE  " & conditiaWHERE
+            sqlCmd.CommandText = "SELECT " & functie & " (" & camp & ") FROM " & tabel & " WHERE  " & conditiaWHERE
         End If
 
 
