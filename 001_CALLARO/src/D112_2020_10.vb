@@ -105,7 +105,7 @@ Public Class D112_2020_10
         Dim dtTotalizatorPlataInStatAngajatiLunaCurenta As DataTable = New isInterog(148261, "IdStatPlata=" & IdFisa).ispDataTable
         Dim dtTotalizatorPlataInStatAngajatiLunaAnt As DataTable = New isInterog(148261, "IdStatPlata=" & idStatPlataAnt).ispDataTable
 
-        Dim dtParamFisc As DataTable = iscom.GetParamFisc(DataStat) 'aici imi da valoarea salariu minim
+        iscom.GetParamFisc(DataStat) 'aici imi da valoarea salariu minim
 
         'completare date Asigurat
         dtTotalizatorPlataInStatAngajati.PrimaryKey = {dtTotalizatorPlataInStatAngajati.Columns("Salariat_Id")}

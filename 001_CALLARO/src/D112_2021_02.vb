@@ -84,7 +84,7 @@ Public Class D112_2021_02
         Dim dtPersInt As DataTable = New isInterog(148261, "IdStatPlata=" & IdFisa).ispDataTable
         Dim dtPersIntAnt As DataTable = New isInterog(148261, "IdStatPlata=" & idStatPlataAnt).ispDataTable
 
-        Dim paramFisc = iscom.GetParamFisc(DataStat)
+        iscom.GetParamFisc(DataStat)
         dtDatePersonale.PrimaryKey = {dtDatePersonale.Columns("Salariat_Id")}
         If IsNothing(dtCalculStat) OrElse dtCalculStat.Rows.Count = 0 Then
             MessageBox.Show("Nu are ce cauta aici. Contactati Intersoft!")

@@ -110,7 +110,7 @@ Public Class D112_2022_07
         Dim dtSalariati As DataTable = New torvaTia.isInterog(2020).ispDataTable
         Dim dtIPV As DataTable = New torvaTia.isInterog(148261, "IdStatPlata=" & IdFisa).ispDataTable  'IPVSocietati-stat curenta
         Dim dtIPVant As DataTable = New torvaTia.isInterog(148261, "IdStatPlata=" & idStatPlataAnt).ispDataTable  'IPVSocietati-luna anterioara
-        Dim paramfisc As DataRow = iscom.GetParamFisc(DataStat)
+        iscom.GetParamFisc(DataStat)
 
         'Set PrimaryKey la tabelul Salariati.Salariat_Id  -   pt drSal (regasire info Nume, CNP, etc)
         dtSalariati.PrimaryKey = New DataColumn() {dtSalariati.Columns("Salariat_Id")}

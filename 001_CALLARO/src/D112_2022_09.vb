@@ -96,7 +96,7 @@ Public Class D112_2022_09
         Dim dtSalariati As DataTable = (New isInterog(2020)).ispDataTable
         Dim dtStatPlata As DataTable = (New isInterog(148261, "IdStatPlata=" & IdFisa)).ispDataTable
         Dim dtStatPlataant As DataTable = (New isInterog(148261, "IdStatPlata=" & idStatPlataAnt)).ispDataTable
-        Dim paramFisc = iscom.GetParamFisc(DataStat)
+        iscom.GetParamFisc(DataStat)
 
         ' Rows.Find at the employee lookup needs this key.
         dtSalariati.PrimaryKey = {dtSalariati.Columns("Salariat_Id")}

@@ -2,19 +2,6 @@ Partial Public Class D112_2023_11
     Inherits System.Windows.Forms.Form
     Implements Declaratia112
 
-    ''' <summary>
-    ''' These running totals hold values for one employee at a time and feed the summary section.
-    ''' </summary>
-    Dim bazaSomajB4_3 As Integer,
-        bazaCassB4_5 As Integer,
-        bazaCasB4_7 As Integer,
-        bazaCASB4_21 As Integer,
-        bazaCASB4_22 As Integer,
-        bazaCASB4_23 As Integer,
-        CASB4_25 As Integer,
-        CASB4_26 As Integer,
-        CASB4_27 As Integer,
-        B4_2 As Integer
 
 #Region "D112 sectiuni"
 

@@ -104,7 +104,7 @@ Partial Public Class D112_2024_04
         If idStatPlataAnt > 0 Then
             dt112SectBAnt = New isInterog(148261, "IdStatPlata=" & idStatPlataAnt).ispDataTable 'luna anterioara
         End If
-        Dim dt = iscom.GetParamFisc(DataStat)
+        iscom.GetParamFisc(DataStat)
         ' This primary key is needed for the Rows.Find lookup by employee id in the loop.
         dtASAng.PrimaryKey = {dtASAng.Columns("Salariat_Id")}
 

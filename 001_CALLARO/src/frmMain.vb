@@ -304,7 +304,7 @@ Partial Public Class frmMain
 
             Dim itm As ToolStripItem = Nothing
             Select Case dr("tipItem")
-                Case torvaTia.frmNod.TipToolTipItem.Buton
+                Case torvaTia.frmNod.TipToolTipItem.Button
                     itm = New ToolStripButton
                     itm.ImageScaling = ToolStripItemImageScaling.SizeToFit
                     itm.AutoSize = True

@@ -296,8 +296,8 @@ Public Class isDateTime
     End Function
 
     Public Function DataText(ByVal data As Date,
-                             ByVal IncludeAn As Boolean,
-                             ByVal Luna_An As Boolean) As String
+                             Optional ByVal IncludeAn As Boolean = False,
+                             Optional ByVal Luna_An As Boolean = False) As String
         'Luna_An true pentru format luna-an
         'false pentru an-luna
         Dim s As String = ""

@@ -1,4 +1,4 @@
-Imports CALLARO.CALLARO_PUB.appShared
+Imports appShared
 Imports torvaTia
 Imports torvaTia.IST_PUB
 Imports System.Reflection
@@ -45,7 +45,7 @@ Public Class isComune
     ''' structure and version. Any check that fails and is not repaired returns False.
     ''' </summary>
     Friend Function IniAppShared() As Boolean
-        CALLARO.CALLARO_PUB.appShared.ISS.UpdateMySettings()
+        ISS.UpdateMySettings()
         If (Not VerificareAssemblyVersiune()) OrElse Not ist.VerificareFolderGarneTo_Date() Then Return False
         Do
             ' Repeats until connection, structure and version all pass. Each failure asks for new

@@ -16,6 +16,14 @@ Public Enum Liste
     Icons = 501250
     Acces = 501251
 End Enum
+''' <summary>Codurile de incadrare B1_1 din D112.</summary>
+Public Enum cod_incasare
+    pensionar_scutit_constructii = 25
+    platit_ZLSC = 31
+    ziarist = 32
+    platit_ZLSC_ANAF = 39
+    pensionar_art_104 = 52
+End Enum
 Public Class Utile
 
     Private dv As New DataView()
@@ -1735,7 +1743,7 @@ Public Class Utile
         Return True
     End Function
 
-    Public Function FillTableInterogare(DataTables() As DataTable) As Boolean
+    Public Function FillTableInterogare(ParamArray DataTables() As DataTable) As Boolean
         Dim f(DataTables.Length) As String
         Return FillTableInterogare(DataTables, f)
     End Function
