@@ -301,17 +301,17 @@ Partial Public Class D112_2023_02
             ' Minimum base prorated by days and norm. With pSalMin 3000, pVenitFaraTaxe 200, A_8 =
             ' 10, 20 working days and an 8-hour norm: 2800 × 10 / 20 × 1 = 1400. Code 52 with
             ' VenitFaraTaxe under pVenitFaraTaxe uses the full pSalMin instead.
-            Dim SalMinP As Integer = iscom.RotRON((iscom.pSalMin - iscom.pVenitFaraTaxe) * drD112New("A_8") / intervalStat.NrZileLucratoare * (drCSP("CalculStatPlata_NormaOre") / 8))
+            Dim SalMinP As Integer = ist.RotRON((iscom.pSalMin - iscom.pVenitFaraTaxe) * drD112New("A_8") / intervalStat.NrZileLucratoare * (drCSP("CalculStatPlata_NormaOre") / 8))
             If drD112New("A_1") = 52 AndAlso drCSP("CalculStatPlata_VenitFaraTaxe") < iscom.pVenitFaraTaxe Then
-                SalMinP = iscom.RotRON(iscom.pSalMin * drD112New("A_8") / intervalStat.NrZileLucratoare * (drCSP("CalculStatPlata_NormaOre") / 8))
+                SalMinP = ist.RotRON(iscom.pSalMin * drD112New("A_8") / intervalStat.NrZileLucratoare * (drCSP("CalculStatPlata_NormaOre") / 8))
             End If
             ' The P fields hold the minimum base only when the actual base is below it, otherwise
             ' 0. A D field is the extra contribution owed and is filled only when its P
             ' contribution is positive.
             If drD112New("A_13") < SalMinP Then drD112New("A_13P") = SalMinP Else drD112New("A_13P") = 0  ''intrebare
-            drD112New("A_14P") = iscom.RotRON(drD112New("A_13P") * iscom.paCAS / 100)
+            drD112New("A_14P") = ist.RotRON(drD112New("A_13P") * iscom.paCAS / 100)
             If drD112New("A_11") < SalMinP Then drD112New("A_11P") = SalMinP Else drD112New("A_11P") = 0
-            drD112New("A_12P") = iscom.RotRON(drD112New("A_11P") * iscom.paCASS / 100)
+            drD112New("A_12P") = ist.RotRON(drD112New("A_11P") * iscom.paCASS / 100)
             If drD112New("A_14P") > 0 Then drD112New("A_14D") = drD112New("A_14P") - drD112New("A_14") Else drD112New("A_14D") = 0
             If drD112New("A_12P") > 0 Then drD112New("A_12D") = drD112New("A_12P") - drD112New("A_12") Else drD112New("A_12D") = 0
         End If
@@ -348,8 +348,8 @@ Partial Public Class D112_2023_02
             drD112New("SalBrut_A") = drCSP("CalculStatPlata_SalariuIncadrare")
             If Constructii Then drD112New("A_13iP") = 0 Else drD112New("A_13iP") = 0
             drD112New("A_11iP") = 0
-            If Constructii Then drD112New("A_12iP") = iscom.RotRON(drD112New("A_11iP") * iscom.paCASS / 100) Else drD112New("A_12iP") = 0
-            drD112New("A_14iP") = iscom.RotRON(drD112New("A_13iP") * iscom.paCAS / 100)
+            If Constructii Then drD112New("A_12iP") = ist.RotRON(drD112New("A_11iP") * iscom.paCASS / 100) Else drD112New("A_12iP") = 0
+            drD112New("A_14iP") = ist.RotRON(drD112New("A_13iP") * iscom.paCAS / 100)
             If Constructii Then
                 drD112New("A_13fP") = 0
                 drAsiguratA("A_13P") = drD112New("A_13iP") + drD112New("A_13fP")
@@ -361,13 +361,13 @@ Partial Public Class D112_2023_02
             Else : drD112New("A_11fP") = 0
             End If
             If Constructii Then
-                drD112New("A_12fP") = iscom.RotRON(drD112New("A_11fP") * iscom.paCASS / 100)
+                drD112New("A_12fP") = ist.RotRON(drD112New("A_11fP") * iscom.paCASS / 100)
                 drAsiguratA("A_12P") = drD112New("A_12iP") + drD112New("A_12fP")
             Else : drD112New("A_12fP") = 0
             End If
             If Constructii Then
                 ' The construction part uses paCAScons rather than paCAS.
-                drD112New("A_14fP") = iscom.RotRON(drD112New("A_13fP") * iscom.paCAScons / 100)
+                drD112New("A_14fP") = ist.RotRON(drD112New("A_13fP") * iscom.paCAScons / 100)
                 drAsiguratA("A_14P") = drD112New("A_14iP") + drD112New("A_14fP")
             Else : drD112New("A_14fP") = 0
             End If

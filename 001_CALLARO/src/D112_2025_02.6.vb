@@ -1,4 +1,4 @@
-Imports torvaTia.ist
+Imports torvaTia.IST_PUB.Utile
 Imports torvaTia.iscom
 Imports torvaTia.isbase
 Imports System.Data.SqlClient
@@ -115,7 +115,7 @@ Partial Public Class D112_2025_02
                 ' This is 15% of pSalMin when under 26, otherwise 0; for example, 4000 gives 600.
                 ' CInt rounds a .5 result to the nearest even number. IIf evaluates both branches,
                 ' so the product is always computed.
-                drD112New("E3_1221") = CInt(IIf(CBool(drCSP("CalculStatPlata_VarstaSub26")), pSalMin * 15 / 100, 0))
+                drD112New("E3_1221") = CInt(IIf(CBool(drCSP("CalculStatPlata_VarstaSub26")), iscom.pSalMin * 15 / 100, 0))
                 ' This is the count of dependent children or pupils times 100, so 2 gives 200.
                 drD112New("E3_1222") = CInt(drCSP("CalculStatPlata_CopiiEleviIntretinere")) * 100
                 drD112New("E3_122") = CInt(drCSP("CalculStatPlata_DeducereSuplimentara"))
@@ -352,7 +352,7 @@ Partial Public Class D112_2025_02
                     drD112New("E3_3") = 1
                     drD112New("E3_11") = CInt(drCSP("CalculStatPlata_PersoaneIntretinere"))
                     drD112New("E3_121") = CInt(drCSP("CalculStatPlata_Deduceri"))
-                    drD112New("E3_1221") = CInt(IIf(CBool(drCSP("CalculStatPlata_VarstaSub26")), pSalMin * 15 / 100, 0))
+                    drD112New("E3_1221") = CInt(IIf(CBool(drCSP("CalculStatPlata_VarstaSub26")), iscom.pSalMin * 15 / 100, 0))
                     drD112New("E3_1222") = CInt(drCSP("CalculStatPlata_CopiiEleviIntretinere")) * 100
                     drD112New("E3_122") = CInt(drCSP("CalculStatPlata_DeducereSuplimentara"))
                     drD112New("E3_12") = drD112New("E3_121") + drD112New("E3_122")

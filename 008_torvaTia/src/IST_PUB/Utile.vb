@@ -942,11 +942,11 @@ Public Class Utile
         Return Color.FromArgb(value.R * factorAlterare, value.G * factorAlterare, value.B * factorAlterare)
     End Function
 
-    Public Function getIntegerValue(ByVal expression As Object) As Integer
+    Public Shared Function getIntegerValue(ByVal expression As Object) As Integer
         Return getIntegerValue(expression, 0)
     End Function
 
-    Public Function getIntegerValue(ByVal expression As Object, ByVal defaultReturnValue As Integer) As Integer
+    Public Shared Function getIntegerValue(ByVal expression As Object, ByVal defaultReturnValue As Integer) As Integer
         If Not IsDBNull(expression) AndAlso Not expression Is Nothing AndAlso IsNumeric(expression) Then
             Return CInt(expression)
         Else
@@ -1561,7 +1561,7 @@ Public Class Utile
         End Try
         Return True
     End Function
-    Public Sub setDataRowNonNull(ByRef dRow As DataRow)
+    Public Shared Sub setDataRowNonNull(ByRef dRow As DataRow)
         For Each dc As DataColumn In dRow.Table.Columns
 
 
