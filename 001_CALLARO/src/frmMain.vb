@@ -76,6 +76,7 @@ Partial Public Class frmMain
         time = New Timer(components)
         ' 180000 ms is 3 minutes.
         time.Interval = 180000
+        time.Start()
         Me.Cursor = Cursors.Default
     End Sub
 

@@ -33,8 +33,7 @@ Public Class frmUpdateLic
     End Sub
 
     Private Sub frmUpdateLic_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim SysDrive As String = System.Environment.SystemDirectory
-        path = SysDrive.Substring(0, 3) & "CALLARO\lic.is"
+        path = seldaza.valloch.LicFile
         txtImput.Text = My.Computer.FileSystem.ReadAllText(path)
     End Sub
 
