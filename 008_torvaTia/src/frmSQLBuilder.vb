@@ -92,7 +92,7 @@ Public Class frmSQLBuilder
             slt.Text = frmAdd.iciReden.drImput("_Interogari_Denumire").ToString
             icgSQLBuilder.FillGridDataTable()
         Else
-            Dim isI As New isInterog(sltSQl.Tag)
+            Dim isI As New isInterog(CInt(sltSQl.Tag))
             isI.ispStringInterogare = sql.Replace(ISS.DataBaseName & ".dbo.", "dbo.")
         End If
         ' Cleared so closing the tab does not ask to save again.
@@ -147,7 +147,7 @@ Public Class frmSQLBuilder
         Dim sltSQl As isSQLBuilder = slt.Tag
         Dim sql As String = sltSQl.QueryBuilder1.SQL
 
-        Dim isI As New isInterog(sltSQl.Tag)
+        Dim isI As New isInterog(CInt(sltSQl.Tag))
         Dim frmAdd As New frmImputInterogare(4, isI.IdInterog, False)
         frmAdd.ShowDialog()
         slt.Text = frmAdd.drImput("_Interogari_Denumire").ToString
