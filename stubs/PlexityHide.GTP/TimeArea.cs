@@ -153,7 +153,12 @@ namespace PlexityHide.GTP
 
         public event BeforeScaleOrSpanChangeHandler OnBeforeScaleOrSpanChange;
 
-        protected override void OnMouseEnter(EventArgs e) { Focus(); base.OnMouseEnter(e); }
+        /// <summary>Takes the focus from the rest of the chart on hover, so the wheel reaches the scaler.</summary>
+        protected override void OnMouseEnter(EventArgs e)
+        {
+            if (Owner.ContainsFocus) Focus();
+            base.OnMouseEnter(e);
+        }
 
         protected override void OnMouseDown(MouseEventArgs e)
         {
