@@ -1,7 +1,6 @@
 Imports torvaTia
 Imports System.Data
 Imports CALLARO.CALLARO_PUB
-Imports CALLARO.Declaratia112
 Public Class D112_2020_04
     Inherits System.Windows.Forms.Form
     Implements CALLARO.Declaratia112

@@ -20,7 +20,6 @@ Partial Public Class D112_2024_04
 
 #Region "Functii Private"
 
-    Private DataStat As Date
 
     ''' <summary>
     ''' Builds the single employer row from the company record and the month's statement. It must

@@ -11,13 +11,6 @@ Partial Public Class D112_2024_04
     Implements Declaratia112
 
 
-    Dim bazaCassB4_5 As Integer
-    Dim bazaCasB4_7 As Integer
-    Dim bazaCASB4_21 As Integer
-    Dim bazaCASB4_22 As Integer
-    Dim bazaCASB4_23 As Integer
-    Dim CASB4_26 As Integer
-    Dim CASB4_27 As Integer
     Private Sub Secţiunea_Asigurat_Det(ByVal drCSP As DataRow, CUIangajator As String)
         ' se creaza pentru fiecare CSP linii detasari pe zile lucrate
         Dim dicD2CSP As New Dictionary(Of Integer, detasat)

@@ -1,4 +1,3 @@
-#If Year = "2024" And Month = "04" Then
 Imports torvaTia
 Imports torvaTia.IST_PUB
 Imports CALLARO.CALLARO_PUB
@@ -8,25 +7,6 @@ Partial Public Class D112_2024_04
     Inherits System.Windows.Forms.Form
     Implements Declaratia112
 
-    Dim ist As Utile
-    Dim iscom As isComune
-    Dim intervalStat As isDateTime
-    Dim Constructii As Boolean
-
-    Dim dsD112 As System.Data.DataSet
-    Dim drD112New As DataRow
-    Dim nrcrt As Integer
-    Dim DataStat As Date
-
-    Private bazaSomajB4_3 As Integer
-    Private bazaCassB4_5 As Integer
-    Private bazaCasB4_7 As Integer
-    Private B4_2 As Integer
-
-    Dim drAsiguratB2 As DataRow
-    Dim drAsiguratB3 As DataRow
-    Dim drAsiguratB4 As DataRow
-    Dim drAsiguratB41 As DataRow
 #Region "Asiguratul"
 
     ''' <summary>
@@ -456,4 +436,3 @@ Partial Public Class D112_2024_04
 #End Region
 
 End Class
-#End If

@@ -1,7 +1,6 @@
 Imports torvaTia.IST_PUB
 Imports CALLARO.CALLARO_PUB
 Imports torvaTia
-Imports CALLARO.Declaratia112
 
 Partial Public Class D112_2025_02
     Inherits System.Windows.Forms.Form

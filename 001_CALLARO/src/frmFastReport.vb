@@ -146,6 +146,43 @@ Partial Public Class frmFastReport
     End Sub
 
 
+    ''' <summary>
+    ''' Shows the report whose .frx file the selected node's Tag names, once per node, in a tab of
+    ''' its own. Its tables are filled for the statement (the advance one for the "Av" nodes) or for
+    ''' the employee the window was opened for. Group nodes have no Tag and show nothing.
+    ''' </summary>
+    Private Sub SetReport()
+        Dim nod As TreeNode = trvMain.SelectedNode
+        If nod.Tag = "" OrElse loadedRap.Contains(nod.Name) Then Exit Sub
+        loadedRap.Add(nod.Name)
+
+        Dim rap As New FastReport.Report
+        rap.Load(Application.StartupPath & "\Rapoarte\FRX\" & nod.Tag & ".frx")
+        Dim dtst As New DataSet
+        For Each tables As FastReport.Data.TableDataSource In rap.Dictionary.Connections(0).Tables
+            Dim tab As New DataTable(tables.TableName)
+            ist.GetSchema(tab)
+            Dim fltr As String = ""
+            If tab.Columns.Contains("IdStatPlata") AndAlso idStatLich <> 0 Then
+                fltr = "IdStatPlata=" & If(nod.Name.EndsWith("Av"), idStatAvans, idStatLich)
+            ElseIf tab.Columns.Contains("IdSalariat") AndAlso idSalariat <> 0 Then
+                fltr = "IdSalariat=" & idSalariat
+            End If
+            ist.FillTable(tab, fltr, True)
+            dtst.Tables.Add(tab)
+        Next
+
+        Dim tabp As New TabPage(nod.Text)
+        tabMain.TabPages.Add(tabp)
+        Dim pre As New FastReport.Preview.PreviewControl
+        pre.Dock = DockStyle.Fill
+        rap.RegisterData(dtst)
+        rap.Preview = pre
+        tabp.Controls.Add(pre)
+        tabMain.SelectedTab = tabp
+        rap.Show()
+    End Sub
+
     Private Sub SetRapFluturi(tipRapFluturi As String)
 
         'determin grupele

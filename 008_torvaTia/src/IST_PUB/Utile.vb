@@ -107,6 +107,7 @@ Public Class Utile
     Public Enum _CellTemplate
         Text
         Ico
+        TextBoxNumericCellTemplate = Text
     End Enum
 
     Public Enum _ReturnDateTime
