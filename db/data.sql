@@ -1,0 +1,118 @@
+-- The rows without which the program can't start or reach a job (loaded after schema.sql).
+-- Queries stored in _Interogari are T-SQL as the program sends it ('~' stands for a quote);
+-- their column aliases are Table_Column and the first column is the key.
+
+-- Row 0: the structure signature and the database version (= the program's Build number);
+-- row 1: the SIGRID link is used; row 2: advance payments; row 5: sick-leave base over six months.
+INSERT INTO _OpApp (Id, Valoare, Explicatii, Visible) VALUES
+ (0, '100', 'VersiuneDB: CALLARO2016', false),
+ (1, 'True', 'SIGRID', true),
+ (2, 'True', 'Avans chenzinal', true),
+ (5, '1', 'Baza de calcul concedii medicale: suma pe 6 luni', true);
+INSERT INTO _DBParam (Id, Valoare) VALUES (1, '100');
+INSERT INTO _IndexRows (Id, Data, Ora, idUser, Tabel, GUI) VALUES (10000, '2024-01-01', '00:00:00', 1, 'seed', 'seed');
+
+-- The administrator; the password is "default" as isCriptare encodes it for user 1, so the first
+-- login sets a new one.
+INSERT INTO UserRol (Id, Denumire) VALUES (1, 'Admin'), (2, 'Operator');
+INSERT INTO Users (Id, username, pass, NumePrenume, IdRol, activ) VALUES
+ (1, 'admin', '1LKzzwGGEOVfedsMat+BlQ==', 'Administrator', 1, true);
+
+INSERT INTO xCAENTR (Id, Cod, Denumire, TarifRisc) VALUES
+ (1, '6201', 'Activitati de realizare a soft-ului la comanda', 0.1500),
+ (2, '4120', 'Lucrari de constructii a cladirilor rezidentiale si nerezidentiale', 0.4550);
+INSERT INTO Societati (Id, Denumire, CIF, IdObiectTipuri, IdCAEN, DatoreazaRiscAcc, RgCom, AdresaSediuSocial,
+    AdresaDomiciliuFiscal, TelSS, FaxSS, EmailSS, TelDF, FaxDF, EmailDF, Nume, Prenume, Functie) VALUES
+ (1, 'Exemplu Salarii SRL', 'RO12345678', 20, 1, false, 'J40/1234/2010', 'Str. Exemplu 1, Bucuresti',
+  'Str. Exemplu 1, Bucuresti', '0210000000', '', 'office@exemplu.ro', '0210000000', '', 'office@exemplu.ro',
+  'Popescu', 'Ion', 'Administrator');
+
+INSERT INTO _Concepte (Id, Denumire, Tabel) VALUES (1, 'Documente', 'Documente'), (2, 'Taskuri', 'Taskuri');
+INSERT INTO _Stari (Id, Denumire, IdConcept, Pozitie, ico) VALUES
+ (1, 'Deschis', 1, 1, 'Folder'), (5, 'Inchis', 1, 2, 'Folder');
+INSERT INTO _Icons (Id, ico, icoimage) VALUES (1, 'Folder', NULL);
+
+INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
+ (1, '_Stari', 'SELECT dbo._Stari.Id As _Stari_Id, dbo._Stari.Denumire As _Stari_Denumire, dbo._Stari.IdConcept As _Stari_IdConcept, dbo._Stari.Pozitie As _Stari_Pozitie, dbo._Stari.ico As _Stari_ico, dbo._Icons.icoimage As _Stari_icoimage FROM dbo._Stari LEFT OUTER JOIN dbo._Icons ON dbo._Icons.ico = dbo._Stari.ico', '_Stari.Id'),
+ (2, '_Procese', 'SELECT dbo._Procese.Id As _Procese_Id, dbo._Procese.Denumire As _Procese_Denumire, dbo._Procese.IdConcept As _Procese_IdConcept, dbo._Procese.IdStareFinal As _Procese_IdStareFinal, dbo._Procese.MethodName As _Procese_MethodName, dbo._Procese.ico As _Procese_ico FROM dbo._Procese', '_Procese.Id'),
+ (3, 'UserRolKeyProces', 'SELECT dbo.UserRolKeyProces.Id As UserRolKeyProces_Id, dbo.UserRolKeyProces.IdRol As UserRolKeyProces_IdRol, dbo.UserRolKeyProces.IdProces As UserRolKeyProces_IdProces FROM dbo.UserRolKeyProces', 'UserRolKeyProces.Id'),
+ (6, '_Icons', 'SELECT dbo._Icons.Id As _Icons_Id, dbo._Icons.ico As _Icons_ico, dbo._Icons.icoimage As _Icons_icoimage FROM dbo._Icons', '_Icons.Id'),
+ (7, 'Societati', 'SELECT dbo.Societati.Id As Societati_Id, dbo.Societati.Denumire As Societati_Denumire, dbo.Societati.CIF As Societati_CIF, dbo.Societati.IdObiectTipuri As Societati_IdObiectTipuri, dbo.Societati.IdCAEN As Societati_IdCAEN, dbo.Societati.DatoreazaRiscAcc As Societati_DatoreazaRiscAcc, dbo.Societati.RgCom As Societati_RgCom, dbo.Societati.AdresaSediuSocial As Societati_AdresaSediuSocial, dbo.Societati.AdresaDomiciliuFiscal As Societati_AdresaDomiciliuFiscal, dbo.Societati.TelSS As Societati_TelSS, dbo.Societati.FaxSS As Societati_FaxSS, dbo.Societati.EmailSS As Societati_EmailSS, dbo.Societati.TelDF As Societati_TelDF, dbo.Societati.FaxDF As Societati_FaxDF, dbo.Societati.EmailDF As Societati_EmailDF, dbo.Societati.Nume As Societati_Nume, dbo.Societati.Prenume As Societati_Prenume, dbo.Societati.Functie As Societati_Functie, dbo.Societati.semnaturi As Societati_semnaturi, dbo.xCAENTR.TarifRisc As xCAENTR_TarifRisc FROM dbo.Societati LEFT OUTER JOIN dbo.xCAENTR ON dbo.xCAENTR.Id = dbo.Societati.IdCAEN', 'Societati.Id'),
+ (8, 'Taskuri', 'SELECT dbo.Taskuri.Id As Taskuri_Id, dbo.Taskuri.Task As Taskuri_Task, dbo.Taskuri.Descriere As Taskuri_Descriere, dbo.Taskuri.Scadent As Taskuri_Scadent, dbo.Taskuri.Deschis As Taskuri_Deschis, dbo.Taskuri.idUserCreator As Taskuri_idUserCreator, dbo.Taskuri.idUserOwner As Taskuri_idUserOwner FROM dbo.Taskuri', 'Taskuri.Id'),
+ (9, 'Noduri', 'SELECT dbo._Noduri.Id As _Noduri_Id, dbo._Noduri.Denumire As _Noduri_Denumire, dbo._Noduri.Idp As _Noduri_Idp, dbo._Noduri.IndexNod As _Noduri_IndexNod, dbo._Noduri.codSQL As _Noduri_codSQL FROM dbo._Noduri', '_Noduri.Id');
+
+-- The tree of the main window: the root folder and its nodes (codSQL = the _Interogari id the
+-- node's grid shows).
+INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName) VALUES
+ (1, -1, 0, 0, 'CALLARO', 'Folder', 'Folder', 9, '', '', true, ''),
+ (2, 1, 1, 1, 'Taskuri', 'Folder', 'Folder', 8, '', '', false, ''),
+ (3, 1, 2, 1, 'Societati', 'Folder', 'Folder', 7, '', '', false, '');
+
+-- Fiscal parameters (Romania), valid from DataIni to DataFin (NULL: still in force).
+INSERT INTO xParamFisc (Id, Impozit, Valoare, DataIni, DataFin, Explicatii) VALUES
+ (1, 'aCAS', 25, '2018-01-01', NULL, 'CAS angajat %'),
+ (2, 'aCASS', 10, '2018-01-01', NULL, 'CASS angajat %'),
+ (3, 'IPV', 10, '2018-01-01', NULL, 'Impozit pe venit %'),
+ (4, 'sCAM', 2.25, '2018-01-01', NULL, 'Contributia asiguratorie pentru munca %'),
+ (5, 'sCAScs', 4, '2018-01-01', NULL, 'CAS angajator conditii speciale %'),
+ (6, 'sCAScd', 8, '2018-01-01', NULL, 'CAS angajator conditii deosebite %'),
+ (7, 'aCAScons', 21.25, '2019-01-01', NULL, 'CAS angajat constructii %'),
+ (8, 'DiurnaMax', 2.5, '2018-01-01', NULL, 'Plafon diurna neimpozabila (ori diurna bugetara)'),
+ (9, 'zileIndS', 5, '2018-01-01', NULL, 'Zile concediu medical platite de angajator'),
+ (10, 'SalMinim', 2230, '2020-01-01', '2020-12-31', 'Salariu minim brut'),
+ (11, 'SalMinim', 2300, '2021-01-01', '2021-12-31', 'Salariu minim brut'),
+ (12, 'SalMinim', 2550, '2022-01-01', '2022-12-31', 'Salariu minim brut'),
+ (13, 'SalMinim', 3000, '2023-01-01', '2023-09-30', 'Salariu minim brut'),
+ (14, 'SalMinim', 3300, '2023-10-01', '2024-06-30', 'Salariu minim brut'),
+ (15, 'SalMinim', 3700, '2024-07-01', '2024-12-31', 'Salariu minim brut'),
+ (16, 'SalMinim', 4050, '2025-01-01', NULL, 'Salariu minim brut'),
+ (17, 'SalMinimC', 3000, '2020-01-01', '2022-12-31', 'Salariu minim constructii'),
+ (18, 'SalMinimC', 4000, '2023-01-01', '2023-12-31', 'Salariu minim constructii'),
+ (19, 'SalMinimC', 4582, '2024-01-01', NULL, 'Salariu minim constructii'),
+ (20, 'SalMinimSS', 2350, '2019-01-01', '2021-12-31', 'Salariu minim studii superioare'),
+ (21, 'SalMinimSup', 2350, '2019-01-01', '2021-12-31', 'Salariu minim studii superioare'),
+ (22, 'SalMediu', 5429, '2020-01-01', '2020-12-31', 'Castigul salarial mediu brut'),
+ (23, 'SalMediu', 5380, '2021-01-01', '2021-12-31', 'Castigul salarial mediu brut'),
+ (24, 'SalMediu', 6095, '2022-01-01', '2022-12-31', 'Castigul salarial mediu brut'),
+ (25, 'SalMediu', 6789, '2023-01-01', '2023-12-31', 'Castigul salarial mediu brut'),
+ (26, 'SalMediu', 7567, '2024-01-01', '2024-12-31', 'Castigul salarial mediu brut'),
+ (27, 'SalMediu', 8571, '2025-01-01', NULL, 'Castigul salarial mediu brut'),
+ (28, 'Deduceri_0', 510, '2018-01-01', '2022-12-31', 'Deducere personala 0 persoane'),
+ (29, 'Deduceri_1', 670, '2018-01-01', '2022-12-31', 'Deducere personala 1 persoana'),
+ (30, 'Deduceri_2', 830, '2018-01-01', '2022-12-31', 'Deducere personala 2 persoane'),
+ (31, 'Deduceri_3', 990, '2018-01-01', '2022-12-31', 'Deducere personala 3 persoane'),
+ (32, 'Deduceri_4', 1310, '2018-01-01', '2022-12-31', 'Deducere personala 4+ persoane'),
+ (33, 'DeduceriValMin', 1950, '2018-01-01', '2022-12-31', 'Venit brut pana la care deducerea e intreaga'),
+ (34, 'DeduceriValMax', 3600, '2018-01-01', '2022-12-31', 'Venit brut peste care nu se acorda deducere'),
+ (35, 'Deduceri_0', 20, '2023-01-01', NULL, 'Deducere personala % din salariul minim, 0 persoane'),
+ (36, 'Deduceri_1', 25, '2023-01-01', NULL, 'Deducere personala %, 1 persoana'),
+ (37, 'Deduceri_2', 30, '2023-01-01', NULL, 'Deducere personala %, 2 persoane'),
+ (38, 'Deduceri_3', 35, '2023-01-01', NULL, 'Deducere personala %, 3 persoane'),
+ (39, 'Deduceri_4', 45, '2023-01-01', NULL, 'Deducere personala %, 4+ persoane'),
+ (40, 'DeduceriValMin', 3000, '2023-01-01', '2023-09-30', 'Salariul minim'),
+ (41, 'DeduceriValMax', 5000, '2023-01-01', '2023-09-30', 'Salariul minim + 2000'),
+ (42, 'DeduceriValMin', 3300, '2023-10-01', '2024-06-30', 'Salariul minim'),
+ (43, 'DeduceriValMax', 5300, '2023-10-01', '2024-06-30', 'Salariul minim + 2000'),
+ (44, 'DeduceriValMin', 3700, '2024-07-01', '2024-12-31', 'Salariul minim'),
+ (45, 'DeduceriValMax', 5700, '2024-07-01', '2024-12-31', 'Salariul minim + 2000'),
+ (46, 'DeduceriValMin', 4050, '2025-01-01', NULL, 'Salariul minim'),
+ (47, 'DeduceriValMax', 6050, '2025-01-01', NULL, 'Salariul minim + 2000'),
+ (48, 'valTichetMasa', 20.17, '2020-01-01', '2021-12-31', 'Valoare maxima tichet de masa'),
+ (49, 'valTichetMasa', 30, '2022-01-01', '2023-12-31', 'Valoare maxima tichet de masa'),
+ (50, 'valTichetMasa', 40, '2024-01-01', NULL, 'Valoare maxima tichet de masa'),
+ (51, 'VenitFaraTaxe', 200, '2023-10-01', NULL, 'Suma neimpozabila la salariul minim');
+
+-- Public holidays (Romania) 2024-2025.
+INSERT INTO xZileLibereOficial (Id, Data, Denumire) VALUES
+ (1, '2024-01-01', 'Anul Nou'), (2, '2024-01-02', 'Anul Nou'), (3, '2024-01-06', 'Boboteaza'),
+ (4, '2024-01-07', 'Sfantul Ioan'), (5, '2024-01-24', 'Unirea Principatelor'), (6, '2024-05-01', 'Ziua Muncii'),
+ (7, '2024-05-03', 'Vinerea Mare'), (8, '2024-05-05', 'Pastele'), (9, '2024-05-06', 'A doua zi de Paste'),
+ (10, '2024-06-01', 'Ziua Copilului'), (11, '2024-06-23', 'Rusaliile'), (12, '2024-06-24', 'A doua zi de Rusalii'),
+ (13, '2024-08-15', 'Adormirea Maicii Domnului'), (14, '2024-11-30', 'Sfantul Andrei'), (15, '2024-12-01', 'Ziua Nationala'),
+ (16, '2024-12-25', 'Craciunul'), (17, '2024-12-26', 'A doua zi de Craciun'),
+ (18, '2025-01-01', 'Anul Nou'), (19, '2025-01-02', 'Anul Nou'), (20, '2025-01-06', 'Boboteaza'),
+ (21, '2025-01-07', 'Sfantul Ioan'), (22, '2025-01-24', 'Unirea Principatelor'), (23, '2025-04-18', 'Vinerea Mare'),
+ (24, '2025-04-20', 'Pastele'), (25, '2025-04-21', 'A doua zi de Paste'), (26, '2025-05-01', 'Ziua Muncii'),
+ (27, '2025-06-01', 'Ziua Copilului'), (28, '2025-06-08', 'Rusaliile'), (29, '2025-06-09', 'A doua zi de Rusalii'),
+ (30, '2025-08-15', 'Adormirea Maicii Domnului'), (31, '2025-11-30', 'Sfantul Andrei'), (32, '2025-12-01', 'Ziua Nationala'),
+ (33, '2025-12-25', 'Craciunul'), (34, '2025-12-26', 'A doua zi de Craciun');
