@@ -242,7 +242,7 @@ Public Class Utile
                 ' Creeam lista cu spatiile disponibile
                 'SYSTEM DRIVE
 
-                SpatiuSys = System.Environment.SystemDirectory.Substring(0, 2) & "\"
+                SpatiuSys = IO.Path.GetPathRoot(System.Environment.SystemDirectory & IO.Path.DirectorySeparatorChar)
                 Dim DrivesDrives() As System.IO.DriveInfo
                 DrivesDrives = System.IO.DriveInfo.GetDrives()
 
@@ -355,6 +355,8 @@ Public Class Utile
     Function SetDrepturiFolder(ByVal FolderPath As String) As Boolean
 
         Try
+            ' Unix has no ACLs: the user who created the folder already has full control over it.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then Return True
 
             'Compunea folder DirectoriInfo
             Dim dirInfo As DirectoryInfo = New DirectoryInfo(FolderPath)
