@@ -47,3 +47,129 @@ CREATE TABLE Taskuri (Id int PRIMARY KEY, Task varchar(200), Descriere text, Sca
 CREATE TABLE xParamFisc (Id int PRIMARY KEY, Impozit varchar(50), Valoare numeric(18,4), DataIni timestamp(3),
     DataFin timestamp(3), Explicatii varchar(300));
 CREATE TABLE xZileLibereOficial (Id int PRIMARY KEY, Data timestamp(3), Denumire varchar(200));
+
+-- Payroll: employees, contracts, leave, timesheets, pay statements
+CREATE TABLE Salariat (Id int PRIMARY KEY, IdSocietate int, Nume varchar(200), Prenume varchar(200),
+    Denumire varchar(200), CNP varchar(200), DataNasterii timestamp(3), Adresa varchar(200),
+    ContBancar varchar(200), PlataVirament boolean, IdLocalitate int, idCasaAS int, idStare int,
+    ico varchar(200), studiiSup boolean);
+CREATE TABLE Departamente (Id int PRIMARY KEY, Denumire varchar(200), Grup varchar(200));
+CREATE TABLE ContractM (Id int PRIMARY KEY, IdSalariat int, Denumire varchar(200), DataIni timestamp(3),
+    DataFinal timestamp(3), SalTarifar numeric(18,2), IdTipClauzaCM int, IdFunctie int, IdCalificare int,
+    idDepartament int, IdFormaCM int, idConditiiMunca int, IdTipAsigurat int, NormaOre int, Handicap boolean,
+    Pensionar boolean, Pilon2 boolean, PlatesteIPV boolean, Regie boolean, ScutireOUG0417 boolean,
+    SporOreSupZL numeric(18,2), SporOreSupZN numeric(18,2), TicheteNr int, TicheteVal numeric(18,2),
+    Vechime int, ZileCO int, Avans numeric(18,2), FunctiaDeBaza boolean, idStare int, icon varchar(200),
+    xAux varchar(200), xAux1 varchar(200), xAux2 varchar(200), xAux3 varchar(200));
+CREATE TABLE SalCO (Id int PRIMARY KEY, IdSalariat int, DataIni timestamp(3), DataFinal timestamp(3),
+    nrZileCalen int, nrZileLucr int, idObiectTipuri int, IdStatPlata int, Explicatii varchar(200));
+CREATE TABLE SalVenituriIstoric (Id int PRIMARY KEY, IdSalariat int, Denumire varchar(200), Data timestamp(3),
+    NrZile int, SalTarifar numeric(18,2), MedTarifar numeric(18,2), VenitTotal numeric(18,2),
+    MediVenit numeric(18,2), VenitExtern numeric(18,2));
+CREATE TABLE SalAvansOcazional (Id int PRIMARY KEY, IdSalariat int, IdTip int, Data timestamp(3),
+    Valoare numeric(18,2), Detalii varchar(200));
+CREATE TABLE SalAlteVenituri (Id int PRIMARY KEY, IdSalariat int, IdTipVenit int, IdTipVenitD112 int,
+    Luna timestamp(3), Valoare numeric(18,2), NrZile int, Explicatii varchar(200), repetitiv boolean,
+    LunaFinal timestamp(3), IdDatorie int, Proportional boolean);
+CREATE TABLE SalTichete (Id int PRIMARY KEY, IdSalariat int, IdTip int, Valoare numeric(18,2),
+    Luna timestamp(3), NrTichete int);
+CREATE TABLE SalDiurna (Id int PRIMARY KEY, IdSalariat int, IdTip int, DataIni timestamp(3),
+    DataFin timestamp(3), NrZile int, ValDiurna numeric(18,2), ValImp numeric(18,2), ValNeImp numeric(18,2));
+CREATE TABLE SalCoDrepturi (Id int PRIMARY KEY, IdSalariat int, An int, ZileCO int, ZileCOEfectuate int,
+    ZileCORamase int);
+CREATE TABLE SalariatRetinereDatorii (Id int PRIMARY KEY, IdDatorie int, IdSalariat int, Data timestamp(3),
+    Valoare numeric(18,2), Explicatii varchar(200));
+CREATE TABLE SalariatPersoaneIntretinere (Id int PRIMARY KEY, IdSalariat int, Nume varchar(200),
+    CNP varchar(200), DataStart timestamp(3), DataStop timestamp(3), DeducereCopilElev boolean);
+CREATE TABLE ConcediiMedicale (Id int PRIMARY KEY, IdSalariat int, Serie varchar(200), Numar varchar(200),
+    DataEmitere timestamp(3), DataStart timestamp(3), DataStop timestamp(3), NumarZile int,
+    IdTipConcediuMedical int, IdBoala int, IdEmitent int, IdCertificatInitial int, Initial boolean,
+    SerieCMIni varchar(200), NumarCMIni varchar(200), CNPCopil varchar(200), CasaAsigurari varchar(200),
+    CodDoi varchar(200), ConventieMedic varchar(200), NrAvizMedic varchar(200), NumeMedic varchar(200),
+    Observatii varchar(200), PrimaZiCM timestamp(3), VenitBaza numeric(18,2), VenitMediu numeric(18,2),
+    ZileBaza int, Valid int, IndF numeric(18,2), IndS numeric(18,2), NrZileF int, NrZileS int,
+    BazaCAMcm numeric(18,2), BazaCASScm numeric(18,2), BazaCAScm numeric(18,2), BazaCFAMBPcm numeric(18,2),
+    aCASScm numeric(18,2), aCAScm numeric(18,2), aSOMAJcm numeric(18,2), sCASScm numeric(18,2),
+    sCAScm numeric(18,2), sCCIASScm numeric(18,2), sCFAMBPcm numeric(18,2), sCFGCScm numeric(18,2),
+    sSOMAJcm numeric(18,2));
+CREATE TABLE IPV (Id int PRIMARY KEY, IdSocietate int, IdStatPlata int, IPV numeric(18,2), CT numeric(18,2),
+    VL numeric(18,2), IPVlsc numeric(18,2), IPVscutit numeric(18,2), IPVstc numeric(18,2));
+CREATE TABLE Documente (Id int PRIMARY KEY, Denumire varchar(200), idStare int, Scadent timestamp(3),
+    ZileScadent int);
+CREATE TABLE DocAtasate (Id int PRIMARY KEY, codDoc varchar(200), File bytea, FileName varchar(200));
+CREATE TABLE xCasaAS (Id int PRIMARY KEY, Simbol varchar(200), Denumire varchar(200));
+CREATE TABLE xLocalitati (Id int PRIMARY KEY, Denumire varchar(200), Judet varchar(200));
+CREATE TABLE xTipVenitD112 (Id int PRIMARY KEY, CodD112 varchar(200), DenumireD112 varchar(200));
+CREATE TABLE SporTipuri (Id int PRIMARY KEY, Denumire varchar(200), Valoare numeric(18,2));
+CREATE TABLE StatePlata (Id int PRIMARY KEY, Denumire varchar(200), DataStat timestamp(3),
+    LunaStatPlata varchar(200), ZileLuna int, Editabil boolean, IdAvans int, Constructii boolean,
+    MsgErr varchar(200), Avans numeric(18,2), AvansOcazional numeric(18,2), BazaCAM numeric(18,2),
+    BazaCAMconstr numeric(18,2), BazaCAScm numeric(18,2), BazaCFAMBPcm numeric(18,2),
+    CifraAfConstructii numeric(18,2), CifraAfConstructiiAnAnt numeric(18,2), CifraAfTotal numeric(18,2),
+    CifraAfTotalAnAnt numeric(18,2), Diurna numeric(18,2), DiurnaImp numeric(18,2), DiurnaNImp numeric(18,2),
+    FDNPHandicap numeric(18,2), IPV numeric(18,2), IPVlsc numeric(18,2), IPVscutit numeric(18,2),
+    IPVstc numeric(18,2), IndF numeric(18,2), IndS numeric(18,2), IndTipCMf numeric(18,2),
+    IndTipCMs numeric(18,2), Indcm numeric(18,2), NrCazuriTipCM int, NrMediuSalariati int, NrPensionari int,
+    NrPersHandicap int, NrSalCAS int, NrSalCCI int, NrSalSOMAJ int, NrSalariati int, NrZileTipCMf int,
+    NrZileTipCMs int, OreSupZL numeric(18,2), OreSupZN numeric(18,2), Penalizari numeric(18,2),
+    PondereConstructii numeric(18,2), PondereConstructiiAnAnt numeric(18,2), RestPlata numeric(18,2),
+    Retineri numeric(18,2), Sporuri numeric(18,2), TotalObligatii numeric(18,2),
+    TotalVenitConditiiMunca numeric(18,2), VenitCO numeric(18,2), VenitLSC numeric(18,2),
+    VenitPensionari numeric(18,2), VenitPensionariIndF numeric(18,2), VenitPensionariIndS numeric(18,2),
+    VenitSTC numeric(18,2), VenitTotal numeric(18,2), VenitTotalRealizat numeric(18,2), aCAS numeric(18,2),
+    aCASS numeric(18,2), aCASSlsc numeric(18,2), aCASSscutit numeric(18,2), aCASSstc numeric(18,2),
+    aCAScm numeric(18,2), aCAScons numeric(18,2), aCASlsc numeric(18,2), aCASstc numeric(18,2),
+    aSOMAJ numeric(18,2), aSOMAJcm numeric(18,2), sCAM numeric(18,2), sCAMconstr numeric(18,2),
+    sCAS numeric(18,2), sCASS numeric(18,2), sCASScm numeric(18,2), sCAScm numeric(18,2),
+    sCCIASS numeric(18,2), sCCIASScm numeric(18,2), sCFAMBP numeric(18,2), sCFAMBPcm numeric(18,2),
+    sCFGCS numeric(18,2), sCFGCScm numeric(18,2), sSOMAJ numeric(18,2), sSOMAJcm numeric(18,2));
+CREATE TABLE CalculStatPlata (Id int PRIMARY KEY, IdStatPlata int, IdSalariat int, IdCMunca int,
+    Denumire varchar(200), Functia varchar(200), AsigScutConstr boolean, Avans numeric(18,2),
+    AvansCM numeric(18,2), AvansOcazional numeric(18,2), BazaCAMcm numeric(18,2), BazaCAScm numeric(18,2),
+    BazaCFAMBPcm numeric(18,2), ConditiiMunca varchar(200), CopiiEleviIntretinere numeric(18,2),
+    CostSalarial numeric(18,2), CostSalarialOra numeric(18,2), CostSalarialZi numeric(18,2),
+    DeducereSuplimentara numeric(18,2), Deduceri numeric(18,2), DiferentaCASS numeric(18,2),
+    Diurna numeric(18,2), DiurnaImp numeric(18,2), DiurnaNImp numeric(18,2), ExceptieOUG8 boolean,
+    FunctiaDeBaza boolean, Handicap boolean, IPV numeric(18,2), IPVlsc numeric(18,2), IPVscutit numeric(18,2),
+    IPVstc numeric(18,2), IndCM numeric(18,2), IndF numeric(18,2), IndNoIPV boolean, IndS numeric(18,2),
+    IndTipCMf numeric(18,2), IndTipCMs numeric(18,2), MajoratOUG0407 boolean, NormaOre int, NrCazuriTipCM int,
+    NrZileCCC int, NrZileCFS int, NrZileF int, NrZileLSC int, NrZileNM int, NrZileS int, NrZileSTC int,
+    NrZileTipCMf int, NrZileTipCMs int, OreRealizate numeric(18,2), OreSupZL numeric(18,2),
+    OreSupZN numeric(18,2), Penalizari numeric(18,2), Pensionar boolean, PersoaneIntretinere numeric(18,2),
+    Pilon2 boolean, PlataIPV numeric(18,2), Regie boolean, RestPlata numeric(18,2), Retineri numeric(18,2),
+    SalariuIncadrare numeric(18,2), SalariuNet numeric(18,2), SalariuRealizat numeric(18,2),
+    ScutireOUG0417 boolean, SporOreSupZL numeric(18,2), SporOreSupZN numeric(18,2), Sporuri numeric(18,2),
+    SporuriDetalii varchar(200), SporuriNete numeric(18,2), Tichete int, ValPlafon33Neimp numeric(18,2),
+    VarstaSub26 boolean, VenitAsimAvantajeImp numeric(18,2), VenitAsimAvantajeNEimp numeric(18,2),
+    VenitBazaCalcul numeric(18,2), VenitBazaCalculScutit numeric(18,2), VenitBrut numeric(18,2),
+    VenitCO numeric(18,2), VenitCP numeric(18,2), VenitFaraTaxe numeric(18,2), VenitLSC numeric(18,2),
+    VenitSTC numeric(18,2), VenitTotal numeric(18,2), VenitTotalRealizat numeric(18,2),
+    VenitTotalRealizatSCutit numeric(18,2), ZileCM int, ZileCMunca int, ZileCO int, ZileCP int,
+    ZileDetasareD1 int, ZileDetasareD2 int, aCAS numeric(18,2), aCASS numeric(18,2), aCASScm numeric(18,2),
+    aCASSlsc numeric(18,2), aCASSscutit numeric(18,2), aCASSstc numeric(18,2), aCAScm numeric(18,2),
+    aCAScons numeric(18,2), aCASlsc numeric(18,2), aCASstc numeric(18,2), aSOMAJ numeric(18,2),
+    aSOMAJcm numeric(18,2), codTipAsigurat int, sCAM numeric(18,2), sCAS numeric(18,2), sCASS numeric(18,2),
+    sCASScm numeric(18,2), sCAScm numeric(18,2), sCCIASS numeric(18,2), sCCIASScm numeric(18,2),
+    sCFAMBP numeric(18,2), sCFAMBPcm numeric(18,2), sCFGCS numeric(18,2), sCFGCScm numeric(18,2),
+    sSOMAJ numeric(18,2), sSOMAJcm numeric(18,2));
+CREATE TABLE MatrixPontaj (Id int PRIMARY KEY, IdSalariat int, IdStatPlata int, Data timestamp(3),
+    Nume varchar(200), Departament varchar(200), NormaOre int, OreNorm numeric(18,2), OrePont numeric(18,2),
+    OrePont1 numeric(18,2), OrePont2 numeric(18,2), OrePont3 numeric(18,2), OrePont4 numeric(18,2),
+    OrePont5 numeric(18,2), OreCO numeric(18,2), OreCM numeric(18,2), OreCFS numeric(18,2),
+    OreCCC numeric(18,2), OreNM numeric(18,2), OreDet numeric(18,2), OreT numeric(18,2),
+    OreSupZL numeric(18,2), OreSupZN numeric(18,2), OreSupRecuperate numeric(18,2), OrePrNormal numeric(18,2),
+    Tichete int, ZilePrezent int, ZileDrepturiCO int, NormaCO numeric(18,2), Verificat boolean,
+    z01 varchar(10), z02 varchar(10), z03 varchar(10), z04 varchar(10), z05 varchar(10), z06 varchar(10),
+    z07 varchar(10), z08 varchar(10), z09 varchar(10), z10 varchar(10), z11 varchar(10), z12 varchar(10),
+    z13 varchar(10), z14 varchar(10), z15 varchar(10), z16 varchar(10), z17 varchar(10), z18 varchar(10),
+    z19 varchar(10), z20 varchar(10), z21 varchar(10), z22 varchar(10), z23 varchar(10), z24 varchar(10),
+    z25 varchar(10), z26 varchar(10), z27 varchar(10), z28 varchar(10), z29 varchar(10), z30 varchar(10),
+    z31 varchar(10));
+-- One row per contract with its employee, clause type and department (read by the leave advances
+-- and the import/export jobs).
+CREATE VIEW SalariatiContracte AS
+    SELECT c.Id, c.IdSalariat, s.Denumire, s.CNP, c.DataIni, c.DataFinal, t.Denumire AS Tip, d.Denumire AS Departament,
+           c.NormaOre, c.SalTarifar, c.IdTipClauzaCM, c.IdFunctie
+    FROM ContractM c JOIN Salariat s ON s.Id = c.IdSalariat
+    LEFT JOIN _Tipuri t ON t.Id = c.IdTipClauzaCM
+    LEFT JOIN Departamente d ON d.Id = c.idDepartament;
