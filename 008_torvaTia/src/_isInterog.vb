@@ -39,13 +39,13 @@ Public Class isInterog
 
     Public Sub New(ByVal DenumireInterogare As String, ByVal where As String)
 
-        Me.New(appShared.ISS.dtInterogari.Select("Denumire='" & DenumireInterogare & "'")(0)("Id"), IIf(IsNothing(where), "", where))
+        Me.New(CInt(appShared.ISS.dtInterogari.Select("Denumire='" & DenumireInterogare & "'")(0)("Id")), IIf(IsNothing(where), "", where))
 
     End Sub
 
 
     Public Sub New(ByVal DenumireInterogare As String)
-        Me.New(appShared.ISS.dtInterogari.Select("Denumire='" & DenumireInterogare & "'")(0)("Id"))
+        Me.New(CInt(appShared.ISS.dtInterogari.Select("Denumire='" & DenumireInterogare & "'")(0)("Id")))
     End Sub
 
     Public Function SetParamInterogare(ByVal codInterogare As Integer) As Boolean
