@@ -11,6 +11,8 @@ INSERT INTO _OpApp (Id, Valoare, Explicatii, Visible) VALUES
  (5, '1', 'Baza de calcul concedii medicale: suma pe 6 luni', true);
 INSERT INTO _DBParam (Id, Valoare) VALUES (1, '100');
 INSERT INTO _IndexRows (Id, Data, Ora, idUser, Tabel, GUI) VALUES (10000, '2024-01-01', '00:00:00', 1, 'seed', 'seed');
+-- Grid settings start from a row of their own: GetNewId reads MAX(Id) of the table before the first one is added.
+INSERT INTO _GridProp (Id, PropName, icGridName, ParentName, ispIdInterogare, Valoare) VALUES (1, 'seed', 'seed', 'seed', 0, '');
 
 -- The administrator; the password is "default" as isCriptare encodes it for user 1, so the first
 -- login sets a new one.
