@@ -14,7 +14,8 @@ CREATE TABLE _FieldProp (Id varchar(400) PRIMARY KEY, ParentName varchar(200), I
     asLabelText varchar(200), asLabelBorder int, asLabelWidth int, asFormatare varchar(100), asAliniere int,
     asFont varchar(200), asFontColor int, asBackColor int, asVizibil boolean, asPozitie varchar(50), asSort boolean,
     cmFind boolean, cmFiltru boolean, cmObligatoriu boolean, cmConstr_1 int, cmConstr_2 int, cmConstr_3 int,
-    cmModImput int, cmCodImput varchar(200), cmStrImput varchar(1000), cmValoarePredefinita varchar(200));
+    cmModImput int, cmCodImput varchar(200), cmStrImput varchar(1000), cmValoarePredefinita varchar(200),
+    asWidth int, ispObligatoriuStare int);
 CREATE TABLE _GridProp (Id int PRIMARY KEY, PropName varchar(200), icGridName varchar(200), ParentName varchar(200),
     ispIdInterogare int, Valoare text);
 CREATE TABLE _Tipuri (Id int PRIMARY KEY, Obiect varchar(100), Tip varchar(100), Denumire varchar(200), Pozitie int);
@@ -25,7 +26,7 @@ CREATE TABLE _Procese (Id int PRIMARY KEY, Denumire varchar(200), IdConcept int,
     MethodName varchar(200), ico varchar(200));
 CREATE TABLE _Noduri (Id int PRIMARY KEY, Idp int, IndexNod int, LevelNod int, Denumire varchar(200), icon varchar(200),
     icoNodSelectat varchar(200), codSQL int, ispWhere varchar(1000), Acces varchar(1000), tipFolder boolean,
-    MethodName varchar(200));
+    MethodName varchar(200), secondPan varchar(200), TabelPivot varchar(1000));
 CREATE TABLE _NoduriBTN (Id int PRIMARY KEY, IdNod int, Pozitie int, tipItem int, ico varchar(200),
     MethodName varchar(200), ToolTip varchar(200), Aliniere int);
 
