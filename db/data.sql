@@ -16,7 +16,8 @@ INSERT INTO _GridProp (Id, PropName, icGridName, ParentName, ispIdInterogare, Va
 
 -- The administrator; the password is "default" as isCriptare encodes it for user 1, so the first
 -- login sets a new one.
-INSERT INTO UserRol (Id, Denumire) VALUES (1, 'Admin'), (2, 'Operator');
+-- Role 0: the role a user added from the login form gets.
+INSERT INTO UserRol (Id, Denumire) VALUES (0, 'Utilizator'), (1, 'Admin'), (2, 'Operator');
 INSERT INTO Users (Id, username, pass, NumePrenume, IdRol, activ) VALUES
  (1, 'admin', '1LKzzwGGEOVfedsMat+BlQ==', 'Administrator', 1, true);
 
@@ -40,14 +41,15 @@ INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
  (3, 'UserRolKeyProces', 'SELECT dbo.UserRolKeyProces.Id As UserRolKeyProces_Id, dbo.UserRolKeyProces.IdRol As UserRolKeyProces_IdRol, dbo.UserRolKeyProces.IdProces As UserRolKeyProces_IdProces FROM dbo.UserRolKeyProces', 'UserRolKeyProces.Id'),
  (6, '_Icons', 'SELECT dbo._Icons.Id As _Icons_Id, dbo._Icons.ico As _Icons_ico, dbo._Icons.icoimage As _Icons_icoimage FROM dbo._Icons', '_Icons.Id'),
  (7, 'Societati', 'SELECT dbo.Societati.Id As Societati_Id, dbo.Societati.Denumire As Societati_Denumire, dbo.Societati.CIF As Societati_CIF, dbo.Societati.IdObiectTipuri As Societati_IdObiectTipuri, dbo.Societati.IdCAEN As Societati_IdCAEN, dbo.Societati.DatoreazaRiscAcc As Societati_DatoreazaRiscAcc, dbo.Societati.RgCom As Societati_RgCom, dbo.Societati.AdresaSediuSocial As Societati_AdresaSediuSocial, dbo.Societati.AdresaDomiciliuFiscal As Societati_AdresaDomiciliuFiscal, dbo.Societati.TelSS As Societati_TelSS, dbo.Societati.FaxSS As Societati_FaxSS, dbo.Societati.EmailSS As Societati_EmailSS, dbo.Societati.TelDF As Societati_TelDF, dbo.Societati.FaxDF As Societati_FaxDF, dbo.Societati.EmailDF As Societati_EmailDF, dbo.Societati.Nume As Societati_Nume, dbo.Societati.Prenume As Societati_Prenume, dbo.Societati.Functie As Societati_Functie, dbo.Societati.semnaturi As Societati_semnaturi, dbo.xCAENTR.TarifRisc As xCAENTR_TarifRisc FROM dbo.Societati LEFT OUTER JOIN dbo.xCAENTR ON dbo.xCAENTR.Id = dbo.Societati.IdCAEN', 'Societati.Id'),
- (8, 'Taskuri', 'SELECT dbo.Taskuri.Id As Taskuri_Id, dbo.Taskuri.Task As Taskuri_Task, dbo.Taskuri.Descriere As Taskuri_Descriere, dbo.Taskuri.Scadent As Taskuri_Scadent, dbo.Taskuri.Deschis As Taskuri_Deschis, dbo.Taskuri.idUserCreator As Taskuri_idUserCreator, dbo.Taskuri.idUserOwner As Taskuri_idUserOwner FROM dbo.Taskuri', 'Taskuri.Id'),
+ (503127, 'Taskuri', 'SELECT dbo.Taskuri.Id As Taskuri_Id, dbo.Taskuri.Task As Taskuri_Task, dbo.Taskuri.Descriere As Taskuri_Descriere, dbo.Taskuri.Scadent As Taskuri_Scadent, dbo.Taskuri.Deschis As Taskuri_Deschis, dbo.Taskuri.idUserCreator As Taskuri_idUserCreator, dbo.Users.NumePrenume As Users_NumePrenume, dbo.Users.username As Users_username, dbo.Taskuri.idUserOwner As Taskuri_idUserOwner, Users1.NumePrenume As Users1_NumePrenume, Users1.username As Users1_username FROM dbo.Taskuri LEFT OUTER JOIN dbo.Users ON dbo.Users.Id = dbo.Taskuri.idUserCreator LEFT OUTER JOIN dbo.Users AS Users1 ON Users1.Id = dbo.Taskuri.idUserOwner', 'Taskuri.Id'),
+ (0, 'NoduriFolder', 'SELECT dbo._Noduri.Id As _Noduri_Id, dbo._Noduri.Denumire As _Noduri_Denumire, dbo._Noduri.Idp As _Noduri_Idp, dbo._Noduri.IndexNod As _Noduri_IndexNod, dbo._Noduri.codSQL As _Noduri_codSQL, dbo._Noduri.MethodName As _Noduri_MethodName FROM dbo._Noduri', '_Noduri.Id'),
  (9, 'Noduri', 'SELECT dbo._Noduri.Id As _Noduri_Id, dbo._Noduri.Denumire As _Noduri_Denumire, dbo._Noduri.Idp As _Noduri_Idp, dbo._Noduri.IndexNod As _Noduri_IndexNod, dbo._Noduri.codSQL As _Noduri_codSQL FROM dbo._Noduri', '_Noduri.Id');
 
 -- The tree of the main window: the root folder and its nodes (codSQL = the _Interogari id the
--- node's grid shows).
+-- node's grid shows; a folder shows query 0, its child nodes, as the tree's own folders do).
 INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName) VALUES
- (1, -1, 0, 0, 'CALLARO', 'Folder', 'Folder', 9, '', '', true, ''),
- (2, 1, 1, 1, 'Taskuri', 'Folder', 'Folder', 8, '', '', false, ''),
+ (1, -1, 0, 0, 'CALLARO', 'Folder', 'Folder', 0, '', '', true, ''),
+ (2, 1, 1, 1, 'Taskuri', 'Folder', 'Folder', 503127, '', '', false, ''),
  (3, 1, 2, 1, 'Societati', 'Folder', 'Folder', 7, '', '', false, '');
 
 -- Fiscal parameters (Romania), valid from DataIni to DataFin (NULL: still in force).
@@ -151,3 +153,18 @@ INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat
  (5, 1, 4, 1, 'Contracte de munca', 'Folder', 'Folder', 2005, '', '', false, ''),
  (6, 1, 5, 1, 'State de plata', 'Folder', 'Folder', 3869, '', '', false, ''),
  (7, 1, 6, 1, 'Concedii medicale', 'Folder', 'Folder', 4054, '', '', false, '');
+
+-- The columns of the main window's grids for the start's queries and of the task alert's grid,
+-- shown in query order (a column the program meets first is hidden until someone shows it).
+-- Id = <grid>.<query>.<column>, as the program looks it up.
+INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
+    asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
+    cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
+    asWidth)
+SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], regexp_replace(c.m[1], '^_?[^_]+_', ''), 0, 50, '', 0,
+    'Verdana; 8pt', -16777216, -1, c.m[1] NOT LIKE '%\_Id' ESCAPE '\', (c.n - 1)::text, false, false, false, false,
+    0, 0, 0, 0, ' -1', '', '', 100
+FROM (VALUES ('icgMain', 0), ('icgMain', 9), ('icgMain', 7), ('icgMain', 503127), ('icgTaskuri', 503127)) AS g(grid, qid)
+JOIN _Interogari q ON q.Id = g.qid
+CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
+ON CONFLICT (Id) DO NOTHING;

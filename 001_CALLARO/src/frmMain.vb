@@ -1480,7 +1480,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub Grid_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles Grid.MouseDoubleClick
-        If icgMain.ispIdInterogare = 0 Then trvCALLARO.SelectedNode = trvCALLARO.SelectedNode.Nodes(CInt(Grid.CurrentRow.Cells("_Noduri_IndexNod").Value) - 1)
+        If icgMain.ispIdInterogare = 0 Then trvCALLARO.SelectedNode = trvCALLARO.SelectedNode.Nodes(CStr(Grid.CurrentRow.Cells("_Noduri_Id").Value))
 
     End Sub
     Private Sub btnPrint_Click_(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintGrid.Click

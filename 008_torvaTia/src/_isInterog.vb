@@ -198,8 +198,15 @@ Public Class isInterog
         Get
             Dim interogare As String = StringInterogare
             Dim Fromi As Integer = interogare.ToUpper.IndexOf("FROM")
-            Dim w As String = IIf(whereint = "", "", " WHERE " & whereint)
-            interogare = "SELECT COUNT(" & PKName & ") " & interogare.Substring(Fromi, interogare.Length - Fromi) & w
+            interogare = "SELECT COUNT(" & PKName & ") " & interogare.Substring(Fromi, interogare.Length - Fromi)
+            If whereint <> "" Then
+                Dim poz As Integer = interogare.ToUpper.IndexOf("WHERE")
+                If poz = -1 Then
+                    interogare &= " WHERE " & whereint
+                Else
+                    interogare = interogare.Insert(poz + 6, "(") & ") AND " & whereint
+                End If
+            End If
 
             Dim cnn As New SqlConnection(appShared.ISS.GetCnnStringCALLARO)
             Dim cmd As New SqlCommand(interogare, cnn)

@@ -1369,7 +1369,7 @@ Public Class Utile
 
                 Dim myRow As DataRow = ISS.dtIcons.Rows.Find(IdOrName)
                 If Not IsNothing(myRow) Then
-                    imgByte = myRow(0)("_Icons_icoimage")
+                    imgByte = myRow("_Icons_icoimage")
                 End If
             End If
 
@@ -3268,7 +3268,7 @@ Public Class Utile
             If numeIsCol.IndexOf("_") = 0 Then
                 Return "_" & (numeIsCol.Substring(1, numeIsCol.Length - 1)).Split("_")(0)
             Else
-                Dim v As String() = (numeIsCol.Substring(1, numeIsCol.Length - 1)).Split("_")
+                Dim v As String() = numeIsCol.Split("_")
                 Return v(0)
             End If
         Catch ex As Exception
