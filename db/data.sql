@@ -30,7 +30,7 @@ INSERT INTO Societati (Id, Denumire, CIF, IdObiectTipuri, IdCAEN, DatoreazaRiscA
   'Str. Exemplu 1, Bucuresti', '0210000000', '', 'office@exemplu.ro', '0210000000', '', 'office@exemplu.ro',
   'Popescu', 'Ion', 'Administrator');
 
-INSERT INTO _Concepte (Id, Denumire, Tabel) VALUES (1, 'Documente', 'Documente'), (2, 'Taskuri', 'Taskuri');
+INSERT INTO _Concepte (Id, Denumire, Tabel) VALUES (1, 'Documente', 'Documente');
 INSERT INTO _Stari (Id, Denumire, IdConcept, Pozitie, ico) VALUES
  (1, 'Deschis', 1, 1, 'Folder'), (5, 'Inchis', 1, 2, 'Folder');
 INSERT INTO _Icons (Id, ico, icoimage) VALUES (1, 'Folder', NULL);

@@ -429,11 +429,16 @@ finish:
                 ' Assumes WhereTotal is a single "field = value" condition. For example "
                 ' dbo.Doc.IdP = 5" gives column "Doc_IdP" and the value " 5", so the new row falls
                 ' inside the grid's filter.
-                Dim NumeCampWhereTotal As String = WhereTotal.Split("=")(0).Replace(".", "_").Trim
+                ' A filter of several conditions gives each column the value of its first condition,
+                ' as InsertNewLine does.
+                For Each conditie As String In Regex.Split(WhereTotal, " AND | OR ", RegexOptions.IgnoreCase)
+                    If Not conditie.Contains("=") Then Continue For
+                    Dim NumeCampWhereTotal As String = conditie.Split("=")(0).Replace(".", "_").Replace("(", "").Trim
 
-                NumeCampWhereTotal = NumeCampWhereTotal.Replace("dbo_", "")
+                    NumeCampWhereTotal = NumeCampWhereTotal.Replace("dbo_", "")
 
-                drAdded(NumeCampWhereTotal) = WhereTotal.Split("=")(1)
+                    If IsDBNull(drAdded(NumeCampWhereTotal)) Then drAdded(NumeCampWhereTotal) = conditie.Split("=")(1).Replace("'", "").Replace(")", "").Trim
+                Next
             End If
             dtGrid.Rows.Add(drAdded)
             If IsNothing(drAdded) Then
