@@ -76,8 +76,8 @@ CREATE TABLE SalTichete (Id int PRIMARY KEY, IdSalariat int, IdTip int, Valoare 
     Luna timestamp(3), NrTichete int);
 CREATE TABLE SalDiurna (Id int PRIMARY KEY, IdSalariat int, IdTip int, DataIni timestamp(3),
     DataFin timestamp(3), NrZile int, ValDiurna numeric(18,2), ValImp numeric(18,2), ValNeImp numeric(18,2));
-CREATE TABLE SalCoDrepturi (Id int PRIMARY KEY, IdSalariat int, An int, ZileCO int, ZileCOEfectuate int,
-    ZileCORamase int);
+CREATE TABLE SalCoDrepturi (Id int PRIMARY KEY, IdSalariat int, Anul int, DrepturiNormate int, ReportAnAnterior int,
+    TotalDrNormat int, Efectuat int, CFS int, RestNormat int);
 CREATE TABLE SalariatRetinereDatorii (Id int PRIMARY KEY, IdDatorie int, IdSalariat int, Data timestamp(3),
     Valoare numeric(18,2), Explicatii varchar(200));
 CREATE TABLE SalariatPersoaneIntretinere (Id int PRIMARY KEY, IdSalariat int, Nume varchar(200),

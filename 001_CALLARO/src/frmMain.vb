@@ -1737,7 +1737,7 @@ Partial Public Class frmMain
                     frm = New frmFisaSalariat(icgMain.CurrentDataRow("SalariatDatorii_IdSalariat"), icgMain)
                 Case "2020" '//investitii
                     frm = New frmFisaSalariat(icgMain.IdLinie, icgMain)
-                Case "3977", "4063", "145262", "2005", "112833" '//plan ore angajati
+                Case "3977", "4063", "145262", "112833" '//plan ore angajati
                     For Each clmn As DataGridViewColumn In Grid.Columns
                         ' The first column ending in _IDSALARIAT provides the employee Id.
                         If clmn.Name.ToUpper Like "*_IDSALARIAT" Then

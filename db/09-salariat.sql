@@ -1,0 +1,73 @@
+-- The employee file (frmFisaSalariat) and the contract form (frmFisaContractM): the tables, queries,
+-- grid columns and list rows their tabs read. Loaded after schema.sql and data.sql. Rows that another
+-- file may also hold are added ON CONFLICT DO NOTHING.
+
+-- Medical-leave types with their indemnity percentage (ConcediiMedicale.IdTipConcediuMedical).
+CREATE TABLE xCMedTipuri (Id int PRIMARY KEY, Cod varchar(10), Denumire varchar(200), Valoare numeric(9,2));
+INSERT INTO xCMedTipuri (Id, Cod, Denumire, Valoare) VALUES
+ (1, '01', 'Boala obisnuita', 75),
+ (5, '05', 'Boala infectocontagioasa din grupa A', 100),
+ (6, '06', 'Urgenta medico-chirurgicala', 100),
+ (8, '08', 'Sarcina si lehuzie', 85),
+ (9, '09', 'Ingrijirea copilului bolnav', 85);
+
+-- A contract's additional acts (frmFisaContractM, page "Acte aditionale").
+CREATE TABLE oCMaa (Id int PRIMARY KEY, idContractM int, Numar varchar(50), Data timestamp(3),
+    DataIni timestamp(3), SalTarifar numeric(18,2), Explicatii varchar(200));
+
+-- Contract clauses as the contract checks and the leave entitlement read them: 61 base contract,
+-- 62 additional act, 63 termination.
+INSERT INTO _Tipuri (Id, Obiect, Tip, Denumire, Pozitie) VALUES
+ (61, 'ClauzaCM', 'CB', 'Contract de baza', 1),
+ (62, 'ClauzaCM', 'AA', 'Act aditional', 2)
+ON CONFLICT (Id) DO NOTHING;
+UPDATE ContractM SET IdTipClauzaCM = 61 WHERE IdTipClauzaCM = 1;
+
+INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
+ (2006, 'ActeAditionale', 'SELECT dbo.oCMaa.Id As oCMaa_Id, dbo.oCMaa.idContractM As oCMaa_idContractM, dbo.oCMaa.Numar As oCMaa_Numar, dbo.oCMaa.Data As oCMaa_Data, dbo.oCMaa.DataIni As oCMaa_DataIni, dbo.oCMaa.SalTarifar As oCMaa_SalTarifar, dbo.oCMaa.Explicatii As oCMaa_Explicatii FROM dbo.oCMaa', 'oCMaa.Id'),
+ (3947, 'PersoaneIntretinere', 'SELECT dbo.SalariatPersoaneIntretinere.Id As SalariatPersoaneIntretinere_Id, dbo.SalariatPersoaneIntretinere.IdSalariat As SalariatPersoaneIntretinere_IdSalariat, dbo.SalariatPersoaneIntretinere.Nume As SalariatPersoaneIntretinere_Nume, dbo.SalariatPersoaneIntretinere.CNP As SalariatPersoaneIntretinere_CNP, dbo.SalariatPersoaneIntretinere.DataStart As SalariatPersoaneIntretinere_DataStart, dbo.SalariatPersoaneIntretinere.DataStop As SalariatPersoaneIntretinere_DataStop, dbo.SalariatPersoaneIntretinere.DeducereCopilElev As SalariatPersoaneIntretinere_DeducereCopilElev FROM dbo.SalariatPersoaneIntretinere', 'SalariatPersoaneIntretinere.Id'),
+ (9001, 'SalariatRetinereDatorii', 'SELECT dbo.SalariatRetinereDatorii.Id As SalariatRetinereDatorii_Id, dbo.SalariatRetinereDatorii.IdSalariat As SalariatRetinereDatorii_IdSalariat, dbo.SalariatRetinereDatorii.IdDatorie As SalariatRetinereDatorii_IdDatorie, dbo.SalariatRetinereDatorii.Data As SalariatRetinereDatorii_Data, dbo.SalariatRetinereDatorii.Valoare As SalariatRetinereDatorii_Valoare, dbo.SalariatRetinereDatorii.Explicatii As SalariatRetinereDatorii_Explicatii FROM dbo.SalariatRetinereDatorii', 'SalariatRetinereDatorii.Id'),
+ (3977, 'AlteVenituri', 'SELECT dbo.SalAlteVenituri.Id As SalAlteVenituri_Id, dbo.SalAlteVenituri.IdSalariat As SalAlteVenituri_IdSalariat, dbo.SalAlteVenituri.IdTipVenit As SalAlteVenituri_IdTipVenit, dbo.SalAlteVenituri.IdTipVenitD112 As SalAlteVenituri_IdTipVenitD112, dbo.SalAlteVenituri.Luna As SalAlteVenituri_Luna, dbo.SalAlteVenituri.LunaFinal As SalAlteVenituri_LunaFinal, dbo.SalAlteVenituri.Valoare As SalAlteVenituri_Valoare, dbo.SalAlteVenituri.NrZile As SalAlteVenituri_NrZile, dbo.SalAlteVenituri.repetitiv As SalAlteVenituri_repetitiv, dbo.SalAlteVenituri.Proportional As SalAlteVenituri_Proportional, dbo.SalAlteVenituri.IdDatorie As SalAlteVenituri_IdDatorie, dbo.SalAlteVenituri.Explicatii As SalAlteVenituri_Explicatii FROM dbo.SalAlteVenituri', 'SalAlteVenituri.Id'),
+ (4000, 'Diurna', 'SELECT dbo.SalDiurna.Id As SalDiurna_Id, dbo.SalDiurna.IdSalariat As SalDiurna_IdSalariat, dbo.SalDiurna.IdTip As SalDiurna_IdTip, dbo.SalDiurna.DataIni As SalDiurna_DataIni, dbo.SalDiurna.NrZile As SalDiurna_NrZile, dbo.SalDiurna.DataFin As SalDiurna_DataFin, dbo.SalDiurna.ValDiurna As SalDiurna_ValDiurna, dbo.SalDiurna.ValImp As SalDiurna_ValImp, dbo.SalDiurna.ValNeImp As SalDiurna_ValNeImp FROM dbo.SalDiurna', 'SalDiurna.Id'),
+ (112833, 'Tichete', 'SELECT dbo.SalTichete.Id As SalTichete_Id, dbo.SalTichete.IdSalariat As SalTichete_IdSalariat, dbo.SalTichete.IdTip As SalTichete_IdTip, dbo.SalTichete.Luna As SalTichete_Luna, dbo.SalTichete.NrTichete As SalTichete_NrTichete, dbo.SalTichete.Valoare As SalTichete_Valoare FROM dbo.SalTichete', 'SalTichete.Id'),
+ (82334, 'ConcediiOdihna', 'SELECT dbo.SalCO.Id As SalCO_Id, dbo.SalCO.IdSalariat As SalCO_IdSalariat, dbo.SalCO.idObiectTipuri As SalCO_idObiectTipuri, dbo.SalCO.DataIni As SalCO_DataIni, dbo.SalCO.DataFinal As SalCO_DataFinal, dbo.SalCO.nrZileCalen As SalCO_nrZileCalen, dbo.SalCO.nrZileLucr As SalCO_nrZileLucr, dbo.SalCO.Explicatii As SalCO_Explicatii FROM dbo.SalCO', 'SalCO.Id'),
+ (145262, 'DrepturiCO', 'SELECT dbo.SalCoDrepturi.Id As SalCoDrepturi_Id, dbo.SalCoDrepturi.IdSalariat As SalCoDrepturi_IdSalariat, dbo.SalCoDrepturi.Anul As SalCoDrepturi_Anul, dbo.SalCoDrepturi.DrepturiNormate As SalCoDrepturi_DrepturiNormate, dbo.SalCoDrepturi.ReportAnAnterior As SalCoDrepturi_ReportAnAnterior, dbo.SalCoDrepturi.TotalDrNormat As SalCoDrepturi_TotalDrNormat, dbo.SalCoDrepturi.Efectuat As SalCoDrepturi_Efectuat, dbo.SalCoDrepturi.CFS As SalCoDrepturi_CFS, dbo.SalCoDrepturi.RestNormat As SalCoDrepturi_RestNormat, dbo.Salariat.Denumire As Salariat_Denumire FROM dbo.SalCoDrepturi INNER JOIN dbo.Salariat ON dbo.Salariat.Id = dbo.SalCoDrepturi.IdSalariat', 'SalCoDrepturi.Id'),
+ (755552, 'AvansOcazional', 'SELECT dbo.SalAvansOcazional.Id As SalAvansOcazional_Id, dbo.SalAvansOcazional.IdSalariat As SalAvansOcazional_IdSalariat, dbo.SalAvansOcazional.IdTip As SalAvansOcazional_IdTip, dbo.SalAvansOcazional.Data As SalAvansOcazional_Data, dbo.SalAvansOcazional.Valoare As SalAvansOcazional_Valoare, dbo.SalAvansOcazional.Detalii As SalAvansOcazional_Detalii FROM dbo.SalAvansOcazional', 'SalAvansOcazional.Id'),
+ (4063, 'IstoricVenituri', 'SELECT dbo.SalVenituriIstoric.Id As SalVenituriIstoric_Id, dbo.SalVenituriIstoric.IdSalariat As SalVenituriIstoric_IdSalariat, dbo.SalVenituriIstoric.Denumire As SalVenituriIstoric_Denumire, dbo.SalVenituriIstoric.Data As SalVenituriIstoric_Data, dbo.SalVenituriIstoric.NrZile As SalVenituriIstoric_NrZile, dbo.SalVenituriIstoric.SalTarifar As SalVenituriIstoric_SalTarifar, dbo.SalVenituriIstoric.MedTarifar As SalVenituriIstoric_MedTarifar, dbo.SalVenituriIstoric.VenitTotal As SalVenituriIstoric_VenitTotal, dbo.SalVenituriIstoric.VenitExtern As SalVenituriIstoric_VenitExtern, dbo.SalVenituriIstoric.MediVenit As SalVenituriIstoric_MediVenit FROM dbo.SalVenituriIstoric', 'SalVenituriIstoric.Id'),
+ (132925, 'IstoricPontaj', 'SELECT dbo.MatrixPontaj.Id As MatrixPontaj_Id, dbo.MatrixPontaj.IdSalariat As MatrixPontaj_IdSalariat, dbo.MatrixPontaj.IdStatPlata As MatrixPontaj_IdStatPlata, dbo.MatrixPontaj.Data As MatrixPontaj_Data, dbo.MatrixPontaj.Nume As MatrixPontaj_Nume, dbo.MatrixPontaj.NormaOre As MatrixPontaj_NormaOre, dbo.MatrixPontaj.OreNorm As MatrixPontaj_OreNorm, dbo.MatrixPontaj.OrePont As MatrixPontaj_OrePont, dbo.MatrixPontaj.OreCO As MatrixPontaj_OreCO, dbo.MatrixPontaj.OreCM As MatrixPontaj_OreCM, dbo.Salariat.CNP As Salariati_CNP FROM dbo.MatrixPontaj INNER JOIN dbo.Salariat ON dbo.Salariat.Id = dbo.MatrixPontaj.IdSalariat', 'MatrixPontaj.Id')
+ON CONFLICT (Id) DO NOTHING;
+
+-- The certificates' query also gives each row its type's percentage and its initial certificate.
+UPDATE _Interogari SET Valoare = replace(Valoare, ' FROM dbo.ConcediiMedicale',
+  ', dbo.xCMedTipuri.Valoare As xCMedTipuri_Valoare, CMInitial.IdSalariat As CMInitial_IdSalariat, CMInitial.Serie As CMInitial_Serie, CMInitial.Numar As CMInitial_Numar, CMInitial.DataStart As CMInitial_DataStart, CMInitial.DataStop As CMInitial_DataStop, CMInitial.IdBoala As CMInitial_IdBoala, CMInitial.IdTipConcediuMedical As CMInitial_IdTipConcediuMedical, CMInitial.PrimaZiCM As CMInitial_PrimaZiCM'
+  || ' FROM dbo.ConcediiMedicale LEFT OUTER JOIN dbo.xCMedTipuri ON dbo.xCMedTipuri.Id = dbo.ConcediiMedicale.IdTipConcediuMedical LEFT OUTER JOIN dbo.ConcediiMedicale AS CMInitial ON CMInitial.Id = dbo.ConcediiMedicale.IdCertificatInitial')
+WHERE Id = 4054 AND Valoare NOT LIKE '%CMInitial%';
+
+-- The columns of these grids and record editors, shown in query order (a column the program meets
+-- first is hidden until someone shows it). Id = <control>.<query>.<column>, as the program looks it up.
+INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
+    asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
+    cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
+    asWidth)
+SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], split_part(c.m[1], '_', 2), 0,
+    CASE WHEN g.grid = 'iciFisa' THEN 130 ELSE 50 END, '', 0, 'Verdana; 8pt', -16777216, -1, true,
+    -- a grid's column index; a record editor's field "x y" in pixels, 18 fields a column
+    CASE WHEN g.grid = 'iciFisa' THEN ((c.n - 1) / 18 * 360) || ' ' || ((c.n - 1) % 18 * 26)
+         ELSE (c.n - 1)::text END, false, false, false,
+    false, 0, 0, 0, 0, ' -1', '', '', CASE WHEN g.grid = 'iciFisa' THEN 200 ELSE 100 END
+FROM (VALUES ('icgMain', 2020), ('icgMain', 2005), ('icgMain', 4054), ('iciFisa', 2020), ('iciFisa', 2005),
+             ('icgCMunca', 2005), ('IcgPersoaneIntretinere', 3947), ('isgRetinere', 9001), ('IcgVenSup', 3977),
+             ('icgDiurna', 4000), ('icgTichete', 112833), ('IcgCMedicale', 4054), ('IcgVenit6', 4063),
+             ('IcgIstoricPontaj', 132925), ('icgCO', 82334), ('icgCoDrepturi', 145262),
+             ('icgAvansOcazional', 755552), ('icgCMaa', 2006)) AS g(grid, qid)
+JOIN _Interogari q ON q.Id = g.qid
+CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
+ON CONFLICT (Id) DO NOTHING;
+
+-- The employees' reports (frmFastReport) read the company, the employee with the contract and these
+-- tables through the view below.
+CREATE VIEW SalariatFisa AS
+    SELECT s.Id AS IdSalariat, s.Denumire, s.CNP, s.DataNasterii, s.Adresa, c.Denumire AS Contract, c.DataIni,
+           c.DataFinal, c.SalTarifar, c.NormaOre, c.ZileCO, d.Denumire AS Departament
+    FROM Salariat s LEFT JOIN ContractM c ON c.IdSalariat = s.Id AND c.IdTipClauzaCM < 63
+    LEFT JOIN Departamente d ON d.Id = c.idDepartament;
