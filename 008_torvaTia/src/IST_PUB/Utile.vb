@@ -2115,7 +2115,9 @@ Public Class Utile
         sqlCmd.Connection = thisConnection
 
         ' Id, Value, DOAR_CONTINUT si ColoanaValoare cer valoarea campului; UltimPlusUn urmatorul Id.
+        ' Id da Id-ul liniei gasite, 0 fara linie.
         Dim functie As String = scalar.ToString
+        If scalar = _SelectScalar.Id Then camp = "Id"
         Select Case scalar
             Case _SelectScalar.Id, _SelectScalar.Value, _SelectScalar.DOAR_CONTINUT, _SelectScalar.ColoanaValoare : functie = ""
             Case _SelectScalar.Suma : functie = "SUM"
@@ -2131,7 +2133,7 @@ Public Class Utile
 
         thisConnection.Open()
         Try
-            result = sqlCmd.ExecuteScalar().ToString()
+            result = If(sqlCmd.ExecuteScalar(), If(scalar = _SelectScalar.Id, "0", "")).ToString()
         Catch ex As Exception
             thisConnection.Close() '-- daca nu gaseste tabela sau campul - sa nu ramana blocata baza
             Return result

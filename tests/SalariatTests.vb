@@ -1,0 +1,124 @@
+Imports appShared
+Imports torvaTia.IST_PUB
+Imports Xunit
+
+' The employee file (frmFisaSalariat) as the main window opens it for a row of the employees'
+' grid; needs the SQL Server stand-in running with the shipped database.
+Public Class SalariatTests
+    Private Shared ReadOnly ist As New Utile
+
+    ' The employees' grid of the main window and the file of one of its employees, shown.
+    Private Shared Function DeschideFisa(idSalariat As Integer) As CALLARO.frmFisaSalariat
+        Pornire.Porneste()
+        Dim icgMain As New torvaTia.isGrid With {.Name = "icgMain"}
+        Dim gazda As New Form
+        gazda.Controls.Add(icgMain)
+        gazda.Show()
+        icgMain.ispIdInterogare = 2020
+        icgMain.Grid.CurrentCell = icgMain.Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("Salariat_Id").Value = idSalariat).Cells("Salariat_Denumire")
+        Dim frm As New CALLARO.frmFisaSalariat(idSalariat, icgMain)
+        frm.Show()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    Private Shared Sub Inchide(frm As CALLARO.frmFisaSalariat)
+        Dim gazda = frm.icgParinte.FindForm()
+        frm.Close()
+        frm.Dispose()
+        gazda.Dispose()
+    End Sub
+
+    Private Shared Sub Sterge(tabel As String, idSalariat As Integer)
+        ist.executeScalar("DELETE FROM " & tabel & " WHERE IdSalariat=" & idSalariat)
+    End Sub
+
+    <Fact>
+    Public Sub FisaSalvezaPersoanaInIntretinerePrinGrila()
+        Sterge("SalariatPersoaneIntretinere", 2)
+        Dim frm = DeschideFisa(2)
+        frm.tab.SelectedTab = frm.pagPersoaneIntretinere
+        Dim icg = frm.IcgPersoaneIntretinere
+        icg.InsertGrid()
+        Dim rand = icg.dtGrid.Rows.Find(icg.arrModifRows(0))
+        rand("SalariatPersoaneIntretinere_Nume") = "Popa Ana"
+        rand("SalariatPersoaneIntretinere_CNP") = "6150101400011"
+        rand("SalariatPersoaneIntretinere_DataStart") = New Date(2025, 1, 1)
+        icg.UpdateGrid(True)
+        Dim dt = ist.GetTableFromSelect("SELECT Nume, IdSalariat FROM SalariatPersoaneIntretinere WHERE IdSalariat=2")
+        Assert.Equal("Popa Ana", dt.Rows(0)("Nume"))
+        Inchide(frm)
+    End Sub
+
+    <Fact>
+    Public Sub CalculCMedicalScrieIndemnizatiileDinIstoriculVeniturilor()
+        Sterge("ConcediiMedicale", 1)
+        Sterge("SalVenituriIstoric", 1)
+        ' Six months of income before March 2025, 5400 a month over 18 days each (January 2025 has 18 working days): 300 a day.
+        For i = 1 To 6
+            Dim luna = New Date(2025, 3, 1).AddMonths(-i)
+            ist.InsertSQL("SalVenituriIstoric", {"Id", "IdSalariat", "Denumire", "Data", "NrZile", "SalTarifar", "MedTarifar", "VenitTotal", "MediVenit", "VenitExtern"},
+                          {(9100 + i).ToString, "1", "Luna " & i, ist.GetDateForSQL(luna, Utile._ReturnDateTime.DataHandPunct), "18", "5400", "300", "5400", "300", "0"})
+        Next
+        ' 10-14 March 2025, type 01 (75%): 5 working days, all within the employer's first 5 days.
+        ist.InsertSQL("ConcediiMedicale", {"Id", "IdSalariat", "Serie", "Numar", "DataEmitere", "DataStart", "DataStop", "NumarZile", "IdTipConcediuMedical", "IdBoala", "IdCertificatInitial", "Initial", "CasaAsigurari", "Valid"},
+                      {"9101", "1", "CCMAM", "100", "2025.03.10", "2025.03.10", "2025.03.14", "5", "1", "1", "0", "True", "CASMB", "0"})
+        Dim frm = DeschideFisa(1)
+        frm.tab.SelectedTab = frm.pagCMedicale
+        Dim rand = frm.IcgCMedicale.Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("ConcediiMedicale_Id").Value = 9101)
+        Assert.True(frm.VerificareCMedicale(rand))
+        frm.CalculCM(rand, New Date(2025, 3, 10))
+        frm.UpdateGridConcedii(rand)
+        Dim cm = ist.GetTableFromSelect("SELECT IndS, IndF, NrZileS, VenitMediu, Valid FROM ConcediiMedicale WHERE Id=9101").Rows(0)
+        Assert.Equal(300D, CDec(cm("VenitMediu")))
+        Assert.Equal(5, CInt(cm("NrZileS")))
+        Assert.Equal(1125D, CDec(cm("IndS")))   ' 300 x 75% x 5 days
+        Assert.Equal(0D, CDec(cm("IndF")))
+        Inchide(frm)
+    End Sub
+
+    <Fact>
+    Public Sub SalvareaConcediuluiRecalculeazaDrepturileCO()
+        Sterge("SalCO", 2)
+        Sterge("SalCoDrepturi", 2)
+        Dim frm = DeschideFisa(2)
+        frm.tab.SelectedTab = frm.pagCO
+        Dim icg = frm.icgCO
+        icg.InsertGrid()
+        Dim rand = icg.dtGrid.Rows.Find(icg.arrModifRows(0))
+        rand("SalCO_idObiectTipuri") = 1
+        rand("SalCO_DataIni") = New Date(Today.Year, 2, 3)
+        rand("SalCO_DataFinal") = New Date(Today.Year, 2, 7)
+        rand("SalCO_nrZileCalen") = 5
+        rand("SalCO_nrZileLucr") = 5
+        ' The grid's save, then the file's handler that recomputes the entitlement on a thread.
+        icg.btnUpdate.PerformClick()
+        Dim dr As DataTable = Nothing
+        For i = 1 To 100
+            dr = ist.GetTableFromSelect("SELECT DrepturiNormate, Efectuat, RestNormat FROM SalCoDrepturi WHERE IdSalariat=2 AND Anul=" & Today.Year)
+            If dr.Rows.Count > 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal(21, CInt(dr.Rows(0)("DrepturiNormate")))
+        Assert.Equal(5, CInt(dr.Rows(0)("Efectuat")))
+        Assert.Equal(16, CInt(dr.Rows(0)("RestNormat")))
+        Inchide(frm)
+    End Sub
+
+    <Fact>
+    Public Sub RaportulSalariatuluiArataDateleAngajatului()
+        Dim frm = DeschideFisa(3)
+        Dim rap As New CALLARO.frmFastReport(frm.icgParinte.Grid.CurrentRow)
+        rap.Show()
+        Assert.Null(rap.trvMain.Nodes("nod_rsp"))
+        rap.trvMain.SelectedNode = rap.trvMain.Nodes("nod_rsal").Nodes("rsalFisaAngajat")
+        Dim pagina = rap.tabMain.TabPages.Cast(Of TabPage).Last()
+        Assert.Equal("Fișa Angajatului", pagina.Text)
+        Dim grile = New List(Of Control)
+        ist.FindControlRecursive(grile, pagina, GetType(DataGridView))
+        Dim tabel = grile.Select(Function(g) CType(CType(g, DataGridView).DataSource, DataTable)).First(Function(t) t.Columns.Contains("CNP"))
+        Assert.Equal("2920101400033", tabel.Rows(0)("CNP"))
+        rap.Close()
+        Inchide(frm)
+    End Sub
+End Class
