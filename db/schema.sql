@@ -53,7 +53,7 @@ CREATE TABLE xZileLibereOficial (Id int PRIMARY KEY, Data timestamp(3), Denumire
 CREATE TABLE Salariat (Id int PRIMARY KEY, IdSocietate int, Nume varchar(200), Prenume varchar(200),
     Denumire varchar(200), CNP varchar(200), DataNasterii timestamp(3), Adresa varchar(200),
     ContBancar varchar(200), PlataVirament boolean, IdLocalitate int, idCasaAS int, idStare int,
-    ico varchar(200), studiiSup boolean);
+    ico varchar(200), icoimage bytea, studiiSup boolean);
 CREATE TABLE Departamente (Id int PRIMARY KEY, Denumire varchar(200), Grup varchar(200));
 CREATE TABLE ContractM (Id int PRIMARY KEY, IdSalariat int, Denumire varchar(200), DataIni timestamp(3),
     DataFinal timestamp(3), SalTarifar numeric(18,2), IdTipClauzaCM int, IdFunctie int, IdCalificare int,

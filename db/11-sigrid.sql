@@ -1,0 +1,37 @@
+-- The SIGRID jobs (issue 11): the local tables the sync jobs write (payment orders, work orders,
+-- partners, sales invoices), their queries, the employee concept and its Activ state that the
+-- employee sync gives new employees, the role new users from SIGRID get (IdRol 0), and the tree
+-- nodes that show the lists with the toolbar button that fills them (isClient.Registratura.FillSig).
+-- Ids of rows in shared tables: 11000-11999, except the ids the code names (queries 500529,
+-- 500530, 509364; role 0).
+
+CREATE TABLE SigOP (Id int PRIMARY KEY, fec timestamp(3), seriePlata varchar(50), numePlata varchar(200),
+    numeNotaContabila varchar(200), valoare numeric(18,2), OP varchar(50), contBancar varchar(200));
+CREATE TABLE SigLucrari (Id int PRIMARY KEY, cod varchar(30), res varchar(200));
+CREATE TABLE SigPartener (Id int PRIMARY KEY, res varchar(200), tip int);
+CREATE TABLE SigFacturaVanzare (Id int PRIMARY KEY, cod varchar(30), denumire varchar(200), data timestamp(3),
+    client varchar(200), valoare numeric(18,2), entref varchar(50));
+
+INSERT INTO UserRol (Id, Denumire) VALUES (0, 'Utilizator');
+INSERT INTO _Concepte (Id, Denumire, Tabel) VALUES (11000, 'Salariat', 'Salariat');
+INSERT INTO _Stari (Id, Denumire, IdConcept, Pozitie, ico) VALUES
+ (11000, 'Activ', 11000, 1, 'Folder'), (11001, 'Plecat', 11000, 2, 'Folder');
+
+INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
+ (500529, 'Concepte', 'SELECT dbo._Concepte.Id As _Concepte_Id, dbo._Concepte.Denumire As _Concepte_Denumire, dbo._Concepte.Tabel As _Concepte_Tabel FROM dbo._Concepte', '_Concepte.Id'),
+ (500530, 'StariConcepte', 'SELECT dbo._Stari.Id As _Stari_Id, dbo._Stari.Denumire As _Stari_Denumire, dbo._Stari.IdConcept As _Stari_IdConcept, dbo._Stari.Pozitie As _Stari_Pozitie FROM dbo._Stari', '_Stari.Id'),
+ (509364, 'SigOP', 'SELECT dbo.SigOP.Id As SigOP_Id, dbo.SigOP.fec As SigOP_fec, dbo.SigOP.seriePlata As SigOP_seriePlata, dbo.SigOP.numePlata As SigOP_numePlata, dbo.SigOP.numeNotaContabila As SigOP_numeNotaContabila, dbo.SigOP.valoare As SigOP_valoare, dbo.SigOP.OP As SigOP_OP, dbo.SigOP.contBancar As SigOP_contBancar FROM dbo.SigOP', 'SigOP.Id'),
+ (11001, 'SigLucrari', 'SELECT dbo.SigLucrari.Id As SigLucrari_Id, dbo.SigLucrari.cod As SigLucrari_cod, dbo.SigLucrari.res As SigLucrari_res FROM dbo.SigLucrari', 'SigLucrari.Id'),
+ (11002, 'SigPartener', 'SELECT dbo.SigPartener.Id As SigPartener_Id, dbo.SigPartener.res As SigPartener_res, dbo.SigPartener.tip As SigPartener_tip FROM dbo.SigPartener', 'SigPartener.Id'),
+ (11003, 'SigFacturaVanzare', 'SELECT dbo.SigFacturaVanzare.Id As SigFacturaVanzare_Id, dbo.SigFacturaVanzare.cod As SigFacturaVanzare_cod, dbo.SigFacturaVanzare.denumire As SigFacturaVanzare_denumire, dbo.SigFacturaVanzare.data As SigFacturaVanzare_data, dbo.SigFacturaVanzare.client As SigFacturaVanzare_client, dbo.SigFacturaVanzare.valoare As SigFacturaVanzare_valoare, dbo.SigFacturaVanzare.entref As SigFacturaVanzare_entref FROM dbo.SigFacturaVanzare', 'SigFacturaVanzare.Id');
+
+INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName) VALUES
+ (11000, 1, 11, 1, 'Lucrari SIGRID', 'Folder', 'Folder', 11001, '', '', false, ''),
+ (11001, 1, 12, 1, 'Parteneri SIGRID', 'Folder', 'Folder', 11002, '', '', false, ''),
+ (11002, 1, 13, 1, 'Facturi SIGRID', 'Folder', 'Folder', 11003, '', '', false, ''),
+ (11003, 1, 14, 1, 'OP SIGRID', 'Folder', 'Folder', 509364, '', '', false, '');
+-- The button that fills the three lists from SIGRID, on each list's toolbar (tipItem 1 = button).
+INSERT INTO _NoduriBTN (Id, IdNod, Pozitie, tipItem, ico, MethodName, ToolTip, Aliniere) VALUES
+ (11000, 11000, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 2),
+ (11001, 11001, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 2),
+ (11002, 11002, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 2);
