@@ -32,6 +32,6 @@ INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat
  (11003, 1, 14, 1, 'OP SIGRID', 'Folder', 'Folder', 509364, '', '', false, '');
 -- The button that fills the three lists from SIGRID, on each list's toolbar (tipItem 1 = button).
 INSERT INTO _NoduriBTN (Id, IdNod, Pozitie, tipItem, ico, MethodName, ToolTip, Aliniere) VALUES
- (11000, 11000, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 2),
- (11001, 11001, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 2),
- (11002, 11002, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 2);
+ (11000, 11000, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 1),
+ (11001, 11001, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 1),
+ (11002, 11002, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 1);
