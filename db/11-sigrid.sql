@@ -13,7 +13,8 @@ CREATE TABLE SigFacturaVanzare (Id int PRIMARY KEY, cod varchar(30), denumire va
     client varchar(200), valoare numeric(18,2), entref varchar(50));
 
 INSERT INTO UserRol (Id, Denumire) VALUES (0, 'Utilizator');
-INSERT INTO _Concepte (Id, Denumire, Tabel) VALUES (11000, 'Salariat', 'Salariat');
+-- No Tabel: the employee grid (query 2020) shows no state buttons.
+INSERT INTO _Concepte (Id, Denumire, Tabel) VALUES (11000, 'Salariat', NULL);
 INSERT INTO _Stari (Id, Denumire, IdConcept, Pozitie, ico) VALUES
  (11000, 'Activ', 11000, 1, 'Folder'), (11001, 'Plecat', 11000, 2, 'Folder');
 
