@@ -28,7 +28,7 @@ Partial Public Class frmFisaStatPlata
 
         ' Option row 2 controls both the advance tab and the SIGRID button. On the timesheet page,
         ' opAppSigrid overrides the button.
-        If Not appShared.ISS.dtOpApp.Rows.Find(2)("Valoare") Then tab.TabPages.Remove(pagAvans)
+        If Not CBool(appShared.ISS.dtOpApp.Rows.Find(2)("Valoare")) Then tab.TabPages.Remove(pagAvans)
 
         btnPreluarePontajeSIG.Visible = appShared.ISS.dtOpApp.Rows.Find(2)("Valoare")
 

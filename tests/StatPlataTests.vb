@@ -1,0 +1,56 @@
+Imports System.Windows.Forms
+Imports appShared
+Imports torvaTia
+Imports Xunit
+
+' Pay statement jobs (frmFisaStatPlata, query 3869). Needs the SQL Server stand-in with the shipped database.
+Public Class StatPlataTests
+
+    ''' <summary>
+    ''' A statement of the month, written the way the main window's Add writes one: a new line, the
+    ''' advance id, the month's working days; then a grid of query 3869 showing it (the parent grid).
+    ''' </summary>
+    Private Shared Function StatNou(luna As Date, ByRef id As Integer) As isGrid
+        Dim ist As New IST_PUB.Utile
+        id = ist.InsertNewLine("StatePlata", "")
+        Dim dt = New isInterog(3869, "StatePlata_Id=" & id).ispDataTable
+        Dim dr = dt.Rows(0)
+        dr("StatePlata_dataStat") = luna
+        dr("StatePlata_IdAvans") = ist.GetNewId("IdAvansStatPlata")
+        dr("StatePlata_Denumire") = luna.ToString("MMMM yyyy")
+        dr("StatePlata_LunaStatPlata") = luna.ToString("MMMM")
+        dr("StatePlata_ZileLuna") = New isDateTime(luna, luna.AddMonths(1).AddDays(-1)).NrZileLucratoare
+        dr("StatePlata_Editabil") = True
+        dr("StatePlata_PondereConstructii") = 0
+        dr("StatePlata_PondereConstructiiAnAnt") = 0
+        Call New isInterog().UpdateDataRowInterogare(dr)
+        Dim frm As New Form With {.Width = 1200, .Height = 700}
+        Dim icg As New isGrid With {.Dock = DockStyle.Fill}
+        frm.Controls.Add(icg)
+        frm.Show()
+        icg.ispWhereInterogare = "StatePlata_Id=" & id
+        icg.ispIdInterogare = 3869
+        Return icg
+    End Function
+
+    <Fact>
+    Public Sub StatulLunii_PontajSiLichidare()
+        Pornire.Porneste()
+        ' A company that does not take its employees from SIGRID.
+        ISS.opAppSigrid = False
+        Using dlg As New Dialoguri
+        Dim id As Integer
+        Dim icg = StatNou(New Date(2025, 3, 1), id)
+        Dim frm As New CALLARO.frmFisaStatPlata(id, icg)
+        frm.Show()
+        Application.DoEvents()
+        frm.tab.SelectedTab = frm.pagPontaj
+        frm.btnGenerarePontajBlanck.PerformClick()
+        Dim pontaj = frm.icgPontaj.dtGrid
+        Assert.Equal(3, pontaj.Rows.Count)
+        Assert.Contains("Generat cu succes", dlg.Raspunse)
+        frm.Close()
+        icg.FindForm().Close()
+        End Using
+    End Sub
+End Class
