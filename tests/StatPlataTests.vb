@@ -34,7 +34,7 @@ Public Class StatPlataTests
     End Function
 
     <Fact>
-    Public Sub StatulLunii_PontajSiLichidare()
+    Public Sub StatulLunii_PontajNormatSiLichidare()
         Pornire.Porneste()
         ' A company that does not take its employees from SIGRID.
         ISS.opAppSigrid = False
@@ -49,6 +49,15 @@ Public Class StatPlataTests
         Dim pontaj = frm.icgPontaj.dtGrid
         Assert.Equal(3, pontaj.Rows.Count)
         Assert.Contains("Generat cu succes", dlg.Raspunse)
+        frm.btnSetOreNormat.PerformClick()
+        frm.tab.SelectedTab = frm.pagLichidare
+        frm.btnGenerareStatLich.PerformClick()
+        Assert.Contains(dlg.Raspunse, Function(m) m.StartsWith("Statul de plată generat cu succes"))
+        ' Ionescu Maria, 6500 lei for a full month (2025 rates): CAS 25% = 1625, CASS 10% = 650, CAM 2.25% = 146.25.
+        Dim ionescu = New isInterog(3917, "CalculStatPlata_IdStatPlata=" & id & " AND CalculStatPlata_IdSalariat=1").ispDataTable.Rows(0)
+        Assert.Equal(1625D, CDec(ionescu("CalculStatPlata_aCAS")))
+        Assert.Equal(650D, CDec(ionescu("CalculStatPlata_aCASS")))
+        Assert.Equal(146.25D, CDec(ionescu("CalculStatPlata_sCAM")))
         frm.Close()
         icg.FindForm().Close()
         End Using
