@@ -53,11 +53,11 @@ Public Class StatPlataTests
         frm.tab.SelectedTab = frm.pagLichidare
         frm.btnGenerareStatLich.PerformClick()
         Assert.Contains(dlg.Raspunse, Function(m) m.StartsWith("Statul de plată generat cu succes"))
-        ' Ionescu Maria, 6500 lei for a full month (2025 rates): CAS 25% = 1625, CASS 10% = 650, CAM 2.25% = 146.25.
-        Dim ionescu = New isInterog(3917, "CalculStatPlata_IdStatPlata=" & id & " AND CalculStatPlata_IdSalariat=1").ispDataTable.Rows(0)
-        Assert.Equal(1625D, CDec(ionescu("CalculStatPlata_aCAS")))
-        Assert.Equal(650D, CDec(ionescu("CalculStatPlata_aCASS")))
-        Assert.Equal(146.25D, CDec(ionescu("CalculStatPlata_sCAM")))
+        ' Popa Andrei, 4500 lei for a full month (2025 rates): CAS 25% = 1125, CASS 10% = 450, CAM 2.25% = 101.25.
+        Dim popa = New isInterog(3917, "CalculStatPlata_IdStatPlata=" & id & " AND CalculStatPlata_IdSalariat=2").ispDataTable.Rows(0)
+        Assert.Equal(1125D, CDec(popa("CalculStatPlata_aCAS")))
+        Assert.Equal(450D, CDec(popa("CalculStatPlata_aCASS")))
+        Assert.Equal(101.25D, CDec(popa("CalculStatPlata_sCAM")))
         frm.Close()
         icg.FindForm().Close()
         End Using
