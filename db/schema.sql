@@ -53,9 +53,9 @@ CREATE TABLE xZileLibereOficial (Id int PRIMARY KEY, Data timestamp(3), Denumire
 CREATE TABLE Salariat (Id int PRIMARY KEY, IdSocietate int, Nume varchar(200), Prenume varchar(200),
     Denumire varchar(200), CNP varchar(200), DataNasterii timestamp(3), Adresa varchar(200),
     ContBancar varchar(200), PlataVirament boolean, IdLocalitate int, idCasaAS int, idStare int,
-    ico varchar(200), studiiSup boolean);
+    ico varchar(200), icoimage bytea, studiiSup boolean);
 CREATE TABLE Departamente (Id int PRIMARY KEY, Denumire varchar(200), Grup varchar(200));
-CREATE TABLE ContractM (Id int PRIMARY KEY, IdSalariat int, Denumire varchar(200), DataIni timestamp(3),
+CREATE TABLE ContractM (Id int PRIMARY KEY, IdTip int, IdSalariat int, Denumire varchar(200), DataIni timestamp(3),
     DataFinal timestamp(3), SalTarifar numeric(18,2), IdTipClauzaCM int, IdFunctie int, IdCalificare int,
     idDepartament int, IdFormaCM int, idConditiiMunca int, IdTipAsigurat int, NormaOre int, Handicap boolean,
     Pensionar boolean, Pilon2 boolean, PlatesteIPV boolean, Regie boolean, ScutireOUG0417 boolean,
@@ -96,10 +96,10 @@ CREATE TABLE ConcediiMedicale (Id int PRIMARY KEY, IdSalariat int, Serie varchar
 CREATE TABLE IPV (Id int PRIMARY KEY, IdSocietate int, IdStatPlata int, IPV numeric(18,2), CT numeric(18,2),
     VL numeric(18,2), IPVlsc numeric(18,2), IPVscutit numeric(18,2), IPVstc numeric(18,2));
 CREATE TABLE Documente (Id int PRIMARY KEY, Denumire varchar(200), idStare int, Scadent timestamp(3),
-    ZileScadent int);
-CREATE TABLE DocAtasate (Id int PRIMARY KEY, codDoc varchar(200), File bytea, FileName varchar(200));
+    ZileScadent int, IdPartener int, IdDepartament int, DataDoc timestamp(3));
+CREATE TABLE DocAtasate (Id int PRIMARY KEY, codDoc int, File bytea, FileName varchar(200), Data timestamp(3));
 CREATE TABLE xCasaAS (Id int PRIMARY KEY, Simbol varchar(200), Denumire varchar(200));
-CREATE TABLE xLocalitati (Id int PRIMARY KEY, Denumire varchar(200), Judet varchar(200));
+CREATE TABLE xLocalitati (Id int PRIMARY KEY, Denumire varchar(200), Judet varchar(200), NumeleLocalitate varchar(200));
 CREATE TABLE xTipVenitD112 (Id int PRIMARY KEY, CodD112 varchar(200), DenumireD112 varchar(200));
 CREATE TABLE SporTipuri (Id int PRIMARY KEY, Denumire varchar(200), Valoare numeric(18,2));
 CREATE TABLE StatePlata (Id int PRIMARY KEY, Denumire varchar(200), DataStat timestamp(3),

@@ -2132,6 +2132,8 @@ Public Class Utile
         thisConnection.Open()
         Try
             result = sqlCmd.ExecuteScalar().ToString()
+            ' The callers count on from the largest value: an empty column starts them at 0.
+            If result = "" AndAlso scalar = _SelectScalar.MaxOfColumnValue Then result = "0"
         Catch ex As Exception
             thisConnection.Close() '-- daca nu gaseste tabela sau campul - sa nu ramana blocata baza
             Return result

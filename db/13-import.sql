@@ -1,0 +1,65 @@
+-- Import and export, documents and icons (issue 13): the tables, queries, tree nodes and rows that
+-- the import wizard (frmImportExport), the column-mapping import, the attached documents and the
+-- document register reach. Rows in shared tables use ids 13000-13999, except those whose id the
+-- code names (clause types 61/62, queries): those are added only where no other file added them.
+
+-- Occupations (COR) and partners of the document register.
+CREATE TABLE IF NOT EXISTS xCOR (Id int PRIMARY KEY, Simbol varchar(20), Denumire varchar(300));
+CREATE TABLE IF NOT EXISTS Parteneri (Id int PRIMARY KEY, Denumire varchar(200));
+
+-- Contract clause types as the code names them (61 base contract, 62 the amendment the salary
+-- import writes, 63 termination in data.sql); the imports look them up by Tip.
+INSERT INTO _Tipuri (Id, Obiect, Tip, Denumire, Pozitie) VALUES
+ (61, 'ClauzaCM', 'Contract de Bază', 'Contract de Bază', 1),
+ (62, 'ClauzaCM', 'Act adițional', 'Act adițional', 2)
+ON CONFLICT (Id) DO NOTHING;
+
+-- The employee concept and its states (the REVISAL imports set Activ or Incetat).
+INSERT INTO _Concepte (Id, Denumire, Tabel) VALUES (13001, 'Salariat', 'Salariat') ON CONFLICT (Id) DO NOTHING;
+INSERT INTO _Stari (Id, Denumire, IdConcept, Pozitie, ico) VALUES
+ (13001, 'Activ', 13001, 1, 'Folder'),
+ (13002, 'Incetat', 13001, 2, 'Folder')
+ON CONFLICT (Id) DO NOTHING;
+
+-- Reference rows the REVISAL imports match: occupations by symbol or name, localities by SIRUTA
+-- code or name, health-insurance houses by the county's first letters.
+INSERT INTO xCOR (Id, Simbol, Denumire) VALUES
+ (13001, '251201', 'Programator'),
+ (13002, '431101', 'Contabil'),
+ (13003, '711204', 'Zidar')
+ON CONFLICT (Id) DO NOTHING;
+INSERT INTO xLocalitati (Id, Denumire, Judet, NumeleLocalitate) VALUES
+ (13001, 'Cluj-Napoca', 'JUDETUL CLUJ', 'Cluj-Napoca'),
+ (13002, 'Brasov', 'JUDETUL BRASOV', 'Brasov')
+ON CONFLICT (Id) DO NOTHING;
+INSERT INTO xCasaAS (Id, Simbol, Denumire) VALUES
+ (13001, 'CJ', 'CLUJ'),
+ (13002, 'BV', 'BRASOV'),
+ (13003, 'BR', 'BRAILA')
+ON CONFLICT (Id) DO NOTHING;
+
+INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
+ (3886, 'COR', 'SELECT dbo.xCOR.Id As xCOR_Id, dbo.xCOR.Simbol As xCOR_Simbol, dbo.xCOR.Denumire As xCOR_Denumire FROM dbo.xCOR', 'xCOR.Id'),
+ (4199, 'CAEN', 'SELECT dbo.xCAENTR.Id As xCAEN_Id, dbo.xCAENTR.Cod As xCAEN_Simbol, dbo.xCAENTR.Denumire As xCAEN_Denumire FROM dbo.xCAENTR', 'xCAENTR.Id'),
+ (500529, 'Concepte', 'SELECT dbo._Concepte.Id As _Concepte_Id, dbo._Concepte.Denumire As _Concepte_Denumire, dbo._Concepte.Tabel As _Concepte_Tabel FROM dbo._Concepte', '_Concepte.Id'),
+ (500530, 'Stari', 'SELECT dbo._Stari.Id As _Stari_Id, dbo._Stari.Denumire As _Stari_Denumire, dbo._Stari.IdConcept As _Stari_IdConcept, dbo._Stari.Pozitie As _Stari_Pozitie, dbo._Stari.ico As _Stari_ico FROM dbo._Stari', '_Stari.Id'),
+ (649856, 'Documente', 'SELECT dbo.Documente.Id As Documente_Id, dbo.Documente.Denumire As Documente_Denumire, dbo.Documente.DataDoc As Documente_DataDoc, dbo.Documente.idStare As Documente_idStare, dbo.Documente.Scadent As Documente_Scadent, dbo.Documente.ZileScadent As Documente_ZileScadent, dbo.Documente.IdPartener As Documente_IdPartener, dbo.Documente.IdDepartament As Documente_IdDepartament FROM dbo.Documente', 'Documente.Id'),
+ (649984, 'DocAtasate', 'SELECT dbo.DocAtasate.Id As DocAtasate_Id, dbo.DocAtasate.codDoc As DocAtasate_codDoc, dbo.DocAtasate.FileName As DocAtasate_FileName, dbo.DocAtasate.Data As DocAtasate_Data FROM dbo.DocAtasate', 'DocAtasate.Id')
+ON CONFLICT (Id) DO NOTHING;
+
+-- The document register with its attachments below, the column-mapping import and the register's
+-- re-import (implementation user only).
+INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName, secondPan) VALUES
+ (13001, 1, 13001, 1, 'Documente', 'Folder', 'Folder', 649856, '', '', false, '', '649984;DocAtasate_codDoc = Documente.Id'),
+ (13002, 1, 13002, 1, 'Import salariati din Excel', 'Folder', 'Folder', 0, '', '', false, '#ImportSalariatiXLS', NULL),
+ (13003, 1, 13003, 1, 'Reimport registru documente', 'Folder', 'Folder', 0, '', '', false, '#importTasks', NULL);
+INSERT INTO _NoduriBTN (Id, IdNod, Pozitie, tipItem, ico, MethodName, ToolTip, Aliniere) VALUES
+ (13001, 13001, 1, 1, 'Folder', '#AddDoc', 'Atasare document', 1);
+
+INSERT INTO Documente (Id, Denumire, DataDoc, idStare, Scadent, IdPartener, IdDepartament) VALUES
+ (13001, 'Contract furnizare 12/2024', '2024-03-01', 1, '2026-12-31', NULL, 1),
+ (13002, 'Factura 345', '2024-04-10', 1, '2026-06-30', NULL, 2);
+
+-- The imports add a contract before they set its employee, then find the new row in query 2005:
+-- its employee is joined so that a contract without one is listed too.
+UPDATE _Interogari SET Valoare = replace(Valoare, 'INNER JOIN dbo.Salariat ON dbo.Salariat.Id = dbo.ContractM.IdSalariat', 'LEFT OUTER JOIN dbo.Salariat ON dbo.Salariat.Id = dbo.ContractM.IdSalariat') WHERE Id = 2005;
