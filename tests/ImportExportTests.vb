@@ -55,7 +55,7 @@ Public Class ImportExportTests
         StergeSalariati(CnpA, CnpB, "1770707123458")
         Try
             Dim mesaje = Importa(Function(f) f.rbImportSalariatiEXCEL, Fisier("RegistruSalariati.xls"))
-            Assert.Contains(mesaje, Function(m) m.Contains("2 salariati noi"))
+            Assert.Contains("2 salariati noi", Assert.Single(mesaje))
             Dim sal = ist.GetTableFromSelect("SELECT s.Nume, s.Prenume, s.IdLocalitate, s.idCasaAS, c.SalTarifar, c.IdTipClauzaCM, c.DataIni, x.Simbol FROM Salariat s JOIN ContractM c ON c.IdSalariat = s.Id LEFT JOIN xCOR x ON x.Id = c.IdFunctie WHERE s.CNP = '" & CnpA & "'")
             Assert.Equal(1, sal.Rows.Count)
             Assert.Equal("Vasilescu", sal.Rows(0)("Nume"))
@@ -86,7 +86,7 @@ Public Class ImportExportTests
                                      f.ckbPreluareSalariati.Checked = True
                                      f.ckbPreluareCIM.Checked = True
                                  End Sub)
-            Assert.Contains(mesaje, Function(m) m.Contains("2 salariati si 2 CIM"))
+            Assert.Contains("2 salariati si 2 CIM", Assert.Single(mesaje))
             Dim soc = ist.GetTableFromSelect("SELECT Id, Denumire, IdCAEN, Nume, Prenume FROM Societati WHERE CIF = 'RO87654321'")
             Assert.Equal("Constructii Nord SRL", soc.Rows(0)("Denumire"))
             Assert.Equal(2, CInt(soc.Rows(0)("IdCAEN")))
@@ -111,11 +111,12 @@ Public Class ImportExportTests
         AdaugaSalariati()
         Try
             Dim mesaje = Importa(Function(f) f.rbImportSalariiTarifare, Fisier("SalariiTarifare.xlsx"),
-                                 Sub(f) f.dtpDataActeAditionale.Value = New Date(2025, 2, 1))
-            Assert.Contains(mesaje, Function(m) m.Contains("Act Aditional ADAUGAT"))
+                                 Sub(f) f.dtpDataActeAditionale.Value = New Date(2025, 2, 1, 15, 30, 0))
+            Assert.Contains("Act Aditional ADAUGAT", Assert.Single(mesaje))
             Dim cm = ist.GetTableFromSelect("SELECT Denumire, DataIni, DataFinal, SalTarifar, IdTipClauzaCM FROM ContractM WHERE IdSalariat = 13101 ORDER BY DataIni")
             Assert.Equal(2, cm.Rows.Count)
             Assert.Equal(New Date(2025, 1, 31), CDate(cm.Rows(0)("DataFinal")))
+            Assert.Equal(New Date(2025, 2, 1), CDate(cm.Rows(1)("DataIni")))
             Assert.Equal("AA NR. 11/01.02.2025 MODIFICARE SALARIU", cm.Rows(1)("Denumire"))
             Assert.Equal(7000D, CDec(cm.Rows(1)("SalTarifar")))
             Assert.Equal(62, CInt(cm.Rows(1)("IdTipClauzaCM")))
@@ -131,7 +132,7 @@ Public Class ImportExportTests
         AdaugaSalariati()
         Try
             Dim mesaje = Importa(Function(f) f.rbImportSalariiTarifare, Fisier("SalariiTarifareFaraNrAA.xlsx"))
-            Assert.Contains(mesaje, Function(m) m.Contains("<NrAA>"))
+            Assert.Contains("<NrAA>", Assert.Single(mesaje))
             Assert.Equal(1, ist.GetTableFromSelect("SELECT Id FROM ContractM WHERE IdSalariat = 13101").Rows.Count)
         Finally
             StergeSalariati(CnpA, CnpB)
@@ -146,7 +147,7 @@ Public Class ImportExportTests
             Dim luna As New Date(2025, 3, 17)
             Importa(Function(f) f.rbImportBonusuriLucrari, Fisier("PrimeSIGRID.xls"), Sub(f) f.dtpDataVenituriSuplimentare.Value = luna)
             Dim mesaje = Importa(Function(f) f.rbImportBonusuriLucrari, Fisier("PrimeSIGRID.xls"), Sub(f) f.dtpDataVenituriSuplimentare.Value = luna)
-            Assert.Contains(mesaje, Function(m) m.Contains("SUPRASCRIS"))
+            Assert.Contains("SUPRASCRIS", Assert.Single(mesaje))
             Dim v = ist.GetTableFromSelect("SELECT IdSalariat, Luna, Valoare, Explicatii, IdTipVenit FROM SalAlteVenituri WHERE IdSalariat IN (13101, 13102) ORDER BY IdSalariat")
             Assert.Equal(2, v.Rows.Count)
             Assert.Equal(New Date(2025, 3, 1), CDate(v.Rows(0)("Luna")))

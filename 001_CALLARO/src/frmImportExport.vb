@@ -185,7 +185,8 @@ Public Class frmImportExport
         Select Case _tipImpExp
 
             Case tipuriImpExp.ImportSalariiTatifareExcel
-                Dim param As New Param_Import_SalariiTarifare(lblLocatieFisier.Text, dtpDataActeAditionale.Value)
+                ' The picker also holds the time it was opened at; an amendment starts on the day.
+                Dim param As New Param_Import_SalariiTarifare(lblLocatieFisier.Text, dtpDataActeAditionale.Value.Date)
                 btnNext.Visible = False
                 Call i1_SalariiTarifare.StartImport(param)
 
