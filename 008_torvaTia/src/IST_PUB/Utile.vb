@@ -317,15 +317,16 @@ Public Class Utile
 
         Dim dt As DataTable = GetFilledTable("_Icons")
 
+        ' Each file is named after its last folder, whichever separator its path uses.
         For Each cale As String In fd.FileNames
 
             Dim drAux As DataRow = dt.NewRow
             If IsNumeric(IcoName) Then
                 drAux("Id") = IcoName
-                drAux("ico") = cale.Split(ChrW(92))(cale.Split(ChrW(92)).Length - 1)
+                drAux("ico") = cale.Split(ChrW(92), "/"c).Last()
             Else
                 drAux("Id") = GetNewId("Icons")
-                drAux("ico") = If(IcoName = "", cale.Split(ChrW(92))(cale.Split(ChrW(92)).Length - 1), IcoName)
+                drAux("ico") = If(IcoName = "", cale.Split(ChrW(92), "/"c).Last(), IcoName)
 
             End If
 
@@ -1441,7 +1442,8 @@ Public Class Utile
 
             pdfbinary = System.IO.File.ReadAllBytes(FilePath)
 
-            fileName = FilePath.Split("\")(FilePath.Split("\").Length - 1)
+            ' The name after the last folder, whichever separator the path uses.
+            fileName = FilePath.Split("\"c, "/"c).Last()
 
 
             Dim SQL_UPDATE As String = "UPDATE " & tableName & " SET [File] = @pdf, FileName = N'" & fileName.Replace("'", "''") & "' WHERE Id=" & Id
@@ -1507,12 +1509,12 @@ Public Class Utile
 
         ' scriem fisierul pe disc in folder-ul temp
         Try
-            Dim path As String = String.Join("\", Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "temp")
+            Dim path As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "temp")
             ' scriem in temp - verificare daca path-ul exista
             If Not IO.Directory.Exists(path) Then
                 IO.Directory.CreateDirectory(path)
             End If
-            Dim filePath As String = String.Join("\", path, "\" & Now.Hour & Now.Minute & Now.Second & fileName)
+            Dim filePath As String = IO.Path.Combine(path, Now.Hour & Now.Minute & Now.Second & fileName)
 
             ' Creare FileStream pentru scriere
             Dim fs As New IO.FileStream(filePath, IO.FileMode.CreateNew, IO.FileAccess.ReadWrite)
