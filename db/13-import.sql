@@ -13,6 +13,8 @@ INSERT INTO _Tipuri (Id, Obiect, Tip, Denumire, Pozitie) VALUES
  (61, 'ClauzaCM', 'Contract de Bază', 'Contract de Bază', 1),
  (62, 'ClauzaCM', 'Act adițional', 'Act adițional', 2)
 ON CONFLICT (Id) DO NOTHING;
+UPDATE _Tipuri SET Tip = 'Contract de Bază' WHERE Id = 61 AND Obiect = 'ClauzaCM';
+UPDATE _Tipuri SET Tip = 'Act adițional' WHERE Id = 62 AND Obiect = 'ClauzaCM';
 
 -- The employee concept and its states (the REVISAL imports set Activ or Incetat).
 INSERT INTO _Concepte (Id, Denumire, Tabel) VALUES (13001, 'Salariat', 'Salariat') ON CONFLICT (Id) DO NOTHING;

@@ -2117,7 +2117,9 @@ Public Class Utile
         sqlCmd.Connection = thisConnection
 
         ' Id, Value, DOAR_CONTINUT si ColoanaValoare cer valoarea campului; UltimPlusUn urmatorul Id.
+        ' Id da Id-ul liniei gasite, 0 fara linie.
         Dim functie As String = scalar.ToString
+        If scalar = _SelectScalar.Id Then camp = "Id"
         Select Case scalar
             Case _SelectScalar.Id, _SelectScalar.Value, _SelectScalar.DOAR_CONTINUT, _SelectScalar.ColoanaValoare : functie = ""
             Case _SelectScalar.Suma : functie = "SUM"
@@ -2133,7 +2135,7 @@ Public Class Utile
 
         thisConnection.Open()
         Try
-            result = sqlCmd.ExecuteScalar().ToString()
+            result = If(sqlCmd.ExecuteScalar(), If(scalar = _SelectScalar.Id, "0", "")).ToString()
             ' The callers count on from the largest value: an empty column starts them at 0.
             If result = "" AndAlso scalar = _SelectScalar.MaxOfColumnValue Then result = "0"
         Catch ex As Exception
