@@ -16,8 +16,10 @@ ON CONFLICT (Id) DO NOTHING;
 UPDATE _Tipuri SET Tip = 'Contract de Bază' WHERE Id = 61 AND Obiect = 'ClauzaCM';
 UPDATE _Tipuri SET Tip = 'Act adițional' WHERE Id = 62 AND Obiect = 'ClauzaCM';
 
--- The employee concept and its states (the REVISAL imports set Activ or Incetat).
-INSERT INTO _Concepte (Id, Denumire, Tabel) VALUES (13001, 'Salariat', 'Salariat') ON CONFLICT (Id) DO NOTHING;
+-- The employee concept and its states (the REVISAL imports set Activ or Incetat). It names no
+-- table: a concept's table gets the state buttons of the grids, which read the states' columns
+-- from the table's query (2020 has none).
+INSERT INTO _Concepte (Id, Denumire, Tabel) VALUES (13001, 'Salariat', NULL) ON CONFLICT (Id) DO NOTHING;
 INSERT INTO _Stari (Id, Denumire, IdConcept, Pozitie, ico) VALUES
  (13001, 'Activ', 13001, 1, 'Folder'),
  (13002, 'Incetat', 13001, 2, 'Folder')
