@@ -47,7 +47,7 @@ INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
  (4199, 'CAEN', 'SELECT dbo.xCAENTR.Id As xCAEN_Id, dbo.xCAENTR.Cod As xCAEN_Simbol, dbo.xCAENTR.Denumire As xCAEN_Denumire FROM dbo.xCAENTR', 'xCAENTR.Id'),
  (500529, 'Concepte', 'SELECT dbo._Concepte.Id As _Concepte_Id, dbo._Concepte.Denumire As _Concepte_Denumire, dbo._Concepte.Tabel As _Concepte_Tabel FROM dbo._Concepte', '_Concepte.Id'),
  (500530, 'Stari', 'SELECT dbo._Stari.Id As _Stari_Id, dbo._Stari.Denumire As _Stari_Denumire, dbo._Stari.IdConcept As _Stari_IdConcept, dbo._Stari.Pozitie As _Stari_Pozitie, dbo._Stari.ico As _Stari_ico FROM dbo._Stari', '_Stari.Id'),
- (649856, 'Documente', 'SELECT dbo.Documente.Id As Documente_Id, dbo.Documente.Denumire As Documente_Denumire, dbo.Documente.DataDoc As Documente_DataDoc, dbo.Documente.idStare As Documente_idStare, dbo.Documente.Scadent As Documente_Scadent, dbo.Documente.ZileScadent As Documente_ZileScadent, dbo.Documente.IdPartener As Documente_IdPartener, dbo.Documente.IdDepartament As Documente_IdDepartament FROM dbo.Documente', 'Documente.Id'),
+ (649856, 'Documente', 'SELECT dbo.Documente.Id As Documente_Id, dbo.Documente.Denumire As Documente_Denumire, dbo.Documente.DataDoc As Documente_DataDoc, dbo.Documente.idStare As Documente_idStare, dbo.Documente.Scadent As Documente_Scadent, dbo.Documente.ZileScadent As Documente_ZileScadent, dbo.Documente.IdPartener As Documente_IdPartener, dbo.Documente.IdDepartament As Documente_IdDepartament, dbo._Stari.Pozitie As _Stari_Pozitie, dbo._Stari.Denumire As _Stari_Denumire, dbo._Icons.icoimage As _Stari_icoimage FROM dbo.Documente LEFT OUTER JOIN dbo._Stari ON dbo._Stari.Id = dbo.Documente.idStare LEFT OUTER JOIN dbo._Icons ON dbo._Icons.ico = dbo._Stari.ico', 'Documente.Id'),
  (649984, 'DocAtasate', 'SELECT dbo.DocAtasate.Id As DocAtasate_Id, dbo.DocAtasate.codDoc As DocAtasate_codDoc, dbo.DocAtasate.FileName As DocAtasate_FileName, dbo.DocAtasate.Data As DocAtasate_Data FROM dbo.DocAtasate', 'DocAtasate.Id')
 ON CONFLICT (Id) DO NOTHING;
 
@@ -58,12 +58,35 @@ INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat
  (13002, 1, 13002, 1, 'Import salariati din Excel', 'Folder', 'Folder', 0, '', '', false, '#ImportSalariatiXLS', NULL),
  (13003, 1, 13003, 1, 'Reimport registru documente', 'Folder', 'Folder', 0, '', '', false, '#importTasks', NULL);
 INSERT INTO _NoduriBTN (Id, IdNod, Pozitie, tipItem, ico, MethodName, ToolTip, Aliniere) VALUES
- (13001, 13001, 1, 1, 'Folder', '#AddDoc', 'Atasare document', 1);
+ (13001, 13001, 1, 1, 'Atasare', '#AddDoc', 'Atasare document', 1);
+-- The attach button's picture: a blank placeholder (a grey square).
+INSERT INTO _Icons (Id, ico, icoimage) VALUES (13001, 'Atasare', decode('89504e470d0a1a0a0000000d49484452000000100000001008000000003a98a0bd0000000467414d410000b18f0bfc6105000000206348524d00007a26000080840000fa00000080e8000075300000ea6000003a98000017709cba513c00000002624b474400ff878fccbf0000000774494d4507ea0c0f122e13768350ff000000254944415418d3634c6040052c0cde28fcad2c0c0cac48fcdf0c4c683a86b2000bc35654010058bb033bc1f2337b0000002574455874646174653a63726561746500323032362d31322d31355431383a34363a31392b30303a3030b1b863030000002574455874646174653a6d6f6469667900323032362d31322d31355431383a34363a31392b30303a3030c0e5dbbf0000000049454e44ae426082', 'hex'));
 
 INSERT INTO Documente (Id, Denumire, DataDoc, idStare, Scadent, IdPartener, IdDepartament) VALUES
  (13001, 'Contract furnizare 12/2024', '2024-03-01', 1, '2026-12-31', NULL, 1),
  (13002, 'Factura 345', '2024-04-10', 1, '2026-06-30', NULL, 2);
 
+-- Documente is a concept (data.sql): its grids show the document's state and list the processes
+-- that leave it, by the concept's table and the start state's position.
+UPDATE _Interogari SET Valoare = 'SELECT dbo._Procese.Id As _Procese_Id, dbo._Procese.Denumire As _Procese_Denumire, dbo._Procese.IdConcept As _Procese_IdConcept, dbo._Procese.IdStareIni As _Procese_IdStareIni, dbo._Procese.IdStareFinal As _Procese_IdStareFinal, dbo._Procese.MethodName As _Procese_MethodName, dbo._Procese.ico As _Procese_ico, dbo._Concepte.Tabel As _Concepte_Tabel, StariIni.Pozitie As StariIni_Pozitie, StariFinal.Pozitie As StariFinal_Pozitie FROM dbo._Procese LEFT OUTER JOIN dbo._Concepte ON dbo._Concepte.Id = dbo._Procese.IdConcept LEFT OUTER JOIN dbo._Stari AS StariIni ON StariIni.Id = dbo._Procese.IdStareIni LEFT OUTER JOIN dbo._Stari AS StariFinal ON StariFinal.Id = dbo._Procese.IdStareFinal'
+WHERE Id = 2 AND Valoare NOT LIKE '%StariIni%';
+
 -- The imports add a contract before they set its employee, then find the new row in query 2005:
 -- its employee is joined so that a contract without one is listed too.
 UPDATE _Interogari SET Valoare = replace(Valoare, 'INNER JOIN dbo.Salariat ON dbo.Salariat.Id = dbo.ContractM.IdSalariat', 'LEFT OUTER JOIN dbo.Salariat ON dbo.Salariat.Id = dbo.ContractM.IdSalariat') WHERE Id = 2005;
+
+-- The columns of the document grids (main grid, the attachments below it and in frmDocument) and of
+-- frmDocument's record editor, shown in query order. Id = <control>.<query>.<column>.
+INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
+    asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
+    cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
+    asWidth)
+SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], split_part(c.m[1], '_', 2), 0,
+    CASE WHEN g.grid = 'iciFisa' THEN 130 ELSE 50 END, '', 0, 'Verdana; 8pt', -16777216, -1, true,
+    CASE WHEN g.grid = 'iciFisa' THEN ((c.n - 1) / 18 * 360) || ' ' || ((c.n - 1) % 18 * 26)
+         ELSE (c.n - 1)::text END, false, false, false,
+    false, 0, 0, 0, 0, ' -1', '', '', CASE WHEN g.grid = 'iciFisa' THEN 200 ELSE 120 END
+FROM (VALUES ('icgMain', 649856), ('iciFisa', 649856), ('icgSecondPan', 649984), ('icgDoc', 649984)) AS g(grid, qid)
+JOIN _Interogari q ON q.Id = g.qid
+CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
+ON CONFLICT (Id) DO NOTHING;
