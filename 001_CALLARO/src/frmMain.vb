@@ -1026,9 +1026,8 @@ Partial Public Class frmMain
 
             For Each dc As DataColumn In dtSql.Columns
                 Select Case True
-                    ' This skips every column whose name occurs inside "CaleDoc/Color", not only
-                    ' those two exact names.
-                    Case InStr("CaleDoc/Color", dc.ColumnName) > 0
+                    ' The file path and the colour have no column of their own.
+                    Case {"CaleDoc", "Color"}.Contains(dc.ColumnName)
                         'nu face nimic, doar skipp
 
                     Case dc.ColumnName = "Expeditor"
@@ -1069,8 +1068,7 @@ Partial Public Class frmMain
 
             For Each dc As DataColumn In dtSql.Columns
                 Select Case True
-                    ' This skips every column whose name occurs inside "Tip".
-                    Case InStr("Tip", dc.ColumnName) > 0
+                    Case dc.ColumnName = "Tip"
                         'nu face nimic, doar skipp
 
                     Case dc.ColumnName = "CaleDoc"
