@@ -22,7 +22,7 @@ CREATE TABLE _Tipuri (Id int PRIMARY KEY, Obiect varchar(100), Tip varchar(100),
 CREATE TABLE _Icons (Id int PRIMARY KEY, ico varchar(200), icoimage bytea);
 CREATE TABLE _Concepte (Id int PRIMARY KEY, Denumire varchar(200), Tabel varchar(200));
 CREATE TABLE _Stari (Id int PRIMARY KEY, Denumire varchar(200), IdConcept int, Pozitie int, ico varchar(200));
-CREATE TABLE _Procese (Id int PRIMARY KEY, Denumire varchar(200), IdConcept int, IdStareFinal int,
+CREATE TABLE _Procese (Id int PRIMARY KEY, Denumire varchar(200), IdConcept int, IdStareIni int, IdStareFinal int,
     MethodName varchar(200), ico varchar(200));
 CREATE TABLE _Noduri (Id int PRIMARY KEY, Idp int, IndexNod int, LevelNod int, Denumire varchar(200), icon varchar(200),
     icoNodSelectat varchar(200), codSQL int, ispWhere varchar(1000), Acces varchar(1000), tipFolder boolean,
@@ -55,7 +55,7 @@ CREATE TABLE Salariat (Id int PRIMARY KEY, IdSocietate int, Nume varchar(200), P
     ContBancar varchar(200), PlataVirament boolean, IdLocalitate int, idCasaAS int, idStare int,
     ico varchar(200), icoimage bytea, studiiSup boolean);
 CREATE TABLE Departamente (Id int PRIMARY KEY, Denumire varchar(200), Grup varchar(200));
-CREATE TABLE ContractM (Id int PRIMARY KEY, IdSalariat int, Denumire varchar(200), DataIni timestamp(3),
+CREATE TABLE ContractM (Id int PRIMARY KEY, IdTip int, IdSalariat int, Denumire varchar(200), DataIni timestamp(3),
     DataFinal timestamp(3), SalTarifar numeric(18,2), IdTipClauzaCM int, IdFunctie int, IdCalificare int,
     idDepartament int, IdFormaCM int, idConditiiMunca int, IdTipAsigurat int, NormaOre int, Handicap boolean,
     Pensionar boolean, Pilon2 boolean, PlatesteIPV boolean, Regie boolean, ScutireOUG0417 boolean,
@@ -96,10 +96,10 @@ CREATE TABLE ConcediiMedicale (Id int PRIMARY KEY, IdSalariat int, Serie varchar
 CREATE TABLE IPV (Id int PRIMARY KEY, IdSocietate int, IdStatPlata int, IPV numeric(18,2), CT numeric(18,2),
     VL numeric(18,2), IPVlsc numeric(18,2), IPVscutit numeric(18,2), IPVstc numeric(18,2));
 CREATE TABLE Documente (Id int PRIMARY KEY, Denumire varchar(200), idStare int, Scadent timestamp(3),
-    ZileScadent int);
-CREATE TABLE DocAtasate (Id int PRIMARY KEY, codDoc varchar(200), File bytea, FileName varchar(200));
+    ZileScadent int, IdPartener int, IdDepartament int, DataDoc timestamp(3));
+CREATE TABLE DocAtasate (Id int PRIMARY KEY, codDoc int, File bytea, FileName varchar(200), Data timestamp(3));
 CREATE TABLE xCasaAS (Id int PRIMARY KEY, Simbol varchar(200), Denumire varchar(200));
-CREATE TABLE xLocalitati (Id int PRIMARY KEY, Denumire varchar(200), Judet varchar(200));
+CREATE TABLE xLocalitati (Id int PRIMARY KEY, Denumire varchar(200), Judet varchar(200), NumeleLocalitate varchar(200));
 CREATE TABLE xTipVenitD112 (Id int PRIMARY KEY, CodD112 varchar(200), DenumireD112 varchar(200), VenitImpozabil boolean);
 CREATE TABLE SporTipuri (Id int PRIMARY KEY, Denumire varchar(200), Valoare numeric(18,2), UM varchar(20), TipOra int);
 CREATE TABLE StatePlata (Id int PRIMARY KEY, Denumire varchar(200), DataStat timestamp(3),
