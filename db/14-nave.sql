@@ -52,6 +52,8 @@ INSERT INTO navGanttNaveTimeItemsLayout (Id, IdCorespondent, Style, Color) VALUE
 INSERT INTO navNave (Id, Denumire, IdCatNav, NrInmatriculare, PortInmatriculare) VALUES
  (1, 'Delta 1', 1, 'GL-101', 'Galati');
 INSERT INTO navLinkSalariatiFunctii (Id, IdSalariat, IdFunctie) VALUES (41, 1, 101), (42, 2, 102), (43, 3, 103);
+INSERT INTO navLinkNaveAngajati (Id, IdNava, IdSalariat, IdFunctie, DataImbarcare, DataDebarcare) VALUES
+ (51, 1, 1, 101, '2026-01-05', '2026-03-31'), (52, 1, 3, 103, '2026-01-05', NULL);
 
 -- Queries of the module's grids (647249 and 647277 are the ids the code names; the others are
 -- found by name).

@@ -992,7 +992,7 @@ cellLayoutPosturi, cellLayoutNaveSelected, TiTxtLy_Nave})
     ''' are not mirrored here.
     ''' </summary>
     Private Sub dtGanttTimeItems_RowChanged(sender As Object, e As DataRowChangeEventArgs) Handles dtGanttNaveTimeItems.RowChanged
-        If suspendOnTimeItem_StartChange Then Exit Sub
+        If suspendOnTimeItem_StartChange OrElse e.Row.RowState = DataRowState.Detached Then Exit Sub
 
         Dim id As Integer = e.Row("Id")
         Dim dr As DataRow = dtGanttNavigatoriTimeItems.Rows.Find(id)
