@@ -93,3 +93,12 @@ FROM (VALUES ('icgMain', 647249), ('icgMain', 14010), ('icgMain', 14011), ('icgN
 JOIN _Interogari q ON q.Id = g.qid
 CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
 ON CONFLICT (Id) DO NOTHING;
+-- The crew matrix of frmConfigNave: one count column per state of the category (named by the
+-- state's Id) on the posts grid.
+INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
+    asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
+    cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
+    asWidth)
+SELECT 'icgEchipaj.14013.' || s.Id, 'icgEchipaj', 14013, s.Id::text, s.Simbol, 0, 50, 'N0', 0, 'Verdana; 8pt',
+    -16777216, -1, true, (10 + s.NrOrd)::text, false, false, false, false, 0, 0, 0, 0, ' -1', '', '', 60
+FROM navCatNavStari s;

@@ -1,0 +1,112 @@
+Imports System.Windows.Forms
+Imports CALLARO
+Imports PlexityHide.GTP
+Imports torvaTia.IST_PUB
+Imports Xunit
+
+' The vessels module (db/14-nave.sql): the tug category with its states and posts, vessel 1
+' "Delta 1", three employees each holding one crew function. Needs the SQL Server stand-in.
+Public Class NaveTests
+    Private ReadOnly ist As New Utile
+
+    ''' <summary>frmConfigNave: a count typed in the post/state matrix is saved to the link table.</summary>
+    <Fact>
+    Public Sub ConfigurareNaveSalveazaMatriceaStarePost()
+        Pornire.Porneste()
+        Using frm As New frmConfigNave
+            frm.Show()
+            Application.DoEvents()
+            frm.icgNaveCat.Grid.CurrentCell = frm.icgNaveCat.Grid.Rows(0).Cells("navCatNav_Denumire")
+            Application.DoEvents()
+            ' One count column per state of the category, named by the state's Id.
+            Assert.True(frm.icgEchipaj.dtGrid.Columns.Contains("12"))
+            frm.icgEchipaj.SetEditare(True)
+            frm.icgEchipaj.dtGrid.Select("navCatNavPosturi_Id=22")(0)("12") = 3
+            frm.icgEchipaj.dtGrid.Select("navCatNavPosturi_Id=23")(0)("13") = 0
+            frm.icgEchipaj.btnUpdate.PerformClick()
+            frm.Close()
+        End Using
+        Dim link = ist.GetFilledTable("navLinkCatNavStareCatNavPost", "IdCatNavPost IN (22, 23)")
+        Assert.Equal(3, CInt(link.Select("IdCatNavStare=12 AND IdCatNavPost=22")(0)("Valoare")))
+        ' A zero count is stored as no count: the post is not manned in that state.
+        Assert.True(IsDBNull(link.Select("IdCatNavStare=13 AND IdCatNavPost=23")(0)("Valoare")))
+    End Sub
+
+    ''' <summary>frmNavePontaj: a new state of vessel 1 follows its latest one, its manned posts get
+    ''' intervals under it, and btnSalvare writes them.</summary>
+    <Fact>
+    Public Sub GanttNaveAdaugaStareCuPosturileEi()
+        Pornire.Porneste()
+        Dim inainte = ist.GetFilledTable("navGanttNaveTimeItems", "IdNod=1").Select("", "DataStop DESC")
+        Dim start As Date = If(inainte.Length > 0, CDate(inainte(0)("DataStop")), Today)
+        Using frm As New frmNavePontaj
+            frm.Show()
+            Application.DoEvents()
+            Dim nava = frm.GanttNave.Grid.RootNodes.First(Function(n) CInt(CType(n.ListItemWhenDataBound, DataRowView)("Id")) = 1)
+            nava.RowSelected = True
+            frm.AddTimeItem_StareNava()
+            frm.btnSalvare.PerformClick()
+            frm.Close()
+        End Using
+        Dim stari = ist.GetFilledTable("navGanttNaveTimeItems", "IdNod=1").Select("", "DataStop DESC")
+        Assert.Equal(inainte.Length + 1, stari.Length)
+        Dim stare = stari(0)
+        Assert.Equal(start, CDate(stare("DataStart")))
+        Assert.Equal(start.AddDays(15), CDate(stare("DataStop")))
+        ' The posts manned in that state (a non-zero count in the matrix) get one interval each.
+        Dim posturi = ist.GetFilledTable("navGanttNaveTimeItems", "IdParentItem=" & stare("Id"))
+        Dim manned = ist.GetFilledTable("navLinkCatNavStareCatNavPost", "IdCatNavStare=" & stare("IdCatNavStare") & " AND Valoare <> 0")
+        Assert.Equal(manned.Rows.Count, posturi.Rows.Count)
+    End Sub
+
+    ''' <summary>frmPersonalPontaj: the crew by function, each member with the vessels he serves on.</summary>
+    <Fact>
+    Public Sub GanttPersonalArataEchipajulPeFunctii()
+        Pornire.Porneste()
+        Dim ds As New dsNave
+        ist.FillTable(ds.navGanttNavigatoriTimeItems, "", True)
+        ' Popa Andrei (employee 2, engineer) serves on Delta 1 for ten days.
+        Dim ti = ds.navGanttNavigatoriTimeItems.NewRow
+        ti("Id") = -2 : ti("IdNod") = 2 : ti("IdTipPontaj") = 0 : ti("Denumire") = "Delta 1"
+        ti("DataStart") = Today : ti("DataStop") = Today.AddDays(10)
+        ds.navGanttNavigatoriTimeItems.Rows.Add(ti)
+        Using frm As New frmPersonalPontaj(ds, Nothing)
+            frm.Show()
+            Application.DoEvents()
+            Dim functii = frm.GanttPersonal.Grid.RootNodes.Select(Function(n) n.CellValueAsString(0)).ToList()
+            Assert.Equal({"Capitan", "Mecanic", "Marinar"}, functii)
+            Dim mecanic = frm.GanttPersonal.Grid.RootNodes(1).SubNodes.Single()
+            Assert.Equal("Popa Andrei", mecanic.CellValueAsString(0))
+            Dim bara = GanttRow.FromGridNode(mecanic).Layers(0).Single()
+            Assert.Equal("Delta 1", bara.TimeItemTexts(0).Text)
+            Assert.Equal(Today.AddDays(10), bara.Stop)
+            frm.Close()
+        End Using
+    End Sub
+
+    ''' <summary>FrmNave, opened from the vessels grid as the main window does: the vessel's fields,
+    ''' and its crew on the Echipaj tab.</summary>
+    <Fact>
+    Public Sub FisaNaveiArataEchipajul()
+        Pornire.Porneste()
+        Using gazda As New Form, icgMain As New torvaTia.isGrid
+            icgMain.Name = "icgMain"
+            gazda.Controls.Add(icgMain)
+            gazda.Show()
+            icgMain.ispIdInterogare = 647249
+            Application.DoEvents()
+            Dim rand = icgMain.Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("navNave_Id").Value) = 1)
+            icgMain.Grid.CurrentCell = rand.Cells("navNave_Denumire")
+            Using frm As New FrmNave(icgMain.IdLinie, icgMain)
+                frm.Show()
+                Application.DoEvents()
+                Assert.Equal("Delta 1", frm.iciFisa.drImput("navNave_Denumire"))
+                frm.tabMain.SelectedTab = frm.pagEchipaj
+                Application.DoEvents()
+                Dim echipaj = frm.GridEchipaj.dtGrid.Select("", "navLinkNaveAngajati_IdSalariat")
+                Assert.Equal({1, 3}, echipaj.Select(Function(r) CInt(r("navLinkNaveAngajati_IdSalariat"))).ToArray())
+                frm.Close()
+            End Using
+        End Using
+    End Sub
+End Class
