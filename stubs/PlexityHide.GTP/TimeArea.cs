@@ -117,11 +117,13 @@ namespace PlexityHide.GTP
         /// <summary>The x (in this control and in the time item area) of a time.</summary>
         public double TimeToPixel_double(DateTime time) => (time - startTime).Ticks / SpanTicks * Width;
 
-        /// <summary>The time at an x of this control or of the time item area.</summary>
+        /// <summary>The time at an x of this control or of the time item area, to the whole second
+        /// (callers clear the hours, minutes and seconds to get the day).</summary>
         public DateTime PixelToTime(int x)
         {
             double t = startTime.Ticks + (Width > 0 ? x * SpanTicks / Width : 0);
-            return new DateTime((long)Math.Max(DateTime.MinValue.Ticks, Math.Min(DateTime.MaxValue.Ticks, t)));
+            long ticks = (long)Math.Max(DateTime.MinValue.Ticks, Math.Min(DateTime.MaxValue.Ticks, t));
+            return new DateTime(ticks - ticks % TimeSpan.TicksPerSecond);
         }
 
         /// <summary>Moves to the new span in the given number of repainted steps.</summary>
