@@ -69,12 +69,12 @@ INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
 -- The tree: a folder with the vessels grid (a double click opens the vessel file), the crew
 -- functions and who holds them, the configuration and the crew chart.
 INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName) VALUES
- (14000, 1, 14, 1, 'Nave', 'Folder', 'Folder', 9, '', '', true, ''),
+ (14000, 1, 14, 1, 'Nave', 'Folder', 'Folder', 0, '', '', true, ''),
  (14001, 14000, 0, 2, 'Nave', 'Folder', 'Folder', 647249, '', '', false, ''),
  (14002, 14000, 1, 2, 'Functii navigatori', 'Folder', 'Folder', 14010, '', '', false, ''),
  (14003, 14000, 2, 2, 'Navigatori pe functii', 'Folder', 'Folder', 14011, '', '', false, ''),
- (14004, 14000, 3, 2, 'Configurare nave', 'Folder', 'Folder', 9, '', '', false, '#ConfigurareNave'),
- (14005, 14000, 4, 2, 'Grafic nave', 'Folder', 'Folder', 9, '', '', false, '#Gantt');
+ (14004, 14000, 3, 2, 'Configurare nave', 'Folder', 'Folder', 0, '', '', false, '#ConfigurareNave'),
+ (14005, 14000, 4, 2, 'Grafic nave', 'Folder', 'Folder', 0, '', '', false, '#Gantt');
 
 -- Column settings of the module's grids and of the vessel file's fields, shown in query order
 -- (a column the program meets first is hidden until someone shows it). Id = <grid>.<query>.<column>
