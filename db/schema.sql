@@ -8,7 +8,7 @@
 CREATE TABLE _OpApp (Id int PRIMARY KEY, Valoare varchar(500), Explicatii varchar(500), Visible boolean);
 CREATE TABLE _DBParam (Id int PRIMARY KEY, Valoare varchar(500));
 CREATE TABLE _IndexRows (Id int PRIMARY KEY, Data timestamp(3), Ora varchar(20), idUser int, Tabel varchar(100), GUI varchar(100));
-CREATE TABLE _Interogari (Id int PRIMARY KEY, Denumire varchar(200), Valoare text, PK varchar(200), IdTip int);
+CREATE TABLE _Interogari (Id int PRIMARY KEY, Denumire varchar(200), Valoare text, PK varchar(200), IdTip int, TipCompanie int);
 CREATE TABLE _FormProp (Id varchar(200) PRIMARY KEY, X int, Y int, H int, W int, WState int);
 CREATE TABLE _FieldProp (Id varchar(400) PRIMARY KEY, ParentName varchar(200), IdInterogare int, colName varchar(200),
     asLabelText varchar(200), asLabelBorder int, asLabelWidth int, asFormatare varchar(100), asAliniere int,
