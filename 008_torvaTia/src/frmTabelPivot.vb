@@ -54,7 +54,7 @@ Public Class frmTabelPivot
             Case rbtCOUNT.Checked
                 _ComputeType = "COUNT"
             Case rbtAVERAGE.Checked
-                _ComputeType = "AVERAGE"
+                _ComputeType = "AVG"
             Case rbtMAX.Checked
                 _ComputeType = "MAX"
             Case rbtMIN.Checked

@@ -293,7 +293,7 @@ class Session
         bool savepoint = false;
         try
         {
-            if (AlterDb.IsMatch(sql) || AddLinkedLogin.IsMatch(sql)) sql = "";
+            if (AlterDb.IsMatch(sql) || AddLinkedLogin.IsMatch(sql) || BackupRestore.TryRun(sql)) sql = "";
             var link = AddLinked.Match(sql);
             if (link.Success)
             {

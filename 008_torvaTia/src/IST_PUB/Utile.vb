@@ -2200,7 +2200,7 @@ Public Class Utile
         Catch ex As Exception
             MsgBox(ex.Message)
             cnn.Close()
-            Return True
+            Return False
         End Try
         cnn.Close()
         Return True
