@@ -12,7 +12,6 @@ CREATE TABLE SigPartener (Id int PRIMARY KEY, res varchar(200), tip int);
 CREATE TABLE SigFacturaVanzare (Id int PRIMARY KEY, cod varchar(30), denumire varchar(200), data timestamp(3),
     client varchar(200), valoare numeric(18,2), entref varchar(50));
 
-INSERT INTO UserRol (Id, Denumire) VALUES (0, 'Utilizator');
 -- No Tabel: the employee grid (query 2020) shows no state buttons.
 INSERT INTO _Concepte (Id, Denumire, Tabel) VALUES (11000, 'Salariat', NULL);
 INSERT INTO _Stari (Id, Denumire, IdConcept, Pozitie, ico) VALUES

@@ -4,7 +4,6 @@
 -- code names (clause types 61/62, queries): those are added only where no other file added them.
 
 -- Occupations (COR) and partners of the document register.
-CREATE TABLE IF NOT EXISTS xCOR (Id int PRIMARY KEY, Simbol varchar(20), Denumire varchar(300));
 CREATE TABLE IF NOT EXISTS Parteneri (Id int PRIMARY KEY, Denumire varchar(200));
 
 -- Contract clause types as the code names them (61 base contract, 62 the amendment the salary
