@@ -109,6 +109,8 @@ Partial Public Class frmMain
                 ISS.userDenumire = "Implementare"
                 StopApp = False
         End Select
+        ' Disposed here: left to the finalizer, the closed form crashes Mono's GDI+.
+        frm.Dispose()
     End Sub
 
     Private Sub IniForm()
