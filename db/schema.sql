@@ -42,7 +42,7 @@ CREATE TABLE xCAENTR (Id int PRIMARY KEY, Cod varchar(10), Denumire varchar(300)
 CREATE TABLE Societati (Id int PRIMARY KEY, Denumire varchar(200), CIF varchar(20), IdObiectTipuri int, IdCAEN int,
     DatoreazaRiscAcc boolean, RgCom varchar(50), AdresaSediuSocial varchar(300), AdresaDomiciliuFiscal varchar(300),
     TelSS varchar(50), FaxSS varchar(50), EmailSS varchar(100), TelDF varchar(50), FaxDF varchar(50),
-    EmailDF varchar(100), Nume varchar(100), Prenume varchar(100), Functie varchar(100), semnaturi text);
+    EmailDF varchar(100), Nume varchar(100), Prenume varchar(100), Functie varchar(100), semnaturi text, idCasaAS int);
 CREATE TABLE Taskuri (Id int PRIMARY KEY, Task varchar(200), Descriere text, Scadent timestamp(3), Deschis boolean,
     idUserCreator int, idUserOwner int);
 CREATE TABLE xParamFisc (Id int PRIMARY KEY, Impozit varchar(50), Valoare numeric(18,4), DataIni timestamp(3),
@@ -61,7 +61,7 @@ CREATE TABLE ContractM (Id int PRIMARY KEY, IdSalariat int, Denumire varchar(200
     Pensionar boolean, Pilon2 boolean, PlatesteIPV boolean, Regie boolean, ScutireOUG0417 boolean,
     SporOreSupZL numeric(18,2), SporOreSupZN numeric(18,2), TicheteNr int, TicheteVal numeric(18,2),
     Vechime int, ZileCO int, Avans numeric(18,2), FunctiaDeBaza boolean, idStare int, icon varchar(200),
-    xAux varchar(200), xAux1 varchar(200), xAux2 varchar(200), xAux3 varchar(200));
+    xAux varchar(200), xAux1 varchar(200), xAux2 varchar(200), xAux3 varchar(200), IdTipSalExcPlataCS int);
 CREATE TABLE SalCO (Id int PRIMARY KEY, IdSalariat int, DataIni timestamp(3), DataFinal timestamp(3),
     nrZileCalen int, nrZileLucr int, idObiectTipuri int, IdStatPlata int, Explicatii varchar(200));
 CREATE TABLE SalVenituriIstoric (Id int PRIMARY KEY, IdSalariat int, Denumire varchar(200), Data timestamp(3),
@@ -80,7 +80,8 @@ CREATE TABLE SalCoDrepturi (Id int PRIMARY KEY, IdSalariat int, An int, ZileCO i
     ZileCORamase int);
 CREATE TABLE SalariatRetinereDatorii (Id int PRIMARY KEY, IdDatorie int, IdSalariat int, Data timestamp(3),
     Valoare numeric(18,2), Explicatii varchar(200));
-CREATE TABLE SalariatPersoaneIntretinere (Id int PRIMARY KEY, IdSalariat int, Nume varchar(200),
+CREATE TABLE SalariatPersoaneIntretinere (Id int PRIMARY KEY, IdSalariat int, Nume varchar(200), Denumire varchar(200),
+    IdSalTipPersIntr int, coasigurat boolean,
     CNP varchar(200), DataStart timestamp(3), DataStop timestamp(3), DeducereCopilElev boolean);
 CREATE TABLE ConcediiMedicale (Id int PRIMARY KEY, IdSalariat int, Serie varchar(200), Numar varchar(200),
     DataEmitere timestamp(3), DataStart timestamp(3), DataStop timestamp(3), NumarZile int,
@@ -109,13 +110,13 @@ CREATE TABLE StatePlata (Id int PRIMARY KEY, Denumire varchar(200), DataStat tim
     CifraAfConstructii numeric(18,2), CifraAfConstructiiAnAnt numeric(18,2), CifraAfTotal numeric(18,2),
     CifraAfTotalAnAnt numeric(18,2), Diurna numeric(18,2), DiurnaImp numeric(18,2), DiurnaNImp numeric(18,2),
     FDNPHandicap numeric(18,2), IPV numeric(18,2), IPVlsc numeric(18,2), IPVscutit numeric(18,2),
-    IPVstc numeric(18,2), IndF numeric(18,2), IndS numeric(18,2), IndTipCMf numeric(18,2),
-    IndTipCMs numeric(18,2), Indcm numeric(18,2), NrCazuriTipCM int, NrMediuSalariati int, NrPensionari int,
-    NrPersHandicap int, NrSalCAS int, NrSalCCI int, NrSalSOMAJ int, NrSalariati int, NrZileTipCMf int,
-    NrZileTipCMs int, OreSupZL numeric(18,2), OreSupZN numeric(18,2), Penalizari numeric(18,2),
+    IPVstc numeric(18,2), IndF numeric(18,2), IndS numeric(18,2), IndTipCMf varchar(200),
+    IndTipCMs varchar(200), Indcm numeric(18,2), NrCazuriTipCM varchar(200), NrMediuSalariati int, NrPensionari int,
+    NrPersHandicap int, NrSalCAS int, NrSalCCI int, NrSalSOMAJ int, NrSalariati int, NrZileTipCMf varchar(200),
+    NrZileTipCMs varchar(200), OreSupZL numeric(18,2), OreSupZN numeric(18,2), Penalizari numeric(18,2),
     PondereConstructii numeric(18,2), PondereConstructiiAnAnt numeric(18,2), RestPlata numeric(18,2),
     Retineri numeric(18,2), Sporuri numeric(18,2), TotalObligatii numeric(18,2),
-    TotalVenitConditiiMunca numeric(18,2), VenitCO numeric(18,2), VenitLSC numeric(18,2),
+    TotalVenitConditiiMunca varchar(200), VenitCO numeric(18,2), VenitLSC numeric(18,2),
     VenitPensionari numeric(18,2), VenitPensionariIndF numeric(18,2), VenitPensionariIndS numeric(18,2),
     VenitSTC numeric(18,2), VenitTotal numeric(18,2), VenitTotalRealizat numeric(18,2), aCAS numeric(18,2),
     aCASS numeric(18,2), aCASSlsc numeric(18,2), aCASSscutit numeric(18,2), aCASSstc numeric(18,2),
@@ -133,9 +134,9 @@ CREATE TABLE CalculStatPlata (Id int PRIMARY KEY, IdStatPlata int, IdSalariat in
     Diurna numeric(18,2), DiurnaImp numeric(18,2), DiurnaNImp numeric(18,2), ExceptieOUG8 boolean,
     FunctiaDeBaza boolean, Handicap boolean, IPV numeric(18,2), IPVlsc numeric(18,2), IPVscutit numeric(18,2),
     IPVstc numeric(18,2), IndCM numeric(18,2), IndF numeric(18,2), IndNoIPV boolean, IndS numeric(18,2),
-    IndTipCMf numeric(18,2), IndTipCMs numeric(18,2), MajoratOUG0407 boolean, NormaOre int, NrCazuriTipCM int,
+    IndTipCMf varchar(200), IndTipCMs numeric(18,2), MajoratOUG0407 boolean, NormaOre int, NrCazuriTipCM int,
     NrZileCCC int, NrZileCFS int, NrZileF int, NrZileLSC int, NrZileNM int, NrZileS int, NrZileSTC int,
-    NrZileTipCMf int, NrZileTipCMs int, OreRealizate numeric(18,2), OreSupZL numeric(18,2),
+    NrZileTipCMf varchar(200), NrZileTipCMs int, OreRealizate numeric(18,2), OreSupZL numeric(18,2),
     OreSupZN numeric(18,2), Penalizari numeric(18,2), Pensionar boolean, PersoaneIntretinere numeric(18,2),
     Pilon2 boolean, PlataIPV numeric(18,2), Regie boolean, RestPlata numeric(18,2), Retineri numeric(18,2),
     SalariuIncadrare numeric(18,2), SalariuNet numeric(18,2), SalariuRealizat numeric(18,2),
@@ -149,7 +150,7 @@ CREATE TABLE CalculStatPlata (Id int PRIMARY KEY, IdStatPlata int, IdSalariat in
     ZileDetasareD1 int, ZileDetasareD2 int, aCAS numeric(18,2), aCASS numeric(18,2), aCASScm numeric(18,2),
     aCASSlsc numeric(18,2), aCASSscutit numeric(18,2), aCASSstc numeric(18,2), aCAScm numeric(18,2),
     aCAScons numeric(18,2), aCASlsc numeric(18,2), aCASstc numeric(18,2), aSOMAJ numeric(18,2),
-    aSOMAJcm numeric(18,2), codTipAsigurat int, sCAM numeric(18,2), sCAS numeric(18,2), sCASS numeric(18,2),
+    aSOMAJcm numeric(18,2), codTipAsigurat varchar(50), sCAM numeric(18,2), sCAS numeric(18,2), sCASS numeric(18,2),
     sCASScm numeric(18,2), sCAScm numeric(18,2), sCCIASS numeric(18,2), sCCIASScm numeric(18,2),
     sCFAMBP numeric(18,2), sCFAMBPcm numeric(18,2), sCFGCS numeric(18,2), sCFGCScm numeric(18,2),
     sSOMAJ numeric(18,2), sSOMAJcm numeric(18,2));

@@ -322,10 +322,10 @@ Partial Public Class D112_2025_02
                     If dataStop.Subtract(primaZi).Days >= 90 AndAlso dataStop.Subtract(primaZi).Days <= 183 Then
                         MsgBox($"Atentie la {NumePrenume}" & vbCrLf & "Concediile medicale mai mari de 90 de zile, dar mai putin de 183 zile." & vbCrLf & "Cod indemnizatie=12 (Tuberculoza) si Cod diagnostic=014 (Tuberculoza aparatului respirator)." & "Intre 91 si 183 ar trebui completat si <Nr. aviz medic expert al CASS>.")
                     Else
-                        msg = msg & vbCrLf & MsgBox($"{NumePrenume}" & vbCrLf & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS")
+                        msg = msg & vbCrLf & $"{NumePrenume}" & vbCrLf & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS"
                     End If
                 Else
-                    msg = msg & vbCrLf & MsgBox($"{NumePrenume}" & vbCrLf & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS")
+                    msg = msg & vbCrLf & $"{NumePrenume}" & vbCrLf & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS"
                 End If
             End If
         Else

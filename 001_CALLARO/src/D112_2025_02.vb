@@ -90,6 +90,49 @@ Partial Public Class D112_2025_02
     End Sub
 
     Public Sub Fill_D112() Implements Declaratia112.Fill_D112
+        ' Exits before the rectification dialog, so nothing is built.
+        If IsNothing(dtCalculStat) OrElse dtCalculStat.Rows.Count = 0 Then
+            MessageBox.Show("Nu are ce cauta aici. Contactati Intersoft!")
+            Exit Sub
+        End If
+        Dim frmTipRectif As New frmD112TipRectificativa
+        Dim rectif As Short = 0
+        frmTipRectif.rbtRob_1.Checked = False
+        frmTipRectif.rbtRob_1.Visible = False
+        frmTipRectif.rbtAS_8.Text = "Hotarari judecatoresti de reincadrare sau achitarea in activitate sau achitarea unor diferente de contributii soc. conf. art 147 alin. 3"
+        frmTipRectif.ShowDialog()
+        ' Cancel skips every section and writes nothing.
+        If frmTipRectif.DialogResult = DialogResult.Cancel Then Exit Sub
+            If frmTipRectif.rbtDI.Checked Then
+                ' rbtDI is the initial declaration; if no button is checked, rectif also stays 0.
+                rectif = 0
+            Else
+                Dim rb As RadioButton
+                For Each rb In frmTipRectif.panTipRect.Controls
+                    If rb.Checked Then
+                        ' Takes the single character after the first underscore, so "rbtAS_8"
+                        ' gives 8; names must carry exactly one digit there, and every control in
+                        ' the panel must be a RadioButton for this loop.
+                        rectif = rb.Name.Substring(rb.Name.IndexOf("_") + 1, 1)
+                        Exit For
+                    End If
+                Next
+            End If
+        Dim fileXML As String = ""
+        Dim mesaj As String = ScrieD112(rectif, fileXML)
+        If mesaj <> "" Then
+            MsgBox(mesaj, , Nothing)
+        ElseIf MsgBox("D112 generat cu succes. Deschid locația în care am salvat fișierul? ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+            Process.Start("explorer.exe", IO.Path.GetDirectoryName(fileXML))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Builds the declaration (rectif 0 = initial, otherwise the rectifying type) from the statement
+    ''' and writes it to the XML\D112 folder. Returns the problems found (nothing is written then),
+    ''' or an empty text with fileXML set to the written file.
+    ''' </summary>
+    Friend Function ScrieD112(ByVal rectif As Short, ByRef fileXML As String) As String
         dsD112 = New DataSet("DeclaratieUnicaDS")
         Dim dsD112_net As New DataSet 'Folosit pentru citirea sursei XSD si definirea tabelelor
         ' The schema defines every table the sections fill, including declaratieUnica and
@@ -123,11 +166,6 @@ Partial Public Class D112_2025_02
 
         ' Required for the Rows.Find lookup of each employee in the loop.
         dtSalariati.PrimaryKey = New DataColumn() {dtSalariati.Columns("Salariat_Id")}
-        ' Exits before the rectification dialog, so nothing is built.
-        If IsNothing(dtCalculStat) OrElse dtCalculStat.Rows.Count = 0 Then
-            MessageBox.Show("Nu are ce cauta aici. Contactati Intersoft!")
-            Exit Sub
-        End If
 
         Dim dtContracteM As DataTable = (New torvaTia.isInterog(2005)).ispDataTable
         Dim sinterog As String = appShared.ISS.dtInterogari.Select("Id=3917")(0)("Valoare")
@@ -149,29 +187,6 @@ Partial Public Class D112_2025_02
         dsD112.Clear()
         sumRecCCI = 0
 
-        Dim frmTipRectif As New frmD112TipRectificativa
-        Dim rectif As Short = 0
-        frmTipRectif.rbtRob_1.Checked = False
-        frmTipRectif.rbtRob_1.Visible = False
-        frmTipRectif.rbtAS_8.Text = "Hotarari judecatoresti de reincadrare sau achitarea in activitate sau achitarea unor diferente de contributii soc. conf. art 147 alin. 3"
-        frmTipRectif.ShowDialog()
-        ' Cancel skips every section and writes nothing.
-        If frmTipRectif.DialogResult <> DialogResult.Cancel Then
-            If frmTipRectif.rbtDI.Checked Then
-                ' rbtDI is the initial declaration; if no button is checked, rectif also stays 0.
-                rectif = 0
-            Else
-                Dim rb As RadioButton
-                For Each rb In frmTipRectif.panTipRect.Controls
-                    If rb.Checked Then
-                        ' Takes the single character after the first underscore, so "rbtAS_8"
-                        ' gives 8; names must carry exactly one digit there, and every control in
-                        ' the panel must be a RadioButton for this loop.
-                        rectif = rb.Name.Substring(rb.Name.IndexOf("_") + 1, 1)
-                        Exit For
-                    End If
-                Next
-            End If
             Secţiunea_DeclaraţieUnica(rectif)
             Secţiunea_Angajator()
             Secţiunea_Angajator_A()
@@ -211,14 +226,14 @@ Partial Public Class D112_2025_02
                     ' First choice is exactly one contract covering the whole month, meaning it
                     ' starts on or before the first day and ends on or after the last day or is
                     ' open; two such contracts fall through to the next rules.
-                    If dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<='#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#'" & " And (ContractM_DataFinal>='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#' OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC").Length = 1 Then
-                        drContractM = dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<='#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#'" & " And (ContractM_DataFinal>='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#' OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC")
-                    ElseIf dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni>='#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#'" & " And (ContractM_DataFinal<='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#' OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC").Length >= 1 Then
-                        drContractM = dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni>='#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#'" & " And (ContractM_DataFinal<='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#' OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC")
-                    ElseIf dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<='#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#'" & " And (ContractM_DataFinal<='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#' OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC").Length >= 1 Then
-                        drContractM = dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<='#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#'" & " And (ContractM_DataFinal<='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#' OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC")
-                    ElseIf dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND ContractM_DataIni<='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#' " & " AND ContractM_DataIni<='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#'", "ContractM_DataIni DESC").Length >= 1 Then
-                        drContractM = dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND ContractM_DataIni<='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#'" & " AND ContractM_DataIni<='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#'", "ContractM_DataIni DESC")
+                    If dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<=#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#" & " And (ContractM_DataFinal>=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "# OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC").Length = 1 Then
+                        drContractM = dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<=#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#" & " And (ContractM_DataFinal>=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "# OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC")
+                    ElseIf dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni>=#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#" & " And (ContractM_DataFinal<=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "# OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC").Length >= 1 Then
+                        drContractM = dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni>=#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#" & " And (ContractM_DataFinal<=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "# OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC")
+                    ElseIf dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<=#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#" & " And (ContractM_DataFinal<=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "# OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC").Length >= 1 Then
+                        drContractM = dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<=#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#" & " And (ContractM_DataFinal<=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "# OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC")
+                    ElseIf dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND ContractM_DataIni<=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "# " & " AND ContractM_DataIni<=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#", "ContractM_DataIni DESC").Length >= 1 Then
+                        drContractM = dtContracteM.Select("ContractM_idSalariat=" & CInt(drCalculStatPlata("CalculStatPlata_IdSalariat")) & " AND ContractM_DataIni<=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#" & " AND ContractM_DataIni<=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataSiOraSQL) & "#", "ContractM_DataIni DESC")
                     Else
                         ' Exit For stops at the first employee without a usable contract, so later
                         ' employees are not processed and no file is written.
@@ -325,10 +340,7 @@ Partial Public Class D112_2025_02
             drAngajatorC1.Item("C1_T1") += C1_11
             ' Any collected message stops before the file is written, leaving the dataset filled
             ' in memory.
-            If m <> "" Then
-                MsgBox(m, , Nothing)
-                Exit Sub
-            End If
+            If m <> "" Then Return m
 
             'Salvare XML 
             ' mai intii save XML
@@ -349,7 +361,7 @@ Partial Public Class D112_2025_02
                 unicD112 = DataStat.Year & "." & luna & DataStat.Month
             End If
 
-            Dim pth As String = ISS.FolderGarneTo_Date + " \XML\D112"
+            Dim pth As String = ISS.FolderGarneTo_Date + "\XML\D112"
             ist.VerificareCreareFolderSetDrepturi(pth)
 
             'Denumire societate pentru denumire XML D112
@@ -358,9 +370,9 @@ Partial Public Class D112_2025_02
             denSocietate = denSocietate.Split(" ")(0)
 
             ' For example D112_Alfa_2025.03.XML for a non-corrective filing.
-            Dim fileXML As String = pth & "\D112_" & denSocietate & "_" & unicD112 & ".XML"
+            fileXML = pth & "\D112_" & denSocietate & "_" & unicD112 & ".XML"
             Dim xmlsch As String = dsD112.GetXmlSchema
-            Dim xml As String = dsD112.GetXml
+            Dim xml As String = dsD112.GetXml.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
             Dim linie As String
             Dim linieSalv As String
 
@@ -399,16 +411,13 @@ Partial Public Class D112_2025_02
                 Dim stream As IO.StreamWriter = New IO.StreamWriter(fileXML)
                 stream.Write(linieSalv)
                 stream.Close()
-                If MsgBox("D112 generat cu succes. Deschid locația în care am salvat fișierul? ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    Process.Start("explorer.exe", pth)
-                End If
 
             Catch ex As Exception
-                MsgBox(ex.Message)
+                Return ex.Message
             End Try
 
-        End If
-    End Sub
+        Return ""
+    End Function
 
 
 
