@@ -8,7 +8,7 @@
 CREATE TABLE _OpApp (Id int PRIMARY KEY, Valoare varchar(500), Explicatii varchar(500), Visible boolean);
 CREATE TABLE _DBParam (Id int PRIMARY KEY, Valoare varchar(500));
 CREATE TABLE _IndexRows (Id int PRIMARY KEY, Data timestamp(3), Ora varchar(20), idUser int, Tabel varchar(100), GUI varchar(100));
-CREATE TABLE _Interogari (Id int PRIMARY KEY, Denumire varchar(200), Valoare text, PK varchar(200), IdTip int);
+CREATE TABLE _Interogari (Id int PRIMARY KEY, Denumire varchar(200), Valoare text, PK varchar(200), IdTip int, TipCompanie int);
 CREATE TABLE _FormProp (Id varchar(200) PRIMARY KEY, X int, Y int, H int, W int, WState int);
 CREATE TABLE _FieldProp (Id varchar(400) PRIMARY KEY, ParentName varchar(200), IdInterogare int, colName varchar(200),
     asLabelText varchar(200), asLabelBorder int, asLabelWidth int, asFormatare varchar(100), asAliniere int,
@@ -22,7 +22,7 @@ CREATE TABLE _Tipuri (Id int PRIMARY KEY, Obiect varchar(100), Tip varchar(100),
 CREATE TABLE _Icons (Id int PRIMARY KEY, ico varchar(200), icoimage bytea);
 CREATE TABLE _Concepte (Id int PRIMARY KEY, Denumire varchar(200), Tabel varchar(200));
 CREATE TABLE _Stari (Id int PRIMARY KEY, Denumire varchar(200), IdConcept int, Pozitie int, ico varchar(200));
-CREATE TABLE _Procese (Id int PRIMARY KEY, Denumire varchar(200), IdConcept int, IdStareFinal int,
+CREATE TABLE _Procese (Id int PRIMARY KEY, Denumire varchar(200), IdConcept int, IdStareIni int, IdStareFinal int,
     MethodName varchar(200), ico varchar(200));
 CREATE TABLE _Noduri (Id int PRIMARY KEY, Idp int, IndexNod int, LevelNod int, Denumire varchar(200), icon varchar(200),
     icoNodSelectat varchar(200), codSQL int, ispWhere varchar(1000), Acces varchar(1000), tipFolder boolean,
@@ -53,9 +53,9 @@ CREATE TABLE xZileLibereOficial (Id int PRIMARY KEY, Data timestamp(3), Denumire
 CREATE TABLE Salariat (Id int PRIMARY KEY, IdSocietate int, Nume varchar(200), Prenume varchar(200),
     Denumire varchar(200), CNP varchar(200), DataNasterii timestamp(3), Adresa varchar(200),
     ContBancar varchar(200), PlataVirament boolean, IdLocalitate int, idCasaAS int, idStare int,
-    ico varchar(200), studiiSup boolean);
+    ico varchar(200), icoimage bytea, studiiSup boolean);
 CREATE TABLE Departamente (Id int PRIMARY KEY, Denumire varchar(200), Grup varchar(200));
-CREATE TABLE ContractM (Id int PRIMARY KEY, IdSalariat int, Denumire varchar(200), DataIni timestamp(3),
+CREATE TABLE ContractM (Id int PRIMARY KEY, IdTip int, IdSalariat int, Denumire varchar(200), DataIni timestamp(3),
     DataFinal timestamp(3), SalTarifar numeric(18,2), IdTipClauzaCM int, IdFunctie int, IdCalificare int,
     idDepartament int, IdFormaCM int, idConditiiMunca int, IdTipAsigurat int, NormaOre int, Handicap boolean,
     Pensionar boolean, Pilon2 boolean, PlatesteIPV boolean, Regie boolean, ScutireOUG0417 boolean,
@@ -76,8 +76,8 @@ CREATE TABLE SalTichete (Id int PRIMARY KEY, IdSalariat int, IdTip int, Valoare 
     Luna timestamp(3), NrTichete int);
 CREATE TABLE SalDiurna (Id int PRIMARY KEY, IdSalariat int, IdTip int, DataIni timestamp(3),
     DataFin timestamp(3), NrZile int, ValDiurna numeric(18,2), ValImp numeric(18,2), ValNeImp numeric(18,2));
-CREATE TABLE SalCoDrepturi (Id int PRIMARY KEY, IdSalariat int, An int, ZileCO int, ZileCOEfectuate int,
-    ZileCORamase int);
+CREATE TABLE SalCoDrepturi (Id int PRIMARY KEY, IdSalariat int, Anul int, DrepturiNormate int, ReportAnAnterior int,
+    TotalDrNormat int, Efectuat int, CFS int, RestNormat int);
 CREATE TABLE SalariatRetinereDatorii (Id int PRIMARY KEY, IdDatorie int, IdSalariat int, Data timestamp(3),
     Valoare numeric(18,2), Explicatii varchar(200));
 CREATE TABLE SalariatPersoaneIntretinere (Id int PRIMARY KEY, IdSalariat int, Nume varchar(200), Denumire varchar(200),
@@ -97,63 +97,63 @@ CREATE TABLE ConcediiMedicale (Id int PRIMARY KEY, IdSalariat int, Serie varchar
 CREATE TABLE IPV (Id int PRIMARY KEY, IdSocietate int, IdStatPlata int, IPV numeric(18,2), CT numeric(18,2),
     VL numeric(18,2), IPVlsc numeric(18,2), IPVscutit numeric(18,2), IPVstc numeric(18,2));
 CREATE TABLE Documente (Id int PRIMARY KEY, Denumire varchar(200), idStare int, Scadent timestamp(3),
-    ZileScadent int);
-CREATE TABLE DocAtasate (Id int PRIMARY KEY, codDoc varchar(200), File bytea, FileName varchar(200));
+    ZileScadent int, IdPartener int, IdDepartament int, DataDoc timestamp(3));
+CREATE TABLE DocAtasate (Id int PRIMARY KEY, codDoc int, File bytea, FileName varchar(200), Data timestamp(3));
 CREATE TABLE xCasaAS (Id int PRIMARY KEY, Simbol varchar(200), Denumire varchar(200));
-CREATE TABLE xLocalitati (Id int PRIMARY KEY, Denumire varchar(200), Judet varchar(200));
-CREATE TABLE xTipVenitD112 (Id int PRIMARY KEY, CodD112 varchar(200), DenumireD112 varchar(200));
-CREATE TABLE SporTipuri (Id int PRIMARY KEY, Denumire varchar(200), Valoare numeric(18,2));
+CREATE TABLE xLocalitati (Id int PRIMARY KEY, Denumire varchar(200), Judet varchar(200), NumeleLocalitate varchar(200));
+CREATE TABLE xTipVenitD112 (Id int PRIMARY KEY, CodD112 varchar(200), DenumireD112 varchar(200), VenitImpozabil boolean);
+CREATE TABLE SporTipuri (Id int PRIMARY KEY, Denumire varchar(200), Valoare numeric(18,2), UM varchar(20), TipOra int);
 CREATE TABLE StatePlata (Id int PRIMARY KEY, Denumire varchar(200), DataStat timestamp(3),
-    LunaStatPlata varchar(200), ZileLuna int, Editabil boolean, IdAvans int, Constructii boolean,
-    MsgErr varchar(200), Avans numeric(18,2), AvansOcazional numeric(18,2), BazaCAM numeric(18,2),
-    BazaCAMconstr numeric(18,2), BazaCAScm numeric(18,2), BazaCFAMBPcm numeric(18,2),
-    CifraAfConstructii numeric(18,2), CifraAfConstructiiAnAnt numeric(18,2), CifraAfTotal numeric(18,2),
-    CifraAfTotalAnAnt numeric(18,2), Diurna numeric(18,2), DiurnaImp numeric(18,2), DiurnaNImp numeric(18,2),
-    FDNPHandicap numeric(18,2), IPV numeric(18,2), IPVlsc numeric(18,2), IPVscutit numeric(18,2),
-    IPVstc numeric(18,2), IndF numeric(18,2), IndS numeric(18,2), IndTipCMf varchar(200),
-    IndTipCMs varchar(200), Indcm numeric(18,2), NrCazuriTipCM varchar(200), NrMediuSalariati int, NrPensionari int,
-    NrPersHandicap int, NrSalCAS int, NrSalCCI int, NrSalSOMAJ int, NrSalariati int, NrZileTipCMf varchar(200),
-    NrZileTipCMs varchar(200), OreSupZL numeric(18,2), OreSupZN numeric(18,2), Penalizari numeric(18,2),
-    PondereConstructii numeric(18,2), PondereConstructiiAnAnt numeric(18,2), RestPlata numeric(18,2),
-    Retineri numeric(18,2), Sporuri numeric(18,2), TotalObligatii numeric(18,2),
-    TotalVenitConditiiMunca varchar(200), VenitCO numeric(18,2), VenitLSC numeric(18,2),
-    VenitPensionari numeric(18,2), VenitPensionariIndF numeric(18,2), VenitPensionariIndS numeric(18,2),
-    VenitSTC numeric(18,2), VenitTotal numeric(18,2), VenitTotalRealizat numeric(18,2), aCAS numeric(18,2),
-    aCASS numeric(18,2), aCASSlsc numeric(18,2), aCASSscutit numeric(18,2), aCASSstc numeric(18,2),
-    aCAScm numeric(18,2), aCAScons numeric(18,2), aCASlsc numeric(18,2), aCASstc numeric(18,2),
-    aSOMAJ numeric(18,2), aSOMAJcm numeric(18,2), sCAM numeric(18,2), sCAMconstr numeric(18,2),
-    sCAS numeric(18,2), sCASS numeric(18,2), sCASScm numeric(18,2), sCAScm numeric(18,2),
-    sCCIASS numeric(18,2), sCCIASScm numeric(18,2), sCFAMBP numeric(18,2), sCFAMBPcm numeric(18,2),
-    sCFGCS numeric(18,2), sCFGCScm numeric(18,2), sSOMAJ numeric(18,2), sSOMAJcm numeric(18,2));
+    LunaStatPlata varchar(200), ZileLuna int DEFAULT 0, Editabil boolean DEFAULT true, IdAvans int, Constructii boolean DEFAULT false,
+    MsgErr text DEFAULT '', Avans numeric(18,2) DEFAULT 0, AvansOcazional numeric(18,2) DEFAULT 0, BazaCAM numeric(18,2) DEFAULT 0,
+    BazaCAMconstr numeric(18,2) DEFAULT 0, BazaCAScm numeric(18,2) DEFAULT 0, BazaCFAMBPcm numeric(18,2) DEFAULT 0,
+    CifraAfConstructii numeric(18,2) DEFAULT 0, CifraAfConstructiiAnAnt numeric(18,2) DEFAULT 0, CifraAfTotal numeric(18,2) DEFAULT 0,
+    CifraAfTotalAnAnt numeric(18,2) DEFAULT 0, Diurna numeric(18,2) DEFAULT 0, DiurnaImp numeric(18,2) DEFAULT 0, DiurnaNImp numeric(18,2) DEFAULT 0,
+    FDNPHandicap numeric(18,2) DEFAULT 0, IPV numeric(18,2) DEFAULT 0, IPVlsc numeric(18,2) DEFAULT 0, IPVscutit numeric(18,2) DEFAULT 0,
+    IPVstc numeric(18,2) DEFAULT 0, IndF numeric(18,2) DEFAULT 0, IndS numeric(18,2) DEFAULT 0, IndTipCMf varchar(200) DEFAULT '',
+    IndTipCMs varchar(200) DEFAULT '', Indcm numeric(18,2) DEFAULT 0, NrCazuriTipCM varchar(200) DEFAULT '', NrMediuSalariati int DEFAULT 0, NrPensionari int DEFAULT 0,
+    NrPersHandicap int DEFAULT 0, NrSalCAS int DEFAULT 0, NrSalCCI int DEFAULT 0, NrSalSOMAJ int DEFAULT 0, NrSalariati int DEFAULT 0, NrZileTipCMf varchar(200) DEFAULT '',
+    NrZileTipCMs varchar(200) DEFAULT '', OreSupZL numeric(18,2) DEFAULT 0, OreSupZN numeric(18,2) DEFAULT 0, Penalizari numeric(18,2) DEFAULT 0,
+    PondereConstructii numeric(18,2) DEFAULT 0, PondereConstructiiAnAnt numeric(18,2) DEFAULT 0, RestPlata numeric(18,2) DEFAULT 0,
+    Retineri numeric(18,2) DEFAULT 0, Sporuri numeric(18,2) DEFAULT 0, TotalObligatii numeric(18,2) DEFAULT 0,
+    TotalVenitConditiiMunca varchar(200) DEFAULT '', VenitCO numeric(18,2) DEFAULT 0, VenitLSC numeric(18,2) DEFAULT 0,
+    VenitPensionari numeric(18,2) DEFAULT 0, VenitPensionariIndF numeric(18,2) DEFAULT 0, VenitPensionariIndS numeric(18,2) DEFAULT 0,
+    VenitSTC numeric(18,2) DEFAULT 0, VenitTotal numeric(18,2) DEFAULT 0, VenitTotalRealizat numeric(18,2) DEFAULT 0, aCAS numeric(18,2) DEFAULT 0,
+    aCASS numeric(18,2) DEFAULT 0, aCASSlsc numeric(18,2) DEFAULT 0, aCASSscutit numeric(18,2) DEFAULT 0, aCASSstc numeric(18,2) DEFAULT 0,
+    aCAScm numeric(18,2) DEFAULT 0, aCAScons numeric(18,2) DEFAULT 0, aCASlsc numeric(18,2) DEFAULT 0, aCASstc numeric(18,2) DEFAULT 0,
+    aSOMAJ numeric(18,2) DEFAULT 0, aSOMAJcm numeric(18,2) DEFAULT 0, sCAM numeric(18,2) DEFAULT 0, sCAMconstr numeric(18,2) DEFAULT 0,
+    sCAS numeric(18,2) DEFAULT 0, sCASS numeric(18,2) DEFAULT 0, sCASScm numeric(18,2) DEFAULT 0, sCAScm numeric(18,2) DEFAULT 0,
+    sCCIASS numeric(18,2) DEFAULT 0, sCCIASScm numeric(18,2) DEFAULT 0, sCFAMBP numeric(18,2) DEFAULT 0, sCFAMBPcm numeric(18,2) DEFAULT 0,
+    sCFGCS numeric(18,2) DEFAULT 0, sCFGCScm numeric(18,2) DEFAULT 0, sSOMAJ numeric(18,2) DEFAULT 0, sSOMAJcm numeric(18,2) DEFAULT 0);
 CREATE TABLE CalculStatPlata (Id int PRIMARY KEY, IdStatPlata int, IdSalariat int, IdCMunca int,
-    Denumire varchar(200), Functia varchar(200), AsigScutConstr boolean, Avans numeric(18,2),
-    AvansCM numeric(18,2), AvansOcazional numeric(18,2), BazaCAMcm numeric(18,2), BazaCAScm numeric(18,2),
-    BazaCFAMBPcm numeric(18,2), ConditiiMunca varchar(200), CopiiEleviIntretinere numeric(18,2),
-    CostSalarial numeric(18,2), CostSalarialOra numeric(18,2), CostSalarialZi numeric(18,2),
-    DeducereSuplimentara numeric(18,2), Deduceri numeric(18,2), DiferentaCASS numeric(18,2),
-    Diurna numeric(18,2), DiurnaImp numeric(18,2), DiurnaNImp numeric(18,2), ExceptieOUG8 boolean,
-    FunctiaDeBaza boolean, Handicap boolean, IPV numeric(18,2), IPVlsc numeric(18,2), IPVscutit numeric(18,2),
-    IPVstc numeric(18,2), IndCM numeric(18,2), IndF numeric(18,2), IndNoIPV boolean, IndS numeric(18,2),
-    IndTipCMf varchar(200), IndTipCMs numeric(18,2), MajoratOUG0407 boolean, NormaOre int, NrCazuriTipCM int,
-    NrZileCCC int, NrZileCFS int, NrZileF int, NrZileLSC int, NrZileNM int, NrZileS int, NrZileSTC int,
-    NrZileTipCMf varchar(200), NrZileTipCMs int, OreRealizate numeric(18,2), OreSupZL numeric(18,2),
-    OreSupZN numeric(18,2), Penalizari numeric(18,2), Pensionar boolean, PersoaneIntretinere numeric(18,2),
-    Pilon2 boolean, PlataIPV numeric(18,2), Regie boolean, RestPlata numeric(18,2), Retineri numeric(18,2),
-    SalariuIncadrare numeric(18,2), SalariuNet numeric(18,2), SalariuRealizat numeric(18,2),
-    ScutireOUG0417 boolean, SporOreSupZL numeric(18,2), SporOreSupZN numeric(18,2), Sporuri numeric(18,2),
-    SporuriDetalii varchar(200), SporuriNete numeric(18,2), Tichete int, ValPlafon33Neimp numeric(18,2),
-    VarstaSub26 boolean, VenitAsimAvantajeImp numeric(18,2), VenitAsimAvantajeNEimp numeric(18,2),
-    VenitBazaCalcul numeric(18,2), VenitBazaCalculScutit numeric(18,2), VenitBrut numeric(18,2),
-    VenitCO numeric(18,2), VenitCP numeric(18,2), VenitFaraTaxe numeric(18,2), VenitLSC numeric(18,2),
-    VenitSTC numeric(18,2), VenitTotal numeric(18,2), VenitTotalRealizat numeric(18,2),
-    VenitTotalRealizatSCutit numeric(18,2), ZileCM int, ZileCMunca int, ZileCO int, ZileCP int,
-    ZileDetasareD1 int, ZileDetasareD2 int, aCAS numeric(18,2), aCASS numeric(18,2), aCASScm numeric(18,2),
-    aCASSlsc numeric(18,2), aCASSscutit numeric(18,2), aCASSstc numeric(18,2), aCAScm numeric(18,2),
-    aCAScons numeric(18,2), aCASlsc numeric(18,2), aCASstc numeric(18,2), aSOMAJ numeric(18,2),
-    aSOMAJcm numeric(18,2), codTipAsigurat varchar(50), sCAM numeric(18,2), sCAS numeric(18,2), sCASS numeric(18,2),
-    sCASScm numeric(18,2), sCAScm numeric(18,2), sCCIASS numeric(18,2), sCCIASScm numeric(18,2),
-    sCFAMBP numeric(18,2), sCFAMBPcm numeric(18,2), sCFGCS numeric(18,2), sCFGCScm numeric(18,2),
-    sSOMAJ numeric(18,2), sSOMAJcm numeric(18,2));
+    Denumire varchar(200), Functia varchar(200), AsigScutConstr boolean DEFAULT false, Avans numeric(18,2) DEFAULT 0,
+    AvansCM numeric(18,2) DEFAULT 0, AvansOcazional numeric(18,2) DEFAULT 0, BazaCAMcm numeric(18,2) DEFAULT 0, BazaCAScm numeric(18,2) DEFAULT 0,
+    BazaCFAMBPcm numeric(18,2) DEFAULT 0, ConditiiMunca varchar(200), CopiiEleviIntretinere numeric(18,2) DEFAULT 0,
+    CostSalarial numeric(18,2) DEFAULT 0, CostSalarialOra numeric(18,2) DEFAULT 0, CostSalarialZi numeric(18,2) DEFAULT 0,
+    DeducereSuplimentara numeric(18,2) DEFAULT 0, Deduceri numeric(18,2) DEFAULT 0, DiferentaCASS numeric(18,2) DEFAULT 0,
+    Diurna numeric(18,2) DEFAULT 0, DiurnaImp numeric(18,2) DEFAULT 0, DiurnaNImp numeric(18,2) DEFAULT 0, ExceptieOUG8 boolean DEFAULT false,
+    FunctiaDeBaza boolean DEFAULT false, Handicap boolean DEFAULT false, IPV numeric(18,2) DEFAULT 0, IPVlsc numeric(18,2) DEFAULT 0, IPVscutit numeric(18,2) DEFAULT 0,
+    IPVstc numeric(18,2) DEFAULT 0, IndCM numeric(18,2) DEFAULT 0, IndF numeric(18,2) DEFAULT 0, IndNoIPV boolean DEFAULT false, IndS numeric(18,2) DEFAULT 0,
+    IndTipCMf varchar(200) DEFAULT '', IndTipCMs varchar(200) DEFAULT '', MajoratOUG0407 boolean DEFAULT false, NormaOre int DEFAULT 0, NrCazuriTipCM varchar(200) DEFAULT '',
+    NrZileCCC int DEFAULT 0, NrZileCFS int DEFAULT 0, NrZileF int DEFAULT 0, NrZileLSC int DEFAULT 0, NrZileNM int DEFAULT 0, NrZileS int DEFAULT 0, NrZileSTC int DEFAULT 0,
+    NrZileTipCMf varchar(200) DEFAULT '', NrZileTipCMs varchar(200) DEFAULT '', OreRealizate numeric(18,2) DEFAULT 0, OreSupZL numeric(18,2) DEFAULT 0,
+    OreSupZN numeric(18,2) DEFAULT 0, Penalizari numeric(18,2) DEFAULT 0, Pensionar boolean DEFAULT false, PersoaneIntretinere numeric(18,2) DEFAULT 0,
+    Pilon2 boolean DEFAULT false, PlataIPV numeric(18,2) DEFAULT 0, Regie boolean DEFAULT false, RestPlata numeric(18,2) DEFAULT 0, Retineri numeric(18,2) DEFAULT 0,
+    SalariuIncadrare numeric(18,2) DEFAULT 0, SalariuNet numeric(18,2) DEFAULT 0, SalariuRealizat numeric(18,2) DEFAULT 0,
+    ScutireOUG0417 boolean DEFAULT false, SporOreSupZL numeric(18,2) DEFAULT 0, SporOreSupZN numeric(18,2) DEFAULT 0, Sporuri numeric(18,2) DEFAULT 0,
+    SporuriDetalii varchar(200), SporuriNete numeric(18,2) DEFAULT 0, Tichete int DEFAULT 0, ValPlafon33Neimp numeric(18,2) DEFAULT 0,
+    VarstaSub26 boolean DEFAULT false, VenitAsimAvantajeImp numeric(18,2) DEFAULT 0, VenitAsimAvantajeNEimp numeric(18,2) DEFAULT 0,
+    VenitBazaCalcul numeric(18,2) DEFAULT 0, VenitBazaCalculScutit numeric(18,2) DEFAULT 0, VenitBrut numeric(18,2) DEFAULT 0,
+    VenitCO numeric(18,2) DEFAULT 0, VenitCP numeric(18,2) DEFAULT 0, VenitFaraTaxe numeric(18,2) DEFAULT 0, VenitLSC numeric(18,2) DEFAULT 0,
+    VenitSTC numeric(18,2) DEFAULT 0, VenitTotal numeric(18,2) DEFAULT 0, VenitTotalRealizat numeric(18,2) DEFAULT 0,
+    VenitTotalRealizatSCutit numeric(18,2) DEFAULT 0, ZileCM int DEFAULT 0, ZileCMunca int DEFAULT 0, ZileCO int DEFAULT 0, ZileCP int DEFAULT 0,
+    ZileDetasareD1 int DEFAULT 0, ZileDetasareD2 int DEFAULT 0, aCAS numeric(18,2) DEFAULT 0, aCASS numeric(18,2) DEFAULT 0, aCASScm numeric(18,2) DEFAULT 0,
+    aCASSlsc numeric(18,2) DEFAULT 0, aCASSscutit numeric(18,2) DEFAULT 0, aCASSstc numeric(18,2) DEFAULT 0, aCAScm numeric(18,2) DEFAULT 0,
+    aCAScons numeric(18,2) DEFAULT 0, aCASlsc numeric(18,2) DEFAULT 0, aCASstc numeric(18,2) DEFAULT 0, aSOMAJ numeric(18,2) DEFAULT 0,
+    aSOMAJcm numeric(18,2) DEFAULT 0, codTipAsigurat varchar(50) DEFAULT '', sCAM numeric(18,2) DEFAULT 0, sCAS numeric(18,2) DEFAULT 0, sCASS numeric(18,2) DEFAULT 0,
+    sCASScm numeric(18,2) DEFAULT 0, sCAScm numeric(18,2) DEFAULT 0, sCCIASS numeric(18,2) DEFAULT 0, sCCIASScm numeric(18,2) DEFAULT 0,
+    sCFAMBP numeric(18,2) DEFAULT 0, sCFAMBPcm numeric(18,2) DEFAULT 0, sCFGCS numeric(18,2) DEFAULT 0, sCFGCScm numeric(18,2) DEFAULT 0,
+    sSOMAJ numeric(18,2) DEFAULT 0, sSOMAJcm numeric(18,2) DEFAULT 0);
 CREATE TABLE MatrixPontaj (Id int PRIMARY KEY, IdSalariat int, IdStatPlata int, Data timestamp(3),
     Nume varchar(200), Departament varchar(200), NormaOre int, OreNorm numeric(18,2), OrePont numeric(18,2),
     OrePont1 numeric(18,2), OrePont2 numeric(18,2), OrePont3 numeric(18,2), OrePont4 numeric(18,2),

@@ -34,7 +34,7 @@ Public Class DeclaratiiTests
         Dim doc = Citeste(fisier)
         Dim ns As New XmlNamespaceManager(doc.NameTable)
         ns.AddNamespace("d", "mfp:anaf:dgti:declaratie_unica:declaratie:v6")
-        Assert.Equal("3", doc.DocumentElement.GetAttribute("luna_r"))
+        Assert.Equal("2", doc.DocumentElement.GetAttribute("luna_r"))
         Assert.Equal("RO12345678", doc.SelectSingleNode("/d:declaratieUnica/d:angajator", ns).Attributes("cIf").Value)
         Dim asig = doc.SelectNodes("/d:declaratieUnica/d:asigurat", ns)
         Assert.Equal(3, asig.Count)

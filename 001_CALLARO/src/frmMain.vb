@@ -1026,9 +1026,8 @@ Partial Public Class frmMain
 
             For Each dc As DataColumn In dtSql.Columns
                 Select Case True
-                    ' This skips every column whose name occurs inside "CaleDoc/Color", not only
-                    ' those two exact names.
-                    Case InStr("CaleDoc/Color", dc.ColumnName) > 0
+                    ' The file path and the colour have no column of their own.
+                    Case {"CaleDoc", "Color"}.Contains(dc.ColumnName)
                         'nu face nimic, doar skipp
 
                     Case dc.ColumnName = "Expeditor"
@@ -1069,8 +1068,7 @@ Partial Public Class frmMain
 
             For Each dc As DataColumn In dtSql.Columns
                 Select Case True
-                    ' This skips every column whose name occurs inside "Tip".
-                    Case InStr("Tip", dc.ColumnName) > 0
+                    Case dc.ColumnName = "Tip"
                         'nu face nimic, doar skipp
 
                     Case dc.ColumnName = "CaleDoc"
@@ -1480,7 +1478,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub Grid_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles Grid.MouseDoubleClick
-        If icgMain.ispIdInterogare = 0 Then trvCALLARO.SelectedNode = trvCALLARO.SelectedNode.Nodes(CInt(Grid.CurrentRow.Cells("_Noduri_IndexNod").Value) - 1)
+        If icgMain.ispIdInterogare = 0 Then trvCALLARO.SelectedNode = trvCALLARO.SelectedNode.Nodes(CStr(Grid.CurrentRow.Cells("_Noduri_Id").Value))
 
     End Sub
     Private Sub btnPrint_Click_(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrintGrid.Click
@@ -1737,7 +1735,7 @@ Partial Public Class frmMain
                     frm = New frmFisaSalariat(icgMain.CurrentDataRow("SalariatDatorii_IdSalariat"), icgMain)
                 Case "2020" '//investitii
                     frm = New frmFisaSalariat(icgMain.IdLinie, icgMain)
-                Case "3977", "4063", "145262", "2005", "112833" '//plan ore angajati
+                Case "3977", "4063", "145262", "112833" '//plan ore angajati
                     For Each clmn As DataGridViewColumn In Grid.Columns
                         ' The first column ending in _IDSALARIAT provides the employee Id.
                         If clmn.Name.ToUpper Like "*_IDSALARIAT" Then

@@ -317,15 +317,16 @@ Public Class Utile
 
         Dim dt As DataTable = GetFilledTable("_Icons")
 
+        ' Each file is named after its last folder, whichever separator its path uses.
         For Each cale As String In fd.FileNames
 
             Dim drAux As DataRow = dt.NewRow
             If IsNumeric(IcoName) Then
                 drAux("Id") = IcoName
-                drAux("ico") = cale.Split(ChrW(92))(cale.Split(ChrW(92)).Length - 1)
+                drAux("ico") = cale.Split(ChrW(92), "/"c).Last()
             Else
                 drAux("Id") = GetNewId("Icons")
-                drAux("ico") = If(IcoName = "", cale.Split(ChrW(92))(cale.Split(ChrW(92)).Length - 1), IcoName)
+                drAux("ico") = If(IcoName = "", cale.Split(ChrW(92), "/"c).Last(), IcoName)
 
             End If
 
@@ -1369,7 +1370,7 @@ Public Class Utile
 
                 Dim myRow As DataRow = ISS.dtIcons.Rows.Find(IdOrName)
                 If Not IsNothing(myRow) Then
-                    imgByte = myRow(0)("_Icons_icoimage")
+                    imgByte = myRow("_Icons_icoimage")
                 End If
             End If
 
@@ -1441,7 +1442,8 @@ Public Class Utile
 
             pdfbinary = System.IO.File.ReadAllBytes(FilePath)
 
-            fileName = FilePath.Split("\")(FilePath.Split("\").Length - 1)
+            ' The name after the last folder, whichever separator the path uses.
+            fileName = FilePath.Split("\"c, "/"c).Last()
 
 
             Dim SQL_UPDATE As String = "UPDATE " & tableName & " SET [File] = @pdf, FileName = N'" & fileName.Replace("'", "''") & "' WHERE Id=" & Id
@@ -1507,12 +1509,12 @@ Public Class Utile
 
         ' scriem fisierul pe disc in folder-ul temp
         Try
-            Dim path As String = String.Join("\", Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "temp")
+            Dim path As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "temp")
             ' scriem in temp - verificare daca path-ul exista
             If Not IO.Directory.Exists(path) Then
                 IO.Directory.CreateDirectory(path)
             End If
-            Dim filePath As String = String.Join("\", path, "\" & Now.Hour & Now.Minute & Now.Second & fileName)
+            Dim filePath As String = IO.Path.Combine(path, Now.Hour & Now.Minute & Now.Second & fileName)
 
             ' Creare FileStream pentru scriere
             Dim fs As New IO.FileStream(filePath, IO.FileMode.CreateNew, IO.FileAccess.ReadWrite)
@@ -2115,7 +2117,9 @@ Public Class Utile
         sqlCmd.Connection = thisConnection
 
         ' Id, Value, DOAR_CONTINUT si ColoanaValoare cer valoarea campului; UltimPlusUn urmatorul Id.
+        ' Id da Id-ul liniei gasite, 0 fara linie.
         Dim functie As String = scalar.ToString
+        If scalar = _SelectScalar.Id Then camp = "Id"
         Select Case scalar
             Case _SelectScalar.Id, _SelectScalar.Value, _SelectScalar.DOAR_CONTINUT, _SelectScalar.ColoanaValoare : functie = ""
             Case _SelectScalar.Suma : functie = "SUM"
@@ -2131,7 +2135,9 @@ Public Class Utile
 
         thisConnection.Open()
         Try
-            result = sqlCmd.ExecuteScalar().ToString()
+            result = If(sqlCmd.ExecuteScalar(), If(scalar = _SelectScalar.Id, "0", "")).ToString()
+            ' The callers count on from the largest value: an empty column starts them at 0.
+            If result = "" AndAlso scalar = _SelectScalar.MaxOfColumnValue Then result = "0"
         Catch ex As Exception
             thisConnection.Close() '-- daca nu gaseste tabela sau campul - sa nu ramana blocata baza
             Return result
@@ -2200,7 +2206,7 @@ Public Class Utile
         Catch ex As Exception
             MsgBox(ex.Message)
             cnn.Close()
-            Return True
+            Return False
         End Try
         cnn.Close()
         Return True
@@ -3268,7 +3274,7 @@ Public Class Utile
             If numeIsCol.IndexOf("_") = 0 Then
                 Return "_" & (numeIsCol.Substring(1, numeIsCol.Length - 1)).Split("_")(0)
             Else
-                Dim v As String() = (numeIsCol.Substring(1, numeIsCol.Length - 1)).Split("_")
+                Dim v As String() = numeIsCol.Split("_")
                 Return v(0)
             End If
         Catch ex As Exception
