@@ -42,7 +42,7 @@ CREATE TABLE xCAENTR (Id int PRIMARY KEY, Cod varchar(10), Denumire varchar(300)
 CREATE TABLE Societati (Id int PRIMARY KEY, Denumire varchar(200), CIF varchar(20), IdObiectTipuri int, IdCAEN int,
     DatoreazaRiscAcc boolean, RgCom varchar(50), AdresaSediuSocial varchar(300), AdresaDomiciliuFiscal varchar(300),
     TelSS varchar(50), FaxSS varchar(50), EmailSS varchar(100), TelDF varchar(50), FaxDF varchar(50),
-    EmailDF varchar(100), Nume varchar(100), Prenume varchar(100), Functie varchar(100), semnaturi text);
+    EmailDF varchar(100), Nume varchar(100), Prenume varchar(100), Functie varchar(100), semnaturi text, idCasaAS int);
 CREATE TABLE Taskuri (Id int PRIMARY KEY, Task varchar(200), Descriere text, Scadent timestamp(3), Deschis boolean,
     idUserCreator int, idUserOwner int);
 CREATE TABLE xParamFisc (Id int PRIMARY KEY, Impozit varchar(50), Valoare numeric(18,4), DataIni timestamp(3),
@@ -61,7 +61,7 @@ CREATE TABLE ContractM (Id int PRIMARY KEY, IdTip int, IdSalariat int, Denumire 
     Pensionar boolean, Pilon2 boolean, PlatesteIPV boolean, Regie boolean, ScutireOUG0417 boolean,
     SporOreSupZL numeric(18,2), SporOreSupZN numeric(18,2), TicheteNr int, TicheteVal numeric(18,2),
     Vechime int, ZileCO int, Avans numeric(18,2), FunctiaDeBaza boolean, idStare int, icon varchar(200),
-    xAux varchar(200), xAux1 varchar(200), xAux2 varchar(200), xAux3 varchar(200));
+    xAux varchar(200), xAux1 varchar(200), xAux2 varchar(200), xAux3 varchar(200), IdTipSalExcPlataCS int);
 CREATE TABLE SalCO (Id int PRIMARY KEY, IdSalariat int, DataIni timestamp(3), DataFinal timestamp(3),
     nrZileCalen int, nrZileLucr int, idObiectTipuri int, IdStatPlata int, Explicatii varchar(200));
 CREATE TABLE SalVenituriIstoric (Id int PRIMARY KEY, IdSalariat int, Denumire varchar(200), Data timestamp(3),
@@ -80,7 +80,8 @@ CREATE TABLE SalCoDrepturi (Id int PRIMARY KEY, IdSalariat int, Anul int, Dreptu
     TotalDrNormat int, Efectuat int, CFS int, RestNormat int);
 CREATE TABLE SalariatRetinereDatorii (Id int PRIMARY KEY, IdDatorie int, IdSalariat int, Data timestamp(3),
     Valoare numeric(18,2), Explicatii varchar(200));
-CREATE TABLE SalariatPersoaneIntretinere (Id int PRIMARY KEY, IdSalariat int, Nume varchar(200),
+CREATE TABLE SalariatPersoaneIntretinere (Id int PRIMARY KEY, IdSalariat int, Nume varchar(200), Denumire varchar(200),
+    IdSalTipPersIntr int, coasigurat boolean,
     CNP varchar(200), DataStart timestamp(3), DataStop timestamp(3), DeducereCopilElev boolean);
 CREATE TABLE ConcediiMedicale (Id int PRIMARY KEY, IdSalariat int, Serie varchar(200), Numar varchar(200),
     DataEmitere timestamp(3), DataStart timestamp(3), DataStop timestamp(3), NumarZile int,
@@ -149,7 +150,7 @@ CREATE TABLE CalculStatPlata (Id int PRIMARY KEY, IdStatPlata int, IdSalariat in
     ZileDetasareD1 int DEFAULT 0, ZileDetasareD2 int DEFAULT 0, aCAS numeric(18,2) DEFAULT 0, aCASS numeric(18,2) DEFAULT 0, aCASScm numeric(18,2) DEFAULT 0,
     aCASSlsc numeric(18,2) DEFAULT 0, aCASSscutit numeric(18,2) DEFAULT 0, aCASSstc numeric(18,2) DEFAULT 0, aCAScm numeric(18,2) DEFAULT 0,
     aCAScons numeric(18,2) DEFAULT 0, aCASlsc numeric(18,2) DEFAULT 0, aCASstc numeric(18,2) DEFAULT 0, aSOMAJ numeric(18,2) DEFAULT 0,
-    aSOMAJcm numeric(18,2) DEFAULT 0, codTipAsigurat int DEFAULT 0, sCAM numeric(18,2) DEFAULT 0, sCAS numeric(18,2) DEFAULT 0, sCASS numeric(18,2) DEFAULT 0,
+    aSOMAJcm numeric(18,2) DEFAULT 0, codTipAsigurat varchar(50) DEFAULT '', sCAM numeric(18,2) DEFAULT 0, sCAS numeric(18,2) DEFAULT 0, sCASS numeric(18,2) DEFAULT 0,
     sCASScm numeric(18,2) DEFAULT 0, sCAScm numeric(18,2) DEFAULT 0, sCCIASS numeric(18,2) DEFAULT 0, sCCIASScm numeric(18,2) DEFAULT 0,
     sCFAMBP numeric(18,2) DEFAULT 0, sCFAMBPcm numeric(18,2) DEFAULT 0, sCFGCS numeric(18,2) DEFAULT 0, sCFGCScm numeric(18,2) DEFAULT 0,
     sSOMAJ numeric(18,2) DEFAULT 0, sSOMAJcm numeric(18,2) DEFAULT 0);
