@@ -15,13 +15,7 @@ INSERT INTO xCMedTipuri (Id, Cod, Denumire, Valoare) VALUES
 CREATE TABLE oCMaa (Id int PRIMARY KEY, idContractM int, Numar varchar(50), Data timestamp(3),
     DataIni timestamp(3), SalTarifar numeric(18,2), Explicatii varchar(200));
 
--- Contract clauses as the contract checks and the leave entitlement read them: 61 base contract,
--- 62 additional act, 63 termination.
-INSERT INTO _Tipuri (Id, Obiect, Tip, Denumire, Pozitie) VALUES
- (61, 'ClauzaCM', 'CB', 'Contract de baza', 1),
- (62, 'ClauzaCM', 'AA', 'Act aditional', 2)
-ON CONFLICT (Id) DO NOTHING;
-UPDATE ContractM SET IdTipClauzaCM = 61 WHERE IdTipClauzaCM = 1;
+-- Contract clauses (61 base contract, 62 additional act, 63 termination) are data.sql's _Tipuri rows.
 
 INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
  (2006, 'ActeAditionale', 'SELECT dbo.oCMaa.Id As oCMaa_Id, dbo.oCMaa.idContractM As oCMaa_idContractM, dbo.oCMaa.Numar As oCMaa_Numar, dbo.oCMaa.Data As oCMaa_Data, dbo.oCMaa.DataIni As oCMaa_DataIni, dbo.oCMaa.SalTarifar As oCMaa_SalTarifar, dbo.oCMaa.Explicatii As oCMaa_Explicatii FROM dbo.oCMaa', 'oCMaa.Id'),

@@ -6,28 +6,13 @@
 -- Occupations (COR) and partners of the document register.
 CREATE TABLE IF NOT EXISTS Parteneri (Id int PRIMARY KEY, Denumire varchar(200));
 
--- Contract clause types as the code names them (61 base contract, 62 the amendment the salary
--- import writes, 63 termination in data.sql); the imports look them up by Tip.
-INSERT INTO _Tipuri (Id, Obiect, Tip, Denumire, Pozitie) VALUES
- (61, 'ClauzaCM', 'Contract de Bază', 'Contract de Bază', 1),
- (62, 'ClauzaCM', 'Act adițional', 'Act adițional', 2)
-ON CONFLICT (Id) DO NOTHING;
-UPDATE _Tipuri SET Tip = 'Contract de Bază' WHERE Id = 61 AND Obiect = 'ClauzaCM';
-UPDATE _Tipuri SET Tip = 'Act adițional' WHERE Id = 62 AND Obiect = 'ClauzaCM';
-
--- The employee concept and its states (the REVISAL imports set Activ or Incetat). It names no
--- table: a concept's table gets the state buttons of the grids, which read the states' columns
--- from the table's query (2020 has none).
-INSERT INTO _Concepte (Id, Denumire, Tabel) VALUES (13001, 'Salariat', NULL) ON CONFLICT (Id) DO NOTHING;
-INSERT INTO _Stari (Id, Denumire, IdConcept, Pozitie, ico) VALUES
- (13001, 'Activ', 13001, 1, 'Folder'),
- (13002, 'Incetat', 13001, 2, 'Folder')
-ON CONFLICT (Id) DO NOTHING;
+-- The imports look the contract clause types up by Tip (data.sql: 61 'Contract de Bază', 62 'Act
+-- adițional'), and the employee concept with its Activ and Incetat states up by name (db/11-sigrid.sql).
 
 -- Reference rows the REVISAL imports match: occupations by symbol or name, localities by SIRUTA
 -- code or name, health-insurance houses by the county's first letters.
+-- (Programator, 251201, is db/10-stat.sql's row 1.)
 INSERT INTO xCOR (Id, Simbol, Denumire) VALUES
- (13001, '251201', 'Programator'),
  (13002, '431101', 'Contabil'),
  (13003, '711204', 'Zidar')
 ON CONFLICT (Id) DO NOTHING;
@@ -44,8 +29,6 @@ ON CONFLICT (Id) DO NOTHING;
 INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
  (3886, 'COR', 'SELECT dbo.xCOR.Id As xCOR_Id, dbo.xCOR.Simbol As xCOR_Simbol, dbo.xCOR.Denumire As xCOR_Denumire FROM dbo.xCOR', 'xCOR.Id'),
  (4199, 'CAEN', 'SELECT dbo.xCAENTR.Id As xCAEN_Id, dbo.xCAENTR.Cod As xCAEN_Simbol, dbo.xCAENTR.Denumire As xCAEN_Denumire FROM dbo.xCAENTR', 'xCAENTR.Id'),
- (500529, 'Concepte', 'SELECT dbo._Concepte.Id As _Concepte_Id, dbo._Concepte.Denumire As _Concepte_Denumire, dbo._Concepte.Tabel As _Concepte_Tabel FROM dbo._Concepte', '_Concepte.Id'),
- (500530, 'Stari', 'SELECT dbo._Stari.Id As _Stari_Id, dbo._Stari.Denumire As _Stari_Denumire, dbo._Stari.IdConcept As _Stari_IdConcept, dbo._Stari.Pozitie As _Stari_Pozitie, dbo._Stari.ico As _Stari_ico FROM dbo._Stari', '_Stari.Id'),
  (649856, 'Documente', 'SELECT dbo.Documente.Id As Documente_Id, dbo.Documente.Denumire As Documente_Denumire, dbo.Documente.DataDoc As Documente_DataDoc, dbo.Documente.idStare As Documente_idStare, dbo.Documente.Scadent As Documente_Scadent, dbo.Documente.ZileScadent As Documente_ZileScadent, dbo.Documente.IdPartener As Documente_IdPartener, dbo.Documente.IdDepartament As Documente_IdDepartament, dbo._Stari.Pozitie As _Stari_Pozitie, dbo._Stari.Denumire As _Stari_Denumire, dbo._Icons.icoimage As _Stari_icoimage FROM dbo.Documente LEFT OUTER JOIN dbo._Stari ON dbo._Stari.Id = dbo.Documente.idStare LEFT OUTER JOIN dbo._Icons ON dbo._Icons.ico = dbo._Stari.ico', 'Documente.Id'),
  (649984, 'DocAtasate', 'SELECT dbo.DocAtasate.Id As DocAtasate_Id, dbo.DocAtasate.codDoc As DocAtasate_codDoc, dbo.DocAtasate.FileName As DocAtasate_FileName, dbo.DocAtasate.Data As DocAtasate_Data FROM dbo.DocAtasate', 'DocAtasate.Id')
 ON CONFLICT (Id) DO NOTHING;

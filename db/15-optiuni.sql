@@ -1,12 +1,11 @@
 -- Options, database administration and the implementation-mode jobs (issue 15): the queries of the
 -- options window (users, roles, rights, states, processes, options, annex lists), the lists that
 -- the node and query editors pick from, the query that lists a folder's nodes, and a few annex lists to try the jobs on.
--- Ids of rows in shared tables: 15000-15999, except the ids the code names (queries 0, 4, 5,
--- 148549, 150381, 150382, 150746, 500529, 500530, 500531, 501250, 501251). Queries that another
--- area's file may also hold are inserted only when missing.
+-- Ids of rows in shared tables: 15000-15999, except the ids the code names (queries 4, 5,
+-- 148549, 150381, 150382, 150746, 500531, 501250, 501251; query 0 is data.sql's, the concepts'
+-- and states' queries 500529/500530 are db/11-sigrid.sql's).
 
 INSERT INTO _Interogari (Id, Denumire, Valoare, PK, IdTip) VALUES
- (0, 'NoduriFolder', 'SELECT dbo._Noduri.Id As _Noduri_Id, dbo._Noduri.Idp As _Noduri_Idp, dbo._Noduri.IndexNod As _Noduri_IndexNod, dbo._Noduri.LevelNod As _Noduri_LevelNod, dbo._Noduri.Denumire As _Noduri_Denumire, dbo._Noduri.icon As _Noduri_icon, dbo._Noduri.codSQL As _Noduri_codSQL, dbo._Noduri.tipFolder As _Noduri_tipFolder, dbo._Noduri.MethodName As _Noduri_MethodName FROM dbo._Noduri', '_Noduri.Id', NULL),
  (4, 'Interogari', 'SELECT dbo._Interogari.Id As _Interogari_Id, dbo._Interogari.Denumire As _Interogari_Denumire, dbo._Interogari.IdTip As _Interogari_IdTip, dbo._Interogari.TipCompanie As _Interogari_TipCompanie FROM dbo._Interogari', '_Interogari.Id', NULL),
  (5, 'FieldProp', 'SELECT dbo._FieldProp.Id As _FieldProp_Id, dbo._FieldProp.ParentName As _FieldProp_ParentName, dbo._FieldProp.IdInterogare As _FieldProp_IdInterogare, dbo._FieldProp.colName As _FieldProp_colName, dbo._FieldProp.asLabelText As _FieldProp_asLabelText, dbo._FieldProp.asVizibil As _FieldProp_asVizibil, dbo._FieldProp.asPozitie As _FieldProp_asPozitie FROM dbo._FieldProp', '_FieldProp.Id', NULL),
  (148549, 'Users', 'SELECT dbo.Users.Id As Users_Id, dbo.Users.username As Users_username, dbo.Users.pass As Users_pass, dbo.Users.NumePrenume As Users_NumePrenume, dbo.Users.IdRol As Users_IdRol, dbo.Users.activ As Users_activ FROM dbo.Users', 'Users.Id', NULL),
@@ -20,11 +19,6 @@ INSERT INTO _Interogari (Id, Denumire, Valoare, PK, IdTip) VALUES
  (15000, 'Tipuri', 'SELECT dbo._Tipuri.Id As _Tipuri_Id, dbo._Tipuri.Obiect As _Tipuri_Obiect, dbo._Tipuri.Tip As _Tipuri_Tip, dbo._Tipuri.Denumire As _Tipuri_Denumire, dbo._Tipuri.Pozitie As _Tipuri_Pozitie FROM dbo._Tipuri', '_Tipuri.Id', 32),
  (15001, 'Departamente', 'SELECT dbo.Departamente.Id As Departamente_Id, dbo.Departamente.Denumire As Departamente_Denumire, dbo.Departamente.Grup As Departamente_Grup FROM dbo.Departamente', 'Departamente.Id', 32)
 ON CONFLICT (Id) DO NOTHING;
--- The options window reads the state's icon too; this row is a superset of a shorter one.
-INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
- (500529, 'Concepte', 'SELECT dbo._Concepte.Id As _Concepte_Id, dbo._Concepte.Denumire As _Concepte_Denumire, dbo._Concepte.Tabel As _Concepte_Tabel FROM dbo._Concepte', '_Concepte.Id'),
- (500530, 'StariConcepte', 'SELECT dbo._Stari.Id As _Stari_Id, dbo._Stari.Denumire As _Stari_Denumire, dbo._Stari.IdConcept As _Stari_IdConcept, dbo._Stari.Pozitie As _Stari_Pozitie, dbo._Stari.ico As _Stari_ico FROM dbo._Stari', '_Stari.Id')
-ON CONFLICT (Id) DO UPDATE SET Valoare = EXCLUDED.Valoare;
 
 INSERT INTO _Tipuri (Id, Obiect, Tip, Denumire, Pozitie) VALUES (15000, 'Interogari', 'Liste', 'Liste anexe', 32);
 INSERT INTO _Procese (Id, Denumire, IdConcept, IdStareFinal, MethodName, ico) VALUES

@@ -132,8 +132,8 @@ INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
 INSERT INTO _Tipuri (Id, Obiect, Tip, Denumire, Pozitie) VALUES
 -- The leave types are ids 1..10 (the code names them by number: SalCO.idObiectTipuri); contract
 -- clauses below 63 are contracts and acts, 63 ends one.
- (61, 'ClauzaCM', 'CIM', 'Contract individual de munca', 1),
- (62, 'ClauzaCM', 'Modificare', 'Act aditional', 2),
+ (61, 'ClauzaCM', 'Contract de Bază', 'Contract individual de munca', 1),
+ (62, 'ClauzaCM', 'Act adițional', 'Act aditional', 2),
  (63, 'ClauzaCM', 'Incetare', 'Încetare Contract', 3),
  (20, 'Societati', 'Principală', 'Societatea principală', 1),
  (21, 'Societati', 'Secundară', 'Punct de lucru', 2),
