@@ -28,6 +28,44 @@ Public Module Dialoguri
         Return mesaje
     End Function
 
+    Private paza As Threading.Timer
+    Private ReadOnly vazute As New Dictionary(Of Form, Date)
+
+    ''' <summary>
+    ''' Keeps a run from hanging: a modal window that nothing answers within 10 s (a message box
+    ''' outside Raspunde, a dialog a test did not expect) is closed with Cancel and its text written
+    ''' to the run's output; the test then goes on to its own asserts.
+    ''' </summary>
+    Public Sub PornestePaza()
+        If paza Is Nothing Then paza = New Threading.Timer(AddressOf Verifica, Nothing, 1000, 1000)
+    End Sub
+
+    Private Sub Verifica(stare As Object)
+        Try
+            SyncLock vazute
+                Dim deschise = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
+                For Each f In vazute.Keys.Except(deschise).ToList()
+                    vazute.Remove(f)
+                Next
+                For Each f In deschise
+                    If Not vazute.ContainsKey(f) Then
+                        vazute(f) = Date.Now
+                    ElseIf Date.Now - vazute(f) > TimeSpan.FromSeconds(10) Then
+                        vazute(f) = Date.MaxValue
+                        Dim fereastra = f
+                        f.BeginInvoke(New Action(
+                            Sub()
+                                Console.Error.WriteLine("Unanswered dialog closed: " & fereastra.Text & " " & TextMesaj(fereastra))
+                                fereastra.DialogResult = DialogResult.Cancel
+                            End Sub))
+                    End If
+                Next
+            End SyncLock
+        Catch
+            ' The forms changed while being listed: the next tick looks again.
+        End Try
+    End Sub
+
     ' The box's text: the string fields of its form (Mono's message box keeps it in a field).
     Private Function TextMesaj(f As Form) As String
         Return String.Join(" | ", f.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).

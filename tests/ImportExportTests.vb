@@ -22,17 +22,16 @@ Public Class ImportExportTests
     ''' <summary>Runs the wizard as a user does: type, file, Next, then "Start import" on the option page.</summary>
     Private Function Importa(alege As Func(Of frmImportExport, RadioButton), fisierImport As String,
                              Optional optiuni As Action(Of frmImportExport) = Nothing) As List(Of String)
-        Dim frm As New frmImportExport
-        frm.Show()
-        alege(frm).Checked = True
-        frm.btnNext.PerformClick()
-        Assert.Same(frm.pagCaleFisier, frm.tabImportExport.SelectedTab)
-        frm.lblLocatieFisier.Text = fisierImport
-        frm.btnNext.PerformClick()
-        optiuni?.Invoke(frm)
-        Dim mesaje = Dialoguri.Raspunde(Sub() frm.btnNext.PerformClick())
-        frm.Dispose()
-        Return mesaje
+        Using frm As New frmImportExport
+            frm.Show()
+            alege(frm).Checked = True
+            frm.btnNext.PerformClick()
+            Assert.Same(frm.pagCaleFisier, frm.tabImportExport.SelectedTab)
+            frm.lblLocatieFisier.Text = fisierImport
+            frm.btnNext.PerformClick()
+            optiuni?.Invoke(frm)
+            Return Dialoguri.Raspunde(Sub() frm.btnNext.PerformClick())
+        End Using
     End Function
 
     Private Sub StergeSalariati(ParamArray cnp() As String)
@@ -45,7 +44,7 @@ Public Class ImportExportTests
     ' The two employees as the register import leaves them, each with a base contract from 2023.
     Private Sub AdaugaSalariati()
         StergeSalariati(CnpA, CnpB)
-        ist.ExecuteNQ("INSERT INTO Salariat (Id, IdSocietate, Nume, Prenume, Denumire, CNP, idStare) VALUES (13101, 1, 'Vasilescu', 'Ana Maria', 'Vasilescu Ana Maria', '" & CnpA & "', 13001), (13102, 1, 'Marin', 'Dan', 'Marin Dan', '" & CnpB & "', 13001)")
+        ist.ExecuteNQ("INSERT INTO Salariat (Id, IdSocietate, Nume, Prenume, Denumire, CNP, idStare) VALUES (13101, 1, 'Vasilescu', 'Ana Maria', 'Vasilescu Ana Maria', '" & CnpA & "', 11000), (13102, 1, 'Marin', 'Dan', 'Marin Dan', '" & CnpB & "', 11000)")
         ist.ExecuteNQ("INSERT INTO ContractM (Id, IdSalariat, Denumire, DataIni, SalTarifar, IdTipClauzaCM, IdFormaCM, idConditiiMunca, IdTipAsigurat, NormaOre, FunctiaDeBaza) VALUES (13101, 13101, '15/01.01.2023', '2023-01-01', 6000, 61, 1, 1, 1, 8, true), (13102, 13102, '16/01.01.2023', '2023-01-01', 4500, 61, 1, 1, 1, 8, true)")
     End Sub
 

@@ -52,6 +52,12 @@ Public Module Pornire
         ' A stand-in started on a port of its own (stubs/sqlserver/start with SQLSERVER_STANDIN_PORT).
         Dim port = Environment.GetEnvironmentVariable("SQLSERVER_STANDIN_PORT")
         If Not String.IsNullOrEmpty(port) Then ISS.ServerName = "127.0.0.1," & port
+        ' The settings file of the test runs is one for every run on this machine: the database and
+        ' SIGRID as shipped (SIGRID on the program's own server, so no link), whatever a run left.
+        ISS.ServerNameSIGRID = ISS.ServerName
+        ISS.DataBaseNameSIGRID = "SIGRID"
+        ISS.DataBaseName = "CALLARO"
+        Dialoguri.PornestePaza()
         If Not New CALLARO.CALLARO_PUB.isComune().IniAppShared() Then Throw New InvalidOperationException("IniAppShared")
         ' The user frmLogin lets in (LoginApp's OK branch).
         Dim admin = ISS.dtUsers.Select("username='admin'")(0)

@@ -6,13 +6,40 @@ Imports Xunit
 ' (CIF 12345678 and 87654321); the generic variant reads every company, cyvaLin (CIF 5716737) only
 ' the one whose dirfis_cif is the main company's.
 Public Class SigridTests
+    Implements IDisposable
     Private ist As New torvaTia.IST_PUB.Utile
+    ' The employees that only SIGRID holds (the others are data.sql's).
+    Private Const CnpSigrid As String = "'1880410400041', '2950505400010'"
+    Private serverSigrid, bazaSigrid As String
+    Private opAppSigrid, conectat As Boolean
 
-    ' frmOpApp's SIGRID connection: another name for the stand-in, so the link is registered.
+    ' frmOpApp's SIGRID connection: another name for the stand-in, so the link is registered; the
+    ' option row 1 (SIGRID used) as the shipped database has it.
     Private Sub ConecteazaSigrid()
         Pornire.Porneste()
+        serverSigrid = ISS.ServerNameSIGRID
+        bazaSigrid = ISS.DataBaseNameSIGRID
+        opAppSigrid = ISS.opAppSigrid
+        conectat = True
         ISS.ServerNameSIGRID = ISS.ServerName.Replace("127.0.0.1", "localhost")
         ISS.DataBaseNameSIGRID = "SIGRID"
+        ISS.opAppSigrid = True
+    End Sub
+
+    ' Each test leaves the settings and the database as it found them: the rows the syncs wrote go.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not conectat Then Return
+        ist.ExecuteNQ("DELETE FROM Salariat WHERE CNP IN (" & CnpSigrid & ")")
+        For Each t In {"SigOP", "SigLucrari", "SigPartener", "SigFacturaVanzare"}
+            ist.ExecuteNQ("DELETE FROM " & t)
+        Next
+        ist.ExecuteNQ("DELETE FROM MatrixPontaj WHERE Id IN (11001, 11002)")
+        ist.ExecuteNQ("DELETE FROM Users WHERE username IN ('ionescu', 'popa')")
+        ISS.dtUsers.Clear()
+        ist.FillTable(ISS.dtUsers, "", True)
+        ISS.DataBaseNameSIGRID = bazaSigrid
+        ISS.ServerNameSIGRID = serverSigrid
+        ISS.opAppSigrid = opAppSigrid
     End Sub
 
     Private Function Valori(sql As String) As List(Of String)
@@ -34,7 +61,7 @@ Public Class SigridTests
     <Fact>
     Public Sub SalariatiiSiOPGeneric()
         ConecteazaSigrid()
-        ist.ExecuteNQ("DELETE FROM Salariat WHERE Id > 3")
+        ist.ExecuteNQ("DELETE FROM Salariat WHERE CNP IN (" & CnpSigrid & ")")
         ist.ExecuteNQ("DELETE FROM SigOP")
         Dim cl As New isClient.Salarii(12345678)
         Dim nou As Integer
@@ -44,7 +71,7 @@ Public Class SigridTests
         Assert.Contains("1234567890123", mesaje(0))
         Assert.Contains("importate înregistrările a 2", mesaje(1))
         Assert.Equal({"Georgescu/Dan/11000", "Vasilescu/Ana Maria/11000"},
-                     Valori("SELECT Nume, Prenume, idStare FROM Salariat WHERE Id > 3 ORDER BY Nume"))
+                     Valori("SELECT Nume, Prenume, idStare FROM Salariat WHERE CNP IN (" & CnpSigrid & ") ORDER BY Nume"))
         Dialoguri.Raspunde(Sub() nou = cl.SyncSalariti("RO12345678"))
         Assert.Equal(0, nou)
 
@@ -60,7 +87,7 @@ Public Class SigridTests
     <Fact>
     Public Sub SalariatiiSiOPCyvaLinDoarSocietateaPrincipala()
         ConecteazaSigrid()
-        ist.ExecuteNQ("DELETE FROM Salariat WHERE Id > 3")
+        ist.ExecuteNQ("DELETE FROM Salariat WHERE CNP IN (" & CnpSigrid & ")")
         ist.ExecuteNQ("DELETE FROM SigOP")
         Dim cl As New isClient.Salarii(5716737)
         Dim nou, op As Integer
@@ -71,13 +98,13 @@ Public Class SigridTests
         Assert.Equal(1, nou)
         Assert.Equal(1, op)
         Assert.Equal(2, mesaje.Count)
-        Assert.Equal({"Georgescu/1880410400041"}, Valori("SELECT Nume, CNP FROM Salariat WHERE Id > 3"))
+        Assert.Equal({"Georgescu/1880410400041"}, Valori("SELECT Nume, CNP FROM Salariat WHERE CNP IN (" & CnpSigrid & ")"))
         Assert.Equal({"OP-12/RO49AAAA1B31007593840000"}, Valori("SELECT seriePlata, contBancar FROM SigOP"))
     End Sub
 
     ' January 2025 timesheets of Ionescu (not verified, with an old day) and Popa (verified).
     Private Sub PontajeIanuarie()
-        ist.ExecuteNQ("DELETE FROM Salariat WHERE Id > 3")
+        ist.ExecuteNQ("DELETE FROM Salariat WHERE CNP IN (" & CnpSigrid & ")")
         ist.ExecuteNQ("DELETE FROM MatrixPontaj WHERE Data = '2025-01-01'")
         ist.ExecuteNQ("INSERT INTO MatrixPontaj (Id, IdSalariat, Data, Nume, NormaOre, Verificat, z02) VALUES (11001, 1, '2025-01-01', 'Ionescu Maria', 8, 0, '8')")
         ist.ExecuteNQ("INSERT INTO MatrixPontaj (Id, IdSalariat, Data, Nume, NormaOre, Verificat, z06) VALUES (11002, 2, '2025-01-01', 'Popa Andrei', 8, 1, '7')")

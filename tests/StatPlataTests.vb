@@ -37,29 +37,44 @@ Public Class StatPlataTests
     Public Sub StatulLunii_PontajNormatSiLichidare()
         Pornire.Porneste()
         ' A company that does not take its employees from SIGRID.
+        Dim sigrid = ISS.opAppSigrid
         ISS.opAppSigrid = False
         Dim id As Integer
-        Dim mesaje = Dialoguri.Raspunde(
-            Sub()
-                Dim icg = StatNou(New Date(2025, 3, 1), id)
-                Dim frm As New CALLARO.frmFisaStatPlata(id, icg)
-                frm.Show()
-                Application.DoEvents()
-                frm.tab.SelectedTab = frm.pagPontaj
-                frm.btnGenerarePontajBlanck.PerformClick()
-                Assert.Equal(3, frm.icgPontaj.dtGrid.Rows.Count)
-                frm.btnSetOreNormat.PerformClick()
-                frm.tab.SelectedTab = frm.pagLichidare
-                frm.btnGenerareStatLich.PerformClick()
-                frm.Close()
-                icg.FindForm().Close()
-            End Sub)
-        Assert.Contains(mesaje, Function(m) m.Contains("Generat cu succes"))
-        Assert.Contains(mesaje, Function(m) m.Contains("Statul de plată generat cu succes"))
-        ' Popa Andrei, 4500 lei for a full month (2025 rates): CAS 25% = 1125, CASS 10% = 450, CAM 2.25% = 101.25.
-        Dim popa = New isInterog(3917, "CalculStatPlata_IdStatPlata=" & id & " AND CalculStatPlata_IdSalariat=2").ispDataTable.Rows(0)
-        Assert.Equal(1125D, CDec(popa("CalculStatPlata_aCAS")))
-        Assert.Equal(450D, CDec(popa("CalculStatPlata_aCASS")))
-        Assert.Equal(101.25D, CDec(popa("CalculStatPlata_sCAM")))
+        Try
+            Dim mesaje = Dialoguri.Raspunde(
+                Sub()
+                    Dim icg = StatNou(New Date(2025, 3, 1), id)
+                    Dim frm As New CALLARO.frmFisaStatPlata(id, icg)
+                    Try
+                        frm.Show()
+                        Application.DoEvents()
+                        frm.tab.SelectedTab = frm.pagPontaj
+                        frm.btnGenerarePontajBlanck.PerformClick()
+                        ' The three employees of the shipped database (data.sql).
+                        Assert.Equal(3, frm.icgPontaj.dtGrid.Rows.Count)
+                        frm.btnSetOreNormat.PerformClick()
+                        frm.tab.SelectedTab = frm.pagLichidare
+                        frm.btnGenerareStatLich.PerformClick()
+                    Finally
+                        frm.Close()
+                        icg.FindForm().Close()
+                    End Try
+                End Sub)
+            Assert.Contains(mesaje, Function(m) m.Contains("Generat cu succes"))
+            Assert.Contains(mesaje, Function(m) m.Contains("Statul de plată generat cu succes"))
+            ' Popa Andrei, 4500 lei for a full month (2025 rates): CAS 25% = 1125, CASS 10% = 450, CAM 2.25% = 101.25.
+            Dim popa = New isInterog(3917, "CalculStatPlata_IdStatPlata=" & id & " AND CalculStatPlata_IdSalariat=2").ispDataTable.Rows(0)
+            Assert.Equal(1125D, CDec(popa("CalculStatPlata_aCAS")))
+            Assert.Equal(450D, CDec(popa("CalculStatPlata_aCASS")))
+            Assert.Equal(101.25D, CDec(popa("CalculStatPlata_sCAM")))
+        Finally
+            ISS.opAppSigrid = sigrid
+            ' The statement with its timesheet and payroll rows goes, so the database stays as loaded.
+            Dim ist As New IST_PUB.Utile
+            For Each t In {"CalculStatPlata", "MatrixPontaj", "IPV"}
+                ist.ExecuteNQ("DELETE FROM " & t & " WHERE IdStatPlata = " & id)
+            Next
+            ist.ExecuteNQ("DELETE FROM StatePlata WHERE Id = " & id)
+        End Try
     End Sub
 End Class
