@@ -31,11 +31,6 @@ INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
  (132925, 'IstoricPontaj', 'SELECT dbo.MatrixPontaj.Id As MatrixPontaj_Id, dbo.MatrixPontaj.IdSalariat As MatrixPontaj_IdSalariat, dbo.MatrixPontaj.IdStatPlata As MatrixPontaj_IdStatPlata, dbo.MatrixPontaj.Data As MatrixPontaj_Data, dbo.MatrixPontaj.Nume As MatrixPontaj_Nume, dbo.MatrixPontaj.NormaOre As MatrixPontaj_NormaOre, dbo.MatrixPontaj.OreNorm As MatrixPontaj_OreNorm, dbo.MatrixPontaj.OrePont As MatrixPontaj_OrePont, dbo.MatrixPontaj.OreCO As MatrixPontaj_OreCO, dbo.MatrixPontaj.OreCM As MatrixPontaj_OreCM, dbo.Salariat.CNP As Salariati_CNP FROM dbo.MatrixPontaj INNER JOIN dbo.Salariat ON dbo.Salariat.Id = dbo.MatrixPontaj.IdSalariat', 'MatrixPontaj.Id')
 ON CONFLICT (Id) DO NOTHING;
 
--- The certificates' query also gives each row its type's percentage and its initial certificate.
-UPDATE _Interogari SET Valoare = replace(Valoare, ' FROM dbo.ConcediiMedicale',
-  ', dbo.xCMedTipuri.Valoare As xCMedTipuri_Valoare, CMInitial.IdSalariat As CMInitial_IdSalariat, CMInitial.Serie As CMInitial_Serie, CMInitial.Numar As CMInitial_Numar, CMInitial.DataStart As CMInitial_DataStart, CMInitial.DataStop As CMInitial_DataStop, CMInitial.IdBoala As CMInitial_IdBoala, CMInitial.IdTipConcediuMedical As CMInitial_IdTipConcediuMedical, CMInitial.PrimaZiCM As CMInitial_PrimaZiCM'
-  || ' FROM dbo.ConcediiMedicale LEFT OUTER JOIN dbo.xCMedTipuri ON dbo.xCMedTipuri.Id = dbo.ConcediiMedicale.IdTipConcediuMedical LEFT OUTER JOIN dbo.ConcediiMedicale AS CMInitial ON CMInitial.Id = dbo.ConcediiMedicale.IdCertificatInitial')
-WHERE Id = 4054 AND Valoare NOT LIKE '%CMInitial%';
 
 -- The columns of these grids and record editors, shown in query order (a column the program meets
 -- first is hidden until someone shows it). Id = <control>.<query>.<column>, as the program looks it up.

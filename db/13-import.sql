@@ -48,14 +48,7 @@ INSERT INTO Documente (Id, Denumire, DataDoc, idStare, Scadent, IdPartener, IdDe
  (13001, 'Contract furnizare 12/2024', '2024-03-01', 1, '2026-12-31', NULL, 1),
  (13002, 'Factura 345', '2024-04-10', 1, '2026-06-30', NULL, 2);
 
--- Documente is a concept (data.sql): its grids show the document's state and list the processes
--- that leave it, by the concept's table and the start state's position.
-UPDATE _Interogari SET Valoare = 'SELECT dbo._Procese.Id As _Procese_Id, dbo._Procese.Denumire As _Procese_Denumire, dbo._Procese.IdConcept As _Procese_IdConcept, dbo._Procese.IdStareIni As _Procese_IdStareIni, dbo._Procese.IdStareFinal As _Procese_IdStareFinal, dbo._Procese.MethodName As _Procese_MethodName, dbo._Procese.ico As _Procese_ico, dbo._Concepte.Tabel As _Concepte_Tabel, StariIni.Pozitie As StariIni_Pozitie, StariFinal.Pozitie As StariFinal_Pozitie FROM dbo._Procese LEFT OUTER JOIN dbo._Concepte ON dbo._Concepte.Id = dbo._Procese.IdConcept LEFT OUTER JOIN dbo._Stari AS StariIni ON StariIni.Id = dbo._Procese.IdStareIni LEFT OUTER JOIN dbo._Stari AS StariFinal ON StariFinal.Id = dbo._Procese.IdStareFinal'
-WHERE Id = 2 AND Valoare NOT LIKE '%StariIni%';
 
--- The imports add a contract before they set its employee, then find the new row in query 2005:
--- its employee is joined so that a contract without one is listed too.
-UPDATE _Interogari SET Valoare = replace(Valoare, 'INNER JOIN dbo.Salariat ON dbo.Salariat.Id = dbo.ContractM.IdSalariat', 'LEFT OUTER JOIN dbo.Salariat ON dbo.Salariat.Id = dbo.ContractM.IdSalariat') WHERE Id = 2005;
 
 -- The columns of the document grids (main grid, the attachments below it and in frmDocument) and of
 -- frmDocument's record editor, shown in query order. Id = <control>.<query>.<column>.

@@ -121,6 +121,7 @@ Public Class OptiuniTests
     Public Sub ConstructorulDeInterogariSalveazaInterogarea()
         Pornire.Porneste()
         Implementare()
+        Dim sqlInainte = CStr(Scalar("SELECT Valoare FROM _Interogari WHERE Id = 15001"))
         Try
             Using f As New torvaTia.frmSQLBuilder
                 f.Show()
@@ -134,6 +135,16 @@ Public Class OptiuniTests
             Assert.DoesNotContain("Grup", CStr(Scalar("SELECT Valoare FROM _Interogari WHERE Id = 15001")))
             Assert.Equal(2, New torvaTia.isInterog(15001).ispDataTable.Columns.Count)
         Finally
+            ' The query as it was, for the tests after this one.
+            Using cnn As New SqlConnection(ISS.GetCnnStringCALLARO)
+                cnn.Open()
+                Dim cmd As New SqlCommand("UPDATE _Interogari SET Valoare = @v WHERE Id = 15001", cnn)
+                cmd.Parameters.AddWithValue("@v", sqlInainte)
+                cmd.ExecuteNonQuery()
+            End Using
+            Dim dr = ISS.dtInterogari.Rows.Find(15001)
+            dr("Valoare") = sqlInainte
+            dr.AcceptChanges()
             Utilizator()
         End Try
     End Sub
