@@ -15,13 +15,7 @@ INSERT INTO xCMedTipuri (Id, Cod, Denumire, Valoare) VALUES
 CREATE TABLE oCMaa (Id int PRIMARY KEY, idContractM int, Numar varchar(50), Data timestamp(3),
     DataIni timestamp(3), SalTarifar numeric(18,2), Explicatii varchar(200));
 
--- Contract clauses as the contract checks and the leave entitlement read them: 61 base contract,
--- 62 additional act, 63 termination.
-INSERT INTO _Tipuri (Id, Obiect, Tip, Denumire, Pozitie) VALUES
- (61, 'ClauzaCM', 'CB', 'Contract de baza', 1),
- (62, 'ClauzaCM', 'AA', 'Act aditional', 2)
-ON CONFLICT (Id) DO NOTHING;
-UPDATE ContractM SET IdTipClauzaCM = 61 WHERE IdTipClauzaCM = 1;
+-- Contract clauses (61 base contract, 62 additional act, 63 termination) are data.sql's _Tipuri rows.
 
 INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
  (2006, 'ActeAditionale', 'SELECT dbo.oCMaa.Id As oCMaa_Id, dbo.oCMaa.idContractM As oCMaa_idContractM, dbo.oCMaa.Numar As oCMaa_Numar, dbo.oCMaa.Data As oCMaa_Data, dbo.oCMaa.DataIni As oCMaa_DataIni, dbo.oCMaa.SalTarifar As oCMaa_SalTarifar, dbo.oCMaa.Explicatii As oCMaa_Explicatii FROM dbo.oCMaa', 'oCMaa.Id'),
@@ -37,11 +31,6 @@ INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
  (132925, 'IstoricPontaj', 'SELECT dbo.MatrixPontaj.Id As MatrixPontaj_Id, dbo.MatrixPontaj.IdSalariat As MatrixPontaj_IdSalariat, dbo.MatrixPontaj.IdStatPlata As MatrixPontaj_IdStatPlata, dbo.MatrixPontaj.Data As MatrixPontaj_Data, dbo.MatrixPontaj.Nume As MatrixPontaj_Nume, dbo.MatrixPontaj.NormaOre As MatrixPontaj_NormaOre, dbo.MatrixPontaj.OreNorm As MatrixPontaj_OreNorm, dbo.MatrixPontaj.OrePont As MatrixPontaj_OrePont, dbo.MatrixPontaj.OreCO As MatrixPontaj_OreCO, dbo.MatrixPontaj.OreCM As MatrixPontaj_OreCM, dbo.Salariat.CNP As Salariati_CNP FROM dbo.MatrixPontaj INNER JOIN dbo.Salariat ON dbo.Salariat.Id = dbo.MatrixPontaj.IdSalariat', 'MatrixPontaj.Id')
 ON CONFLICT (Id) DO NOTHING;
 
--- The certificates' query also gives each row its type's percentage and its initial certificate.
-UPDATE _Interogari SET Valoare = replace(Valoare, ' FROM dbo.ConcediiMedicale',
-  ', dbo.xCMedTipuri.Valoare As xCMedTipuri_Valoare, CMInitial.IdSalariat As CMInitial_IdSalariat, CMInitial.Serie As CMInitial_Serie, CMInitial.Numar As CMInitial_Numar, CMInitial.DataStart As CMInitial_DataStart, CMInitial.DataStop As CMInitial_DataStop, CMInitial.IdBoala As CMInitial_IdBoala, CMInitial.IdTipConcediuMedical As CMInitial_IdTipConcediuMedical, CMInitial.PrimaZiCM As CMInitial_PrimaZiCM'
-  || ' FROM dbo.ConcediiMedicale LEFT OUTER JOIN dbo.xCMedTipuri ON dbo.xCMedTipuri.Id = dbo.ConcediiMedicale.IdTipConcediuMedical LEFT OUTER JOIN dbo.ConcediiMedicale AS CMInitial ON CMInitial.Id = dbo.ConcediiMedicale.IdCertificatInitial')
-WHERE Id = 4054 AND Valoare NOT LIKE '%CMInitial%';
 
 -- The columns of these grids and record editors, shown in query order (a column the program meets
 -- first is hidden until someone shows it). Id = <control>.<query>.<column>, as the program looks it up.
