@@ -2116,12 +2116,12 @@ Public Class Utile
         sqlCmd.CommandType = CommandType.Text
         sqlCmd.Connection = thisConnection
 
-        ' Id, Value, DOAR_CONTINUT si ColoanaValoare cer valoarea campului; UltimPlusUn urmatorul Id.
-        ' Id da Id-ul liniei gasite, 0 fara linie.
+        ' Value, DOAR_CONTINUT si ColoanaValoare cer valoarea campului, Id Id-ul liniei gasite;
+        ' UltimPlusUn urmatorul Id.
         Dim functie As String = scalar.ToString
-        If scalar = _SelectScalar.Id Then camp = "Id"
         Select Case scalar
-            Case _SelectScalar.Id, _SelectScalar.Value, _SelectScalar.DOAR_CONTINUT, _SelectScalar.ColoanaValoare : functie = ""
+            Case _SelectScalar.Id : functie = "" : camp = "Id"
+            Case _SelectScalar.Value, _SelectScalar.DOAR_CONTINUT, _SelectScalar.ColoanaValoare : functie = ""
             Case _SelectScalar.Suma : functie = "SUM"
             Case _SelectScalar.MaxValue, _SelectScalar.MaxOfColumnValue : functie = "MAX"
             Case _SelectScalar.UltimPlusUn : functie = "1 + MAX"
@@ -2135,9 +2135,9 @@ Public Class Utile
 
         thisConnection.Open()
         Try
-            result = If(sqlCmd.ExecuteScalar(), If(scalar = _SelectScalar.Id, "0", "")).ToString()
-            ' The callers count on from the largest value: an empty column starts them at 0.
-            If result = "" AndAlso scalar = _SelectScalar.MaxOfColumnValue Then result = "0"
+            result = If(sqlCmd.ExecuteScalar(), "").ToString()
+            ' No row (Id) or an empty column (MaxOfColumnValue, which the callers count on from) give 0.
+            If result = "" AndAlso (scalar = _SelectScalar.Id OrElse scalar = _SelectScalar.MaxOfColumnValue) Then result = "0"
         Catch ex As Exception
             thisConnection.Close() '-- daca nu gaseste tabela sau campul - sa nu ramana blocata baza
             Return result
