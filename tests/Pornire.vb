@@ -16,6 +16,9 @@ Imports Xunit
 Public Module Pornire
     Private pornit As Boolean
 
+    ''' <summary>The licence folder of the run (its lic.is holds the first run's demo).</summary>
+    Public FolderLicentaTeste As String
+
     Public Sub Porneste()
         If pornit Then Return
         Dim rc As New seldaza.RagnarChild
@@ -31,6 +34,7 @@ Public Module Pornire
         Dim folderLicenta = seldaza.valloch.Folder
         seldaza.valloch.Folder = Path.Combine(Path.GetTempPath(), "callaro-teste-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(seldaza.valloch.Folder)
+        FolderLicentaTeste = seldaza.valloch.Folder
         Try
             Dim lic As New seldaza.valloch(IntPtr.Zero, Nothing, rc, info)
         Finally

@@ -1566,6 +1566,7 @@ Partial Public Class frmMain
                 Dim frm As New torvaTia.frmTask(strWhere)
                 frmTaskuriVizibil = True
                 frm.ShowDialog()
+                frm.Dispose()
                 frmTaskuriVizibil = False
                 ' Reloads tasks and re-arms the alert after the form closes.
                 ist.FillTableInterogare(ISS.dtTaskuri)

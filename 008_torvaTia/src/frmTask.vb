@@ -56,8 +56,17 @@ Public Class frmTask
             .ispDenInterogare = "Taskuri"
         End With
 
-        ' With no rows left the form is disposed, which closes it.
-        If icgTaskuri.dtGrid.Rows.Count = 0 Then MyBase.Dispose()
+        ' With no rows left the form is closed (a Dispose inside ShowDialog leaves the main window
+        ' disabled under Mono; frmMain.CkTask disposes it).
+        If icgTaskuri.dtGrid.Rows.Count = 0 Then Me.Close() Else PrimaLinieCurenta()
+    End Sub
+
+    ' Mono binds the rows without making one current: the first row becomes current (and selected),
+    ' as on Windows, so that the buttons act on it.
+    Private Sub PrimaLinieCurenta()
+        If icgTaskuri.Grid.CurrentRow Is Nothing AndAlso icgTaskuri.Grid.Rows.Count > 0 Then
+            icgTaskuri.Grid.CurrentCell = icgTaskuri.Grid.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+        End If
     End Sub
 
     Private Sub icgTaskuri_CurrentRowChanged(ByRef dgvRow As System.Windows.Forms.DataGridViewRow) Handles icgTaskuri._CurrentRowChanged
@@ -66,6 +75,7 @@ Public Class frmTask
     End Sub
 
     Private Sub frmTask_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        PrimaLinieCurenta()
         txtDetalii.Text = icgTaskuri.Grid.CurrentRow.Cells("Taskuri_Descriere").Value
         TextBox1.Text = icgTaskuri.Grid.CurrentRow.Cells("Taskuri_Task").Value
         Me.Text = "Taskuri scadente"

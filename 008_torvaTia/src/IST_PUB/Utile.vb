@@ -124,7 +124,8 @@ Public Class Utile
         ZiCurentaFormatUniversal = Data
         _pDataSistem = Data
         DataToTextFrom00 = Data
-        DataToTextFrom033 = Data
+        ' The task form's filter (frmMain.CkTask): due by the date and time now, as tasks are postponed by minutes and hours.
+        DataToTextFrom033 = DataOra
         DataSiOraSQL = DataOra
     End Enum
 

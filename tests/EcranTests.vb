@@ -1,0 +1,331 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports appShared
+Imports torvaTia
+Imports torvaTia.IST_PUB
+Imports Xunit
+
+' The main window from the start (splash, login, frmMain) and the jobs on it: task reminders,
+' printing a grid, the detail and pivot panes, the tree's refresh and methods, About and exit.
+' Needs the SQL Server stand-in (stubs/sqlserver/start) running with the shipped database.
+Public Class EcranTests
+    Private ReadOnly ist As New Utile
+    Private Const Parola As String = "parola-ecran"
+
+    Private Shared Function Camp(Of T)(obj As Object, nume As String) As T
+        Return CType(obj.GetType().GetProperty(nume, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(obj), T)
+    End Function
+
+    Private Shared Sub Apeleaza(obj As Object, metoda As String, ParamArray args() As Object)
+        obj.GetType().GetMethod(metoda, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(obj, args)
+    End Sub
+
+    ''' <summary>Answers the windows a job opens, by their type's name, once each, as a user would.</summary>
+    Private Class Raspunzator
+        Implements IDisposable
+        Public ReadOnly Raspunsuri As New Dictionary(Of String, Action(Of Form))
+        Private ReadOnly tratate As New HashSet(Of Form)
+        Private ReadOnly t As New Timer With {.Interval = 200}
+
+        Public Sub New()
+            AddHandler t.Tick, AddressOf Tick
+            t.Start()
+        End Sub
+
+        Private Sub Tick(sender As Object, e As EventArgs)
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                Dim raspuns As Action(Of Form) = Nothing
+                If f.Visible AndAlso Not tratate.Contains(f) AndAlso Raspunsuri.TryGetValue(f.GetType().Name, raspuns) Then
+                    tratate.Add(f)
+                    raspuns(f)
+                End If
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            t.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>Lets the windows' timers and messages run until cat is true or the time is up.</summary>
+    Private Shared Sub Asteapta(cat As Func(Of Boolean), Optional secunde As Integer = 20)
+        Dim pana = Date.Now.AddSeconds(secunde)
+        Do Until cat() OrElse Date.Now > pana
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Runs job on the main window as the program's start opens it: the splash (it closes itself),
+    ''' IniAppShared, the login of a user of the admin role (answered by r), the window shown. The
+    ''' window is closed at the end (the licence's closing call, the temp folder removed) and the
+    ''' shared state is put back as found.
+    ''' </summary>
+    Private Sub PeFereastraPrincipala(r As Raspunzator, job As Action(Of CALLARO.frmMain))
+        Pornire.Porneste()
+        Dim dr As DataRow = ISS.dtUsers.NewRow
+        dr("Id") = ist.GetNewId("User")
+        dr("username") = "ecran" & dr("Id").ToString
+        dr("NumePrenume") = "Test Ecran"
+        dr("idRol") = 1
+        dr("activ") = True
+        dr("pass") = New isCriptare(dr("Id")).SetData(Parola)
+        ISS.dtUsers.Rows.Add(dr)
+        ist.UpdateDataTable(ISS.dtUsers)
+        Dim idUser As Integer = dr("Id")
+        r.Raspunsuri("frmLogin") =
+            Sub(f)
+                Camp(Of ComboBox)(f, "cmbUser").SelectedValue = idUser
+                Camp(Of TextBox)(f, "txtPass").Text = Parola
+                Camp(Of Button)(f, "OK").PerformClick()
+            End Sub
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Dim folderLicenta = seldaza.valloch.Folder
+        seldaza.valloch.Folder = Pornire.FolderLicentaTeste
+        Dim stare = (ISS.idUser, ISS.UserName, ISS.idRol, ISS.RolName, ISS.userDenumire)
+        Try
+            Using frm As New CALLARO.frmMain
+                Assert.Equal(idUser, ISS.idUser)
+                frm.Show()
+                Application.DoEvents()
+                job(frm)
+                frm.Close()
+            End Using
+        Finally
+            seldaza.valloch.Folder = folderLicenta
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+            Threading.Thread.CurrentThread.CurrentUICulture = cultura
+            ISS.idUser = stare.idUser
+            ISS.UserName = stare.UserName
+            ISS.idRol = stare.idRol
+            ISS.RolName = stare.RolName
+            ISS.userDenumire = stare.userDenumire
+            ISS.AppOnImplementare = False
+            Executa("DELETE FROM Users WHERE Id = @id", ("@id", idUser))
+            Call New CALLARO.CALLARO_PUB.isComune().FillAll()
+        End Try
+    End Sub
+
+    Private Shared Sub Executa(sql As String, ParamArray valori() As (String, Object))
+        Using cnn As New SqlConnection(ISS.GetCnnStringCALLARO), cmd As New SqlCommand(sql, cnn)
+            For Each v In valori
+                cmd.Parameters.AddWithValue(v.Item1, v.Item2)
+            Next
+            cnn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Sub SelecteazaNod(frm As CALLARO.frmMain, id As Integer)
+        Dim arbore = Camp(Of TreeView)(frm, "trvCALLARO")
+        arbore.SelectedNode = arbore.Nodes.Find(id.ToString, True)(0)
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub TaskurileScadenteSeDeschidDinCeasulFerestreiSiSeAmanaSauRezolva()
+        Pornire.Porneste()
+        Dim acum = Date.Now
+        ' Two due tasks (the user's own and one for everyone) and one due in two days.
+        Const Insert As String = "INSERT INTO Taskuri (Id, Task, Descriere, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (@id, @task, @desc, @scadent, 1, 1, @owner)"
+        Executa(Insert, ("@id", 8001), ("@task", "Plata furnizori"), ("@desc", "De facut: plata furnizori"), ("@scadent", acum.AddHours(-1)), ("@owner", -1))
+        Executa(Insert, ("@id", 8002), ("@task", "Raport lunar"), ("@desc", "De facut: raport lunar"), ("@scadent", acum.AddHours(-2)), ("@owner", -1))
+        Executa(Insert, ("@id", 8003), ("@task", "Inventar"), ("@desc", "De facut: inventar"), ("@scadent", acum.AddDays(2)), ("@owner", -1))
+        Dim randuri As New List(Of Integer)
+        Try
+            Using r As New Raspunzator
+                ' The reminder: the first row postponed by the first interval (5 minutes), then
+                ' the one left resolved, which closes the form.
+                r.Raspunsuri("frmTask") =
+                    Sub(f)
+                        Dim grila = Camp(Of isGrid)(f, "icgTaskuri")
+                        randuri.Add(grila.Grid.Rows.Count)
+                        Camp(Of Button)(f, "btnAmanat").PerformClick()
+                        randuri.Add(grila.Grid.Rows.Count)
+                        Camp(Of Button)(f, "btnRezolvat").PerformClick()
+                    End Sub
+                PeFereastraPrincipala(r,
+                    Sub(frm)
+                        Asteapta(Function() randuri.Count = 2 AndAlso Not Application.OpenForms.OfType(Of frmTask).Any())
+                    End Sub)
+            End Using
+            Assert.Equal({2, 1}, randuri)
+            Dim taskuri = ist.GetFilledTable("Taskuri", "Id IN (8001, 8002, 8003)")
+            Dim amanate = taskuri.Select("Deschis = True AND Scadent > #" & acum.ToString("MM/dd/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "#")
+            Dim rezolvate = taskuri.Select("Deschis = False")
+            Assert.Equal(2, amanate.Length)
+            Assert.Single(rezolvate)
+            Assert.Contains(amanate, Function(t) t("Id") = 8003)
+            ' Postponed by 5 minutes from now.
+            Dim amanat = amanate.First(Function(t) t("Id") <> 8003)
+            Assert.InRange(CDate(amanat("Scadent")), acum.AddMinutes(4), Date.Now.AddMinutes(6))
+        Finally
+            Executa("DELETE FROM Taskuri WHERE Id IN (8001, 8002, 8003)")
+            ist.FillTableInterogare(ISS.dtTaskuri)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ImprimareaGrileiArataRandurileVizibileSiSocietatea()
+        Dim tabele As New Dictionary(Of String, DataTable)
+        Dim parametri As String = ""
+        Using r As New Raspunzator
+            ' The preview window: the report's tables as its tabs show them.
+            r.Raspunsuri("Form") =
+                Sub(f)
+                    Dim preview = f.Controls.OfType(Of FastReport.Preview.PreviewControl).Single()
+                    For Each tab As TabPage In preview.Controls.OfType(Of TabControl).Single().TabPages
+                        tabele(tab.Text) = CType(tab.Controls.OfType(Of DataGridView).Single().DataSource, DataTable)
+                    Next
+                    parametri = String.Join(" ", preview.Controls.OfType(Of Label).Select(Function(l) l.Text))
+                    f.Close()
+                End Sub
+            PeFereastraPrincipala(r,
+                Sub(frm)
+                    SelecteazaNod(frm, 8000)
+                    Dim grila = Camp(Of isGrid)(frm, "icgMain")
+                    ' The admin role may update the employees, so it may print them.
+                    Assert.True(grila.btnPrint.Visible)
+                    ' A column hidden (show/hide columns) is not printed.
+                    Dim cnp = CType(grila.Grid.Columns("Salariat_CNP"), isColumn)
+                    cnp.ispVizibil = False
+                    grila.btnPrint.PerformClick()
+                    cnp.ispVizibil = True
+                End Sub)
+        End Using
+        Dim date_ = tabele("bndDate")
+        Assert.Equal({"Dumitru", "Ionescu", "Popa"}, date_.Rows.Cast(Of DataRow).Select(Function(d) d("Nume").ToString).OrderBy(Function(s) s))
+        Assert.False(date_.Columns.Contains("CNP"))
+        Assert.Equal("Exemplu Salarii SRL", tabele("Societati").Rows(0)("Denumire"))
+        Assert.Contains("Salariati si contracte", parametri)
+    End Sub
+
+    <Fact>
+    Public Sub PanoulDeDetaliiSiPivotulNoduluiCuRedenumire()
+        Pornire.Porneste()
+        Dim pivotInitial = ist.GetDataRow("_Noduri", 8000)("TabelPivot")
+        Try
+            Using r As New Raspunzator
+                r.Raspunsuri("frmImput") =
+                    Sub(f)
+                        f.Controls.OfType(Of TextBox).Last().Text = "Maria I."
+                        Camp(Of Button)(f, "btnOK").PerformClick()
+                    End Sub
+                PeFereastraPrincipala(r,
+                    Sub(frm)
+                        SelecteazaNod(frm, 8000)
+                        Dim grila = Camp(Of isGrid)(frm, "icgMain")
+                        Dim detalii = Camp(Of isGrid)(frm, "icgSecondPan")
+                        Assert.False(Camp(Of SplitContainer)(frm, "panGrids").Panel2Collapsed)
+                        ' The detail pane: the contracts of the current employee.
+                        Dim idSalariat = grila.Grid.CurrentRow.Cells("Salariat_Id").Value
+                        Assert.NotEqual(0, detalii.Grid.Rows.Count)
+                        Assert.All(detalii.Grid.Rows.Cast(Of DataGridViewRow), Sub(d) Assert.Equal(idSalariat, d.Cells("ContractM_IdSalariat").Value))
+                        ' The pivot: one row per company, one column per surname, the count.
+                        Dim pivot = Camp(Of DataGridView)(frm, "dgvPivot")
+                        Assert.False(Camp(Of SplitContainer)(frm, "panTree").Panel2Collapsed)
+                        Assert.Equal({"Societate", "Dumitru", "Ionescu", "Popa"}, pivot.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
+                        Assert.Equal("1", pivot.Rows(0).Cells(2).Value.ToString)
+                        ' Rename the Ionescu column through the pane's menu.
+                        pivot.ClearSelection()
+                        pivot.Rows(0).Cells(2).Selected = True
+                        Apeleaza(frm, "FormatPivotTable", Camp(Of ToolStripMenuItem)(frm, "cmnPivRename"))
+                        Assert.Equal("Maria I.", pivot.Columns(2).HeaderText)
+                    End Sub)
+            End Using
+            Assert.Equal("Societate|Dumitru|Maria I.|Popa", ist.GetDataRow("_Noduri", 8000)("TabelPivot").ToString.Split(";")(5))
+        Finally
+            Executa("UPDATE _Noduri SET TabelPivot = @p WHERE Id = 8000", ("@p", pivotInitial))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ReimprospatareaArboreluiSiMetodaUnuiNod()
+        Try
+            Using r As New Raspunzator
+                PeFereastraPrincipala(r,
+                    Sub(frm)
+                        Dim arbore = Camp(Of TreeView)(frm, "trvCALLARO")
+                        Assert.Empty(arbore.Nodes.Find("8001", True))
+                        ' A node added meanwhile (by another user) shows after Refresh Tree.
+                        Executa("INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName) " &
+                                "VALUES (8001, 1, 8001, 1, @den, 'Folder', 'Folder', 0, '', '', false, @met)", ("@den", "Nod nou"), ("@met", "#ImportSalariatiXLS"))
+                        Apeleaza(frm, "RefreshTree")
+                        Assert.Equal("Nod nou", arbore.Nodes.Find("8001", True).Single().Text)
+                        ' Its method (a public member of the main window, named with "#") runs on select.
+                        ' (The mapping form asks whether to import its missing button pictures: No.)
+                        Dialoguri.Raspunde(Sub() SelecteazaNod(frm, 8001), DialogResult.No)
+                        Dim mapare = Application.OpenForms.OfType(Of frmMappingColumns).Single()
+                        mapare.Close()
+                        ' Refresh Data reloads the shared tables.
+                        ISS.dtTaskuri.Clear()
+                        Executa("INSERT INTO Taskuri (Id, Task, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (8004, @t, @s, 0, 1, 1)", ("@t", "Reincarcat"), ("@s", Date.Now.AddDays(3)))
+                        Apeleaza(frm, "RefreshMain")
+                        Assert.NotEmpty(ISS.dtTaskuri.Select("Taskuri_Id = 8004"))
+                    End Sub)
+            End Using
+        Finally
+            Executa("DELETE FROM _Noduri WHERE Id = 8001")
+            Executa("DELETE FROM Taskuri WHERE Id = 8004")
+            ist.FillTableInterogare(ISS.dtTaskuri)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DespreArataVersiuneaSiLicentaIarIesireaInchideLicentaSiStergeTemp()
+        Dim texte As New List(Of String)
+        Dim temp = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "temp")
+        Dim lic As String = Nothing
+        Dim scris As Date
+        Using r As New Raspunzator
+            r.Raspunsuri("AboutCALLARO") =
+                Sub(f)
+                    texte.Add(Camp(Of Label)(f, "vers").Text)
+                    texte.Add(Camp(Of Label)(f, "licență").Text)
+                    texte.Add(ISS.INFO.mesajLicenta)
+                    f.Close()
+                End Sub
+            PeFereastraPrincipala(r,
+                Sub(frm)
+                    Camp(Of ToolStripMenuItem)(frm, "DespreProgramToolStripMenuItem").PerformClick()
+                    ' A document opened from the database leaves its copy in the temp folder.
+                    IO.Directory.CreateDirectory(temp)
+                    IO.File.WriteAllText(IO.Path.Combine(temp, "document.txt"), "x")
+                    lic = IO.Path.Combine(seldaza.valloch.Folder, "lic.is")
+                    scris = IO.File.GetLastWriteTimeUtc(lic)
+                    Threading.Thread.Sleep(1100)
+                End Sub)
+        End Using
+        Dim ver = New Utile().GetAssemblyVersion("CALLARO.exe")
+        Assert.Equal("Version " & ver.ToString, texte(0))
+        Assert.Equal(texte(2), texte(1))
+        Assert.NotEmpty(texte(1))
+        ' Exit: the licence's closing call leaves the last-seen time in lic.is; the temp folder is gone.
+        Assert.True(IO.File.GetLastWriteTimeUtc(lic) > scris)
+        Assert.False(IO.Directory.Exists(temp))
+    End Sub
+
+    <Fact>
+    Public Sub DrepturileRoluluiAscundButoaneleGrilei()
+        Pornire.Porneste()
+        Dim rol = ISS.idRol
+        ISS.idRol = 2
+        Try
+            Using frm As New Form
+                Dim grila As New isGrid
+                frm.Controls.Add(grila)
+                frm.Show()
+                grila.ispIdInterogare = 2020
+                ' The operator role may only view the employees.
+                Assert.True(grila.Grid.Rows.Count > 0)
+                Assert.False(grila.btnAddVizibil)
+                Assert.False(grila.btnEditVizibil)
+                Assert.False(grila.btnDeleteVizibil)
+                Assert.False(grila.btnPrintVizibil)
+            End Using
+        Finally
+            ISS.idRol = rol
+        End Try
+    End Sub
+End Class
