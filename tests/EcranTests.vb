@@ -221,6 +221,7 @@ Public Class EcranTests
                         ' The detail pane: the contracts of the current employee.
                         Dim idSalariat = grila.Grid.CurrentRow.Cells("Salariat_Id").Value
                         Assert.NotEqual(0, detalii.Grid.Rows.Count)
+                        Assert.Contains(detalii.Grid.Columns.Cast(Of DataGridViewColumn), Function(c) c.Visible AndAlso c.Name = "ContractM_Denumire")
                         Assert.All(detalii.Grid.Rows.Cast(Of DataGridViewRow), Sub(d) Assert.Equal(idSalariat, d.Cells("ContractM_IdSalariat").Value))
                         ' The pivot: one row per company, one column per surname, the count.
                         Dim pivot = Camp(Of DataGridView)(frm, "dgvPivot")
@@ -326,6 +327,41 @@ Public Class EcranTests
             End Using
         Finally
             ISS.idRol = rol
+        End Try
+    End Sub
+    <Fact>
+    Public Sub CautareaFiltreazaIarColoanaAscunsaSePastreaza()
+        Pornire.Porneste()
+        Const Insert As String = "INSERT INTO Taskuri (Id, Task, Descriere, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (@id, @task, @desc, @scadent, 0, @user, @user)"
+        Executa(Insert, ("@id", 8005), ("@task", "Inventar magazie"), ("@desc", "anual"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
+        Executa(Insert, ("@id", 8006), ("@task", "Revizie"), ("@desc", "inventar auto"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
+        Executa(Insert, ("@id", 8007), ("@task", "Raport"), ("@desc", "lunar"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
+        Const Coloana As String = "icgMain.503127.Taskuri_Descriere"
+        Try
+            Using frm As New Form
+                Dim grila As New isGrid With {.Name = "icgMain"}
+                frm.Controls.Add(grila)
+                frm.Show()
+                grila.ispWhereInterogare = "Taskuri_idUserOwner =" & ISS.idUser
+                grila.ispIdInterogare = 503127
+                ' The search box: title or description containing the text.
+                Camp(Of ToolStripTextBox)(grila, "txtFind").Text = "inventar"
+                Assert.Equal({8005, 8006}, grila.dvGrid.Cast(Of DataRowView).Select(Function(d) CInt(d("Taskuri_Id"))).OrderBy(Function(i) i))
+                Camp(Of ToolStripButton)(grila, "btnCancelFind").PerformClick()
+                Assert.Equal(3, grila.dvGrid.Count)
+                ' Show/hide columns: the description unticked, then the list closed saves the layout.
+                grila.btnShowColumns.PerformClick()
+                Dim bifa = Camp(Of Panel)(grila, "panShowColumn").Controls.OfType(Of CheckBox).Single(Function(c) c.Name = "Taskuri_Descriere")
+                bifa.Checked = False
+                grila.btnShowColumns.PerformClick()
+                Assert.False(grila.Grid.Columns("Taskuri_Descriere").Visible)
+            End Using
+            Assert.False(CBool(ist.GetFilledTable("_FieldProp", "Id = '" & Coloana & "'").Rows(0)("asVizibil")))
+        Finally
+            Executa("DELETE FROM Taskuri WHERE Id IN (8005, 8006, 8007)")
+            Executa("UPDATE _FieldProp SET asVizibil = @v WHERE Id = @id", ("@v", True), ("@id", Coloana))
+            ISS.dtFieldProp.Rows.Find(Coloana)("asVizibil") = True
+            ISS.dtFieldProp.AcceptChanges()
         End Try
     End Sub
 End Class
