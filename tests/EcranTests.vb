@@ -127,10 +127,10 @@ Public Class EcranTests
     Public Sub TaskurileScadenteSeDeschidDinCeasulFerestreiSiSeAmanaSauRezolva()
         Pornire.Porneste()
         Dim acum = Date.Now
-        ' Two due tasks (the user's own and one for everyone) and one due in two days.
+        ' Two due tasks for everyone (one without a description) and one due in two days.
         Const Insert As String = "INSERT INTO Taskuri (Id, Task, Descriere, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (@id, @task, @desc, @scadent, 1, 1, @owner)"
         Executa(Insert, ("@id", 8001), ("@task", "Plata furnizori"), ("@desc", "De facut: plata furnizori"), ("@scadent", acum.AddHours(-1)), ("@owner", -1))
-        Executa(Insert, ("@id", 8002), ("@task", "Raport lunar"), ("@desc", "De facut: raport lunar"), ("@scadent", acum.AddHours(-2)), ("@owner", -1))
+        Executa(Insert, ("@id", 8002), ("@task", "Raport lunar"), ("@desc", DBNull.Value), ("@scadent", acum.AddHours(-2)), ("@owner", -1))
         Executa(Insert, ("@id", 8003), ("@task", "Inventar"), ("@desc", "De facut: inventar"), ("@scadent", acum.AddDays(2)), ("@owner", -1))
         Dim randuri As New List(Of Integer)
         Try
@@ -330,13 +330,14 @@ Public Class EcranTests
         End Try
     End Sub
     <Fact>
-    Public Sub CautareaFiltreazaIarColoanaAscunsaSePastreaza()
+    Public Sub CautareaFiltreazaIarColoaneleAscunseSiLatimileSePastreaza()
         Pornire.Porneste()
         Const Insert As String = "INSERT INTO Taskuri (Id, Task, Descriere, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (@id, @task, @desc, @scadent, 0, @user, @user)"
         Executa(Insert, ("@id", 8005), ("@task", "Inventar magazie"), ("@desc", "anual"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
         Executa(Insert, ("@id", 8006), ("@task", "Revizie"), ("@desc", "inventar auto"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
         Executa(Insert, ("@id", 8007), ("@task", "Raport"), ("@desc", "lunar"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
         Const Coloana As String = "icgMain.503127.Taskuri_Descriere"
+        Const Latime As String = "icgMain.503127.Taskuri_Task"
         Try
             Using frm As New Form
                 Dim grila As New isGrid With {.Name = "icgMain"}
@@ -355,12 +356,17 @@ Public Class EcranTests
                 bifa.Checked = False
                 grila.btnShowColumns.PerformClick()
                 Assert.False(grila.Grid.Columns("Taskuri_Descriere").Visible)
+                ' A column widened is saved at once.
+                grila.Grid.Columns("Taskuri_Task").Width = 137
             End Using
             Assert.False(CBool(ist.GetFilledTable("_FieldProp", "Id = '" & Coloana & "'").Rows(0)("asVizibil")))
+            Assert.Equal(137, CInt(ist.GetFilledTable("_FieldProp", "Id = '" & Latime & "'").Rows(0)("asWidth")))
         Finally
             Executa("DELETE FROM Taskuri WHERE Id IN (8005, 8006, 8007)")
             Executa("UPDATE _FieldProp SET asVizibil = @v WHERE Id = @id", ("@v", True), ("@id", Coloana))
+            Executa("UPDATE _FieldProp SET asWidth = 100 WHERE Id = @id", ("@id", Latime))
             ISS.dtFieldProp.Rows.Find(Coloana)("asVizibil") = True
+            ISS.dtFieldProp.Rows.Find(Latime)("asWidth") = 100
             ISS.dtFieldProp.AcceptChanges()
         End Try
     End Sub

@@ -69,15 +69,16 @@ Public Class frmTask
         End If
     End Sub
 
+    ' A task without a description (or title) shows an empty box: "&" takes a null cell as "".
     Private Sub icgTaskuri_CurrentRowChanged(ByRef dgvRow As System.Windows.Forms.DataGridViewRow) Handles icgTaskuri._CurrentRowChanged
-        txtDetalii.Text = dgvRow.Cells("Taskuri_Descriere").Value
-        TextBox1.Text = dgvRow.Cells("Taskuri_Task").Value
+        txtDetalii.Text = dgvRow.Cells("Taskuri_Descriere").Value & ""
+        TextBox1.Text = dgvRow.Cells("Taskuri_Task").Value & ""
     End Sub
 
     Private Sub frmTask_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         PrimaLinieCurenta()
-        txtDetalii.Text = icgTaskuri.Grid.CurrentRow.Cells("Taskuri_Descriere").Value
-        TextBox1.Text = icgTaskuri.Grid.CurrentRow.Cells("Taskuri_Task").Value
+        txtDetalii.Text = icgTaskuri.Grid.CurrentRow.Cells("Taskuri_Descriere").Value & ""
+        TextBox1.Text = icgTaskuri.Grid.CurrentRow.Cells("Taskuri_Task").Value & ""
         Me.Text = "Taskuri scadente"
     End Sub
 End Class
