@@ -370,4 +370,36 @@ Public Class EcranTests
             ISS.dtFieldProp.AcceptChanges()
         End Try
     End Sub
+    <Fact>
+    Public Sub CautaSiInlocuiesteInCeluleleSelectateScrieInBaza()
+        Pornire.Porneste()
+        Const Insert As String = "INSERT INTO Taskuri (Id, Task, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (@id, @task, @scadent, 0, @user, @user)"
+        Executa(Insert, ("@id", 8008), ("@task", "Raport lunar vanzari"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
+        Executa(Insert, ("@id", 8009), ("@task", "Raport lunar stocuri"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
+        Try
+            Using r As New Raspunzator, frm As New Form
+                r.Raspunsuri("frmFindReplace") =
+                    Sub(f)
+                        Camp(Of ComboBox)(f, "cmbFind").Text = "lunar"
+                        Camp(Of ComboBox)(f, "cmbReplace").Text = "trimestrial"
+                        Camp(Of Button)(f, "btnOK").PerformClick()
+                    End Sub
+                Dim grila As New isGrid With {.Name = "icgMain"}
+                frm.Controls.Add(grila)
+                frm.Show()
+                grila.ispWhereInterogare = "Taskuri_idUserOwner =" & ISS.idUser
+                grila.ispIdInterogare = 503127
+                ' The title cell of the first task only.
+                grila.Grid.ClearSelection()
+                For Each rand As DataGridViewRow In grila.Grid.Rows
+                    If rand.Cells("Taskuri_Id").Value = 8008 Then rand.Cells("Taskuri_Task").Selected = True
+                Next
+                Camp(Of ToolStripMenuItem)(grila, "cmnFindReplace").PerformClick()
+            End Using
+            Assert.Equal("Raport trimestrial vanzari", ist.GetDataRow("Taskuri", 8008)("Task"))
+            Assert.Equal("Raport lunar stocuri", ist.GetDataRow("Taskuri", 8009)("Task"))
+        Finally
+            Executa("DELETE FROM Taskuri WHERE Id IN (8008, 8009)")
+        End Try
+    End Sub
 End Class
