@@ -25,3 +25,16 @@ CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALI
 ON CONFLICT (Id) DO NOTHING;
 -- The task grid's search box looks in the task's title and description.
 UPDATE _FieldProp SET cmFind = true WHERE Id IN ('icgMain.503127.Taskuri_Task', 'icgMain.503127.Taskuri_Descriere');
+-- The documents' states (concept 1): closing an open document, and reopening it, which only the
+-- admin role may do. A document is closed only with its due date filled in (its column is
+-- mandatory from state position 2; this row comes before 13-import.sql's rows of the same grid).
+INSERT INTO _Procese (Id, Denumire, IdConcept, IdStareIni, IdStareFinal, MethodName, ico) VALUES
+ (8000, 'Inchidere', 1, 1, 5, '', 'Folder'),
+ (8001, 'Redeschidere', 1, 5, 1, '', 'Folder');
+INSERT INTO UserRolKeyProces (Id, IdRol, IdProces) VALUES (8000, 1, 8001);
+INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
+    asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
+    cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
+    asWidth, ispObligatoriuStare) VALUES
+ ('icgMain.649856.Documente_Scadent', 'icgMain', 649856, 'Documente_Scadent', 'Scadent', 0, 50, '', 0,
+  'Verdana; 8pt', -16777216, -1, true, '4', false, false, false, false, 0, 0, 0, 0, ' -1', '', '', 120, 2);

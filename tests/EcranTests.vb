@@ -402,4 +402,47 @@ Public Class EcranTests
             Executa("DELETE FROM Taskuri WHERE Id IN (8008, 8009)")
         End Try
     End Sub
+    <Fact>
+    Public Sub StarileDocumentuluiCuDrepturiSiColoaneObligatorii()
+        Pornire.Porneste()
+        Const Insert As String = "INSERT INTO Documente (Id, Denumire, idStare, Scadent, DataDoc) VALUES (@id, @den, 1, @scadent, @data)"
+        Executa(Insert, ("@id", 8010), ("@den", "Contract fara scadenta"), ("@scadent", DBNull.Value), ("@data", Today))
+        Executa(Insert, ("@id", 8011), ("@den", "Factura 8011"), ("@scadent", Today.AddDays(30)), ("@data", Today))
+        Dim rol = ISS.idRol
+        Try
+            Using frm As New Form
+                Dim grila As New isGrid With {.Name = "icgMain"}
+                frm.Controls.Add(grila)
+                frm.Show()
+                grila.ispWhereInterogare = "Documente_Id >= 8010"
+                grila.ispIdInterogare = 649856
+                Dim stari = Camp(Of ToolStripSplitButton)(grila, "btnProcese")
+                Dim proces = Function(id As Integer, denumire As String) As String()
+                                 For Each rand As DataGridViewRow In grila.Grid.Rows
+                                     If rand.Cells("Documente_Id").Value = id Then grila.Grid.CurrentCell = rand.Cells("Documente_Denumire")
+                                 Next
+                                 Application.DoEvents()
+                                 Dim item = stari.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = denumire)
+                                 Return Dialoguri.Raspunde(Sub() item.PerformClick(), DialogResult.OK).ToArray
+                             End Function
+                Dim stare = Function(id As Integer) CInt(ist.GetDataRow("Documente", id)("idStare"))
+                ' Closing needs the due date.
+                Assert.Contains("Scadent", String.Join(" ", proces(8010, "Inchidere")))
+                Assert.Equal(1, stare(8010))
+                Assert.Empty(proces(8011, "Inchidere"))
+                Assert.Equal(5, stare(8011))
+                Assert.Equal("2.Inchis", stari.Text)
+                ' Reopening is the admin role's: the operator is refused.
+                ISS.idRol = 2
+                Assert.Contains("nu poate fi apelat", String.Join(" ", proces(8011, "Redeschidere")))
+                Assert.Equal(5, stare(8011))
+                ISS.idRol = rol
+                Assert.Empty(proces(8011, "Redeschidere"))
+                Assert.Equal(1, stare(8011))
+            End Using
+        Finally
+            ISS.idRol = rol
+            Executa("DELETE FROM Documente WHERE Id IN (8010, 8011)")
+        End Try
+    End Sub
 End Class
