@@ -38,3 +38,31 @@ INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLa
     asWidth, ispObligatoriuStare) VALUES
  ('icgMain.649856.Documente_Scadent', 'icgMain', 649856, 'Documente_Scadent', 'Scadent', 0, 50, '', 0,
   'Verdana; 8pt', -16777216, -1, true, '4', false, false, false, false, 0, 0, 0, 0, ' -1', '', '', 120, 2);
+
+-- The register of documents numbered by series: a document type (obTip) names its series in Serii,
+-- whose counter is a row of SeriiSiruri (Valoare = the next number to give, Data = the last date
+-- given, Gap = the numbers kept free on each day skipped).
+CREATE TABLE Registratura (Id int PRIMARY KEY, Denumire varchar(200), obData timestamp(3), obSimb varchar(50),
+    obIcon varchar(200), obTip varchar(20));
+CREATE TABLE Serii (Id varchar(20) PRIMARY KEY, IdSir int, Lungime int, SimbolFirst boolean, Simbol varchar(20),
+    icon varchar(200));
+CREATE TABLE SeriiSiruri (Id int PRIMARY KEY, Valoare int, Data timestamp(3), Gap int);
+INSERT INTO SeriiSiruri (Id, Valoare, Data, Gap) VALUES (8000, 1, '2025-01-01', 0);
+INSERT INTO Serii (Id, IdSir, Lungime, SimbolFirst, Simbol, icon) VALUES ('FACT', 8000, 4, true, 'F', 'Folder');
+INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
+ (8000, 'Registratura', 'SELECT dbo.Registratura.Id As Registratura_Id, dbo.Registratura.Denumire As Registratura_Denumire, dbo.Registratura.obData As Registratura_obData, dbo.Registratura.obSimb As Registratura_obSimb, dbo.Registratura.obIcon As Registratura_obIcon, dbo.Registratura.obTip As Registratura_obTip FROM dbo.Registratura', 'Registratura.Id');
+-- The register's folder with the invoices' list (its filter gives new rows their type).
+INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName) VALUES
+ (8002, 1, 8002, 1, 'Registratura', 'Folder', 'Folder', 0, '', '', true, ''),
+ (8003, 8002, 1, 2, 'Facturi', 'Folder', 'Folder', 8000, 'Registratura_obTip = ''FACT''', '', false, '');
+INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
+    asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
+    cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
+    asWidth)
+SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], regexp_replace(c.m[1], '^_?[^_]+_', ''), 0, 50, '', 0,
+    'Verdana; 8pt', -16777216, -1, c.m[1] NOT LIKE '%\_Id' ESCAPE '\', (c.n - 1)::text, false, false, false, false,
+    0, 0, 0, 0, ' -1', '', '', 100
+FROM (VALUES ('icgMain', 8000)) AS g(grid, qid)
+JOIN _Interogari q ON q.Id = g.qid
+CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
+ON CONFLICT (Id) DO NOTHING;

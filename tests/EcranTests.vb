@@ -445,4 +445,36 @@ Public Class EcranTests
             Executa("DELETE FROM Documente WHERE Id IN (8010, 8011)")
         End Try
     End Sub
+    <Fact>
+    Public Sub DocumenteleNoiDinRegistraturaPrimescNumereleSeriei()
+        Pornire.Porneste()
+        Dim simboluri As New List(Of String)
+        Dim iduri As New List(Of Integer)
+        Try
+            Using frm As New Form
+                Dim grila As New isGrid With {.Name = "icgMain"}
+                frm.Controls.Add(grila)
+                frm.Show()
+                ' The invoices' list of the register: new rows are of type FACT.
+                grila.ispWhereInterogare = "Registratura_obTip = 'FACT'"
+                grila.ispIdInterogare = 8000
+                For Each denumire In {"Factura client A", "Factura client B"}
+                    grila.InsertGrid()
+                    grila.drAdded("Registratura_Denumire") = denumire
+                    iduri.Add(grila.drAdded("Registratura_Id"))
+                    simboluri.Add(grila.drAdded("Registratura_obSimb"))
+                    grila.UpdateGrid(False)
+                Next
+            End Using
+            ' The counter holds the next number: the two given are the two before it.
+            Dim urmator = CInt(ist.GetDataRow("SELECT * FROM SeriiSiruri WHERE Id = 8000")("Valoare"))
+            Assert.Equal({"F" & (urmator - 2).ToString("0000"), "F" & (urmator - 1).ToString("0000")}, simboluri)
+            Assert.Equal(simboluri(1), ist.GetDataRow("Registratura", iduri(1))("obSimb"))
+        Finally
+            For Each id In iduri
+                Executa("DELETE FROM Registratura WHERE Id = @id", ("@id", id))
+            Next
+            Executa("UPDATE SeriiSiruri SET Valoare = Valoare - @n WHERE Id = 8000", ("@n", iduri.Count))
+        End Try
+    End Sub
 End Class
