@@ -66,3 +66,26 @@ FROM (VALUES ('icgMain', 8000)) AS g(grid, qid)
 JOIN _Interogari q ON q.Id = g.qid
 CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
 ON CONFLICT (Id) DO NOTHING;
+
+-- The task grid's editors: the due time (date and hour picker), the open flag (toggled), the
+-- description (memo box) and the owner picked from the users' list, which writes the owner's Id and
+-- name into the row.
+INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
+ (8001, 'UtilizatoriLista', 'SELECT dbo.Users.Id As Users_Id, dbo.Users.username As Users_username, dbo.Users.NumePrenume As Users_NumePrenume FROM dbo.Users', 'Users.Id');
+INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
+    asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
+    cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
+    asWidth)
+SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], regexp_replace(c.m[1], '^_?[^_]+_', ''), 0, 50, '', 0,
+    'Verdana; 8pt', -16777216, -1, true, (c.n - 1)::text, false, false, false, false,
+    0, 0, 0, 0, ' -1', '', '', 100
+FROM (VALUES ('icgLista', 8001)) AS g(grid, qid)
+JOIN _Interogari q ON q.Id = g.qid
+CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
+ON CONFLICT (Id) DO NOTHING;
+UPDATE _FieldProp SET cmModImput = 6 WHERE Id = 'icgMain.503127.Taskuri_Scadent';
+UPDATE _FieldProp SET cmModImput = 8 WHERE Id = 'icgMain.503127.Taskuri_Deschis';
+UPDATE _FieldProp SET cmModImput = 13 WHERE Id = 'icgMain.503127.Taskuri_Descriere';
+UPDATE _FieldProp SET cmModImput = 3, cmCodImput = '8001',
+    cmStrImput = 'uTaskuri_idUserOwner=Users_Id;dUsers1_NumePrenume=Users_NumePrenume'
+    WHERE Id = 'icgMain.503127.Users1_NumePrenume';

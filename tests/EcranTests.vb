@@ -477,4 +477,52 @@ Public Class EcranTests
             Executa("UPDATE SeriiSiruri SET Valoare = Valoare - @n WHERE Id = 8000", ("@n", iduri.Count))
         End Try
     End Sub
+    <Fact>
+    Public Sub EditoareleColoanelorScriuValorileAlese()
+        Pornire.Porneste()
+        Executa("INSERT INTO Taskuri (Id, Task, Descriere, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (8012, @t, @d, @s, 1, @u, @u)",
+                ("@t", "Editoare"), ("@d", "veche"), ("@s", Today.AddDays(3)), ("@u", ISS.idUser))
+        Dim admin As Integer = ISS.dtUsers.Select("username='admin'")(0)("Id")
+        Dim scadent = Today.AddDays(5).AddHours(14)
+        Try
+            Using r As New Raspunzator, frm As New Form
+                ' The users' list: the admin's row picked.
+                r.Raspunsuri("frmAddFromList") =
+                    Sub(f)
+                        Dim lista = Camp(Of isGrid)(f, "icgLista")
+                        Dim rand = lista.Grid.Rows.Cast(Of DataGridViewRow).Single(Function(d) d.Cells("Users_Id").Value = admin)
+                        lista.Grid.CurrentCell = rand.Cells("Users_NumePrenume")
+                        Camp(Of Button)(f, "btnOK").PerformClick()
+                    End Sub
+                Dim grila As New isGrid With {.Name = "icgMain"}
+                frm.Controls.Add(grila)
+                frm.Show()
+                grila.ispWhereInterogare = "Taskuri_Id = 8012"
+                grila.ispIdInterogare = 503127
+                grila.btnEdit.PerformClick()
+                Dim rand0 = grila.Grid.Rows(0)
+                Dim editeaza = Sub(coloana As String)
+                                   grila.Grid.CurrentCell = rand0.Cells(coloana)
+                                   Application.DoEvents()
+                                   grila.SetImput()
+                               End Sub
+                editeaza("Taskuri_Deschis")
+                editeaza("Taskuri_Descriere")
+                Camp(Of RichTextBox)(grila, "txtMemoText").Text = "noua descriere"
+                editeaza("Users1_NumePrenume")
+                editeaza("Taskuri_Scadent")
+                Dim data = grila.Controls.OfType(Of isImputDataOra).Single()
+                data.Value = scadent
+                Apeleaza(data, "calendar_KeyDown", data, New KeyEventArgs(Keys.Enter))
+                grila.UpdateGrid(False)
+            End Using
+            Dim task = ist.GetDataRow("Taskuri", 8012)
+            Assert.False(CBool(task("Deschis")))
+            Assert.Equal("noua descriere", task("Descriere"))
+            Assert.Equal(admin, CInt(task("idUserOwner")))
+            Assert.Equal(scadent, CDate(task("Scadent")))
+        Finally
+            Executa("DELETE FROM Taskuri WHERE Id = 8012")
+        End Try
+    End Sub
 End Class

@@ -40,7 +40,7 @@ Partial Class isImputDataOra
         Me.dtpk.Font = New System.Drawing.Font("Verdana", 20.0!, System.Drawing.FontStyle.Bold)
         Me.dtpk.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.dtpk.Location = New System.Drawing.Point(0, 0)
-        Me.dtpk.MaxDate = New Date(2020, 12, 31, 0, 0, 0, 0)
+        Me.dtpk.MaxDate = New Date(9998, 12, 31, 0, 0, 0, 0) ' was 2020-12-31, which refuses every date since
         Me.dtpk.MinDate = New Date(2013, 1, 1, 0, 0, 0, 0)
         Me.dtpk.Name = "dtpk"
         Me.dtpk.Size = New System.Drawing.Size(566, 40)
@@ -52,7 +52,7 @@ Partial Class isImputDataOra
         Me.calendar.Font = New System.Drawing.Font("Verdana", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
         Me.calendar.ForeColor = System.Drawing.SystemColors.MenuHighlight
         Me.calendar.Location = New System.Drawing.Point(0, 40)
-        Me.calendar.MaxDate = New Date(2020, 12, 31, 0, 0, 0, 0)
+        Me.calendar.MaxDate = New Date(9998, 12, 31, 0, 0, 0, 0) ' was 2020-12-31, as dtpk's
         Me.calendar.MaxSelectionCount = 1
         Me.calendar.MinDate = New Date(2013, 1, 1, 0, 0, 0, 0)
         Me.calendar.Name = "calendar"
