@@ -343,7 +343,7 @@ Public Class EcranTests
                 Dim grila As New isGrid With {.Name = "icgMain"}
                 frm.Controls.Add(grila)
                 frm.Show()
-                grila.ispWhereInterogare = "Taskuri_idUserOwner =" & ISS.idUser
+                grila.ispWhereInterogare = "Taskuri_Id IN (8005, 8006, 8007)"
                 grila.ispIdInterogare = 503127
                 ' The search box: title or description containing the text.
                 Camp(Of ToolStripTextBox)(grila, "txtFind").Text = "inventar"
@@ -480,7 +480,8 @@ Public Class EcranTests
     <Fact>
     Public Sub EditoareleColoanelorScriuValorileAlese()
         Pornire.Porneste()
-        Executa("INSERT INTO Taskuri (Id, Task, Descriere, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (8012, @t, @d, @s, 1, @u, @u)",
+        ' A task for everyone (owner -1), open.
+        Executa("INSERT INTO Taskuri (Id, Task, Descriere, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (8012, @t, @d, @s, 1, @u, -1)",
                 ("@t", "Editoare"), ("@d", "veche"), ("@s", Today.AddDays(3)), ("@u", ISS.idUser))
         Dim admin As Integer = ISS.dtUsers.Select("username='admin'")(0)("Id")
         Dim scadent = Today.AddDays(5).AddHours(14)
