@@ -526,4 +526,38 @@ Public Class EcranTests
             Executa("DELETE FROM Taskuri WHERE Id = 8012")
         End Try
     End Sub
+    <Fact>
+    Public Sub FereastraIsiPastreazaMarimeaIntreDeschideri()
+        Pornire.Porneste()
+        Dim deschide = Function() New CALLARO.frmDocument(13001, Nothing)
+        Try
+            ' The first opening records the window's place and size; a later one keeps what the
+            ' user left.
+            Using f = deschide()
+                f.Show()
+                f.Close()
+            End Using
+            Dim marime As Size
+            Using f = deschide()
+                f.Show()
+                f.WindowState = FormWindowState.Normal
+                f.Size = New Size(700, 500)
+                Application.DoEvents()
+                ' (The form keeps its margin around the record's panel, so the height may grow.)
+                marime = f.Size
+                f.Close()
+            End Using
+            Assert.Equal(700, marime.Width)
+            Dim rand = ist.GetFilledTable("_FormProp", "Id = 'frmDocument'").Rows(0)
+            Assert.Equal({marime.Width, marime.Height}, {CInt(rand("W")), CInt(rand("H"))})
+            Using f = deschide()
+                Assert.Equal(marime, f.Size)
+            End Using
+        Finally
+            Executa("DELETE FROM _FormProp WHERE Id = 'frmDocument'")
+            Dim dr = ISS.dtFormProp.Rows.Find("frmDocument")
+            If dr IsNot Nothing Then ISS.dtFormProp.Rows.Remove(dr)
+            ISS.dtFormProp.AcceptChanges()
+        End Try
+    End Sub
 End Class
