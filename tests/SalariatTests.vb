@@ -106,6 +106,30 @@ Public Class SalariatTests
     End Sub
 
     <Fact>
+    Public Sub GenerareAvansCOScrieAvansurileLunilorConcediului()
+        Sterge("SalCO", 2)
+        Sterge("SalAvansOcazional", 2)
+        Sterge("SalVenituriIstoric", 2)
+        ' 30 June - 4 July 2025: 1 working day in June (20 working days), 4 in July (23); a CFS row beside it.
+        ist.InsertSQL("SalCO", {"Id", "IdSalariat", "idObiectTipuri", "DataIni", "DataFinal", "nrZileCalen", "nrZileLucr"},
+                      {"9201", "2", "1", "2025.06.30", "2025.07.04", "5", "5"})
+        ist.InsertSQL("SalCO", {"Id", "IdSalariat", "idObiectTipuri", "DataIni", "DataFinal", "nrZileCalen", "nrZileLucr"},
+                      {"9202", "2", "2", "2025.08.04", "2025.08.08", "5", "5"})
+        Dim frm = DeschideFisa(2)
+        frm.tab.SelectedTab = frm.pagCO
+        Dim mesaje = Dialoguri.Raspunde(Sub() frm.btnGenerareAvansCO.PerformClick())
+        Assert.Contains(" - 1 zile incepand cu 30", String.Join(" ", mesaje))
+        Dim dt = ist.GetTableFromSelect("SELECT IdTip, Data, Valoare, Detalii FROM SalAvansOcazional WHERE IdSalariat=2 ORDER BY Data")
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal(110, CInt(dt.Rows(0)("IdTip")))         ' the _Tipuri row of the CO advance
+        Assert.Equal(225D, CDec(dt.Rows(0)("Valoare")))      ' 4500 / 20 x 1
+        Assert.Equal(783D, CDec(dt.Rows(1)("Valoare")))      ' 4500 / 23 x 4
+        Assert.Equal(New Date(2025, 7, 1), CDate(dt.Rows(1)("Data")))
+        Assert.Equal("Avans CO - 4 din 5 zile", dt.Rows(1)("Detalii"))
+        Inchide(frm)
+    End Sub
+
+    <Fact>
     Public Sub RaportulSalariatuluiArataDateleAngajatului()
         Dim frm = DeschideFisa(3)
         Dim rap As New CALLARO.frmFastReport(frm.icgParinte.Grid.CurrentRow)

@@ -432,7 +432,9 @@ Partial Class isGrid
             Return bara.Visible
         End Get
         Set(ByVal Value As Boolean)
-            bara.Visible = Value
+            ' As Windows Forms does: a value equal to what the bar shows now (False while the form
+            ' is still hidden, as in InitializeComponent) leaves the bar's own state as it is.
+            If bara.Visible <> Value Then bara.Visible = Value
         End Set
     End Property
 

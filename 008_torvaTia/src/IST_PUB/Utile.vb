@@ -2117,14 +2117,14 @@ Public Class Utile
         sqlCmd.Connection = thisConnection
 
         ' Value, DOAR_CONTINUT si ColoanaValoare cer valoarea campului, Id Id-ul liniei gasite;
-        ' UltimPlusUn urmatorul Id.
+        ' UltimPlusUn ultimul Id, la care apelantul adauga unu pentru o linie noua (Id-ul unei linii cautate ramane al ei).
         Dim functie As String = scalar.ToString
         Select Case scalar
             Case _SelectScalar.Id : functie = "" : camp = "Id"
             Case _SelectScalar.Value, _SelectScalar.DOAR_CONTINUT, _SelectScalar.ColoanaValoare : functie = ""
             Case _SelectScalar.Suma : functie = "SUM"
             Case _SelectScalar.MaxValue, _SelectScalar.MaxOfColumnValue : functie = "MAX"
-            Case _SelectScalar.UltimPlusUn : functie = "1 + MAX"
+            Case _SelectScalar.UltimPlusUn : functie = "MAX"
         End Select
         If conditiaWHERE = "" Then
             sqlCmd.CommandText = "SELECT " & functie & " (" & camp & ") FROM " & tabel
