@@ -130,6 +130,42 @@ Public Class SalariatTests
     End Sub
 
     <Fact>
+    Public Sub FisaContractuluiSalvezaUnActAditional()
+        ist.executeScalar("DELETE FROM oCMaa WHERE idContractM=3")
+        Pornire.Porneste()
+        ' The contracts' grid of the main window (query 2005) and the form of its contract 3.
+        Dim icgMain As New torvaTia.isGrid With {.Name = "icgMain"}
+        Dim gazda As New Form
+        gazda.Controls.Add(icgMain)
+        gazda.Show()
+        icgMain.ispIdInterogare = 2005
+        icgMain.Grid.CurrentCell = icgMain.Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("ContractM_Id").Value = 3).Cells("ContractM_Denumire")
+        Dim frm As New CALLARO.frmFisaContractM(icgMain.IdLinie, icgMain)
+        frm.Show()
+        frm.tab.SelectedTab = frm.pagGenerale
+        frm.tab.SelectedTab = frm.pagActeAditionale
+        ' The page is bound on the form's timer tick after the selection.
+        For i = 1 To 100
+            Application.DoEvents()
+            If frm.icgCMaa.ispIdInterogare = 2006 Then Exit For
+            Threading.Thread.Sleep(20)
+        Next
+        Dim icg = frm.icgCMaa
+        icg.InsertGrid()
+        Dim rand = icg.dtGrid.Rows.Find(icg.arrModifRows(0))
+        rand("oCMaa_Numar") = "AA-7"
+        rand("oCMaa_DataIni") = New Date(2026, 1, 1)
+        rand("oCMaa_SalTarifar") = 4300
+        icg.UpdateGrid(True)
+        Dim dt = ist.GetTableFromSelect("SELECT idContractM, SalTarifar FROM oCMaa WHERE Numar='AA-7'")
+        Assert.Equal(3, CInt(dt.Rows(0)("idContractM")))
+        Assert.Equal(4300D, CDec(dt.Rows(0)("SalTarifar")))
+        frm.Close()
+        frm.Dispose()
+        gazda.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub RaportulSalariatuluiArataDateleAngajatului()
         Dim frm = DeschideFisa(3)
         Dim rap As New CALLARO.frmFastReport(frm.icgParinte.Grid.CurrentRow)
