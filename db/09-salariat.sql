@@ -60,3 +60,9 @@ CREATE VIEW SalariatFisa AS
            c.DataFinal, c.SalTarifar, c.NormaOre, c.ZileCO, d.Denumire AS Departament
     FROM Salariat s LEFT JOIN ContractM c ON c.IdSalariat = s.Id AND c.IdTipClauzaCM < 63
     LEFT JOIN Departamente d ON d.Id = c.idDepartament;
+
+-- The employees' reports from the employees' list (frmMain.PrintRapoarte on the "Salariati" node's
+-- toolbar); its picture a blank placeholder (a grey square).
+INSERT INTO _NoduriBTN (Id, IdNod, Pozitie, tipItem, ico, MethodName, ToolTip, Aliniere) VALUES
+ (9001, 4, 1, 1, 'Rapoarte', '#PrintRapoarte', 'Rapoarte salariati', 1);
+INSERT INTO _Icons (Id, ico, icoimage) VALUES (9001, 'Rapoarte', decode('89504e470d0a1a0a0000000d49484452000000100000001008000000003a98a0bd0000000467414d410000b18f0bfc6105000000206348524d00007a26000080840000fa00000080e8000075300000ea6000003a98000017709cba513c00000002624b474400ff878fccbf0000000774494d4507ea0c0f122e13768350ff000000254944415418d3634c6040052c0cde28fcad2c0c0cac48fcdf0c4c683a86b2000bc35654010058bb033bc1f2337b0000002574455874646174653a63726561746500323032362d31322d31355431383a34363a31392b30303a3030b1b863030000002574455874646174653a6d6f6469667900323032362d31322d31355431383a34363a31392b30303a3030c0e5dbbf0000000049454e44ae426082', 'hex'));

@@ -168,8 +168,10 @@ Public Class SalariatTests
     <Fact>
     Public Sub RaportulSalariatuluiArataDateleAngajatului()
         Dim frm = DeschideFisa(3)
-        Dim rap As New CALLARO.frmFastReport(frm.icgParinte.Grid.CurrentRow)
-        rap.Show()
+        ' The file's report button, on the contracts page's toolbar.
+        frm.tab.SelectedTab = frm.pagCMunca
+        frm.btnRaport.PerformClick()
+        Dim rap = Application.OpenForms.OfType(Of CALLARO.frmFastReport)().Single()
         Assert.Null(rap.trvMain.Nodes("nod_rsp"))
         rap.trvMain.SelectedNode = rap.trvMain.Nodes("nod_rsal").Nodes("rsalFisaAngajat")
         Dim pagina = rap.tabMain.TabPages.Cast(Of TabPage).Last()
