@@ -762,6 +762,8 @@ Public Class Utile
         Dim baraSursa As ToolStrip = item(0).GetCurrentParent
 
         For Each stsi As ToolStripItem In item
+            ' Scos intai din bara lui, cum face Windows Forms la Add (Mono il lasa si acolo, ascuns cu ea).
+            If stsi.Owner IsNot Nothing Then stsi.Owner.Items.Remove(stsi)
             baraDestinatie.Items.Add(stsi)
             stsi.Visible = True
         Next
@@ -785,6 +787,7 @@ Public Class Utile
 
 
         For Each stsi As ToolStripItem In items
+            baraSursa.Items.Remove(stsi)
             baraDestinatie.Items.Add(stsi)
             stsi.Visible = True
         Next
