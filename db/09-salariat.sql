@@ -18,6 +18,7 @@ CREATE TABLE oCMaa (Id int PRIMARY KEY, idContractM int, Numar varchar(50), Data
 -- Contract clauses (61 base contract, 62 additional act, 63 termination) are data.sql's _Tipuri rows.
 
 INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
+ (9002, 'TipuriCMedicale', 'SELECT dbo.xCMedTipuri.Id As xCMedTipuri_Id, dbo.xCMedTipuri.Cod As xCMedTipuri_Cod, dbo.xCMedTipuri.Denumire As xCMedTipuri_Denumire, dbo.xCMedTipuri.Valoare As xCMedTipuri_Valoare FROM dbo.xCMedTipuri', 'xCMedTipuri.Id'),
  (2006, 'ActeAditionale', 'SELECT dbo.oCMaa.Id As oCMaa_Id, dbo.oCMaa.idContractM As oCMaa_idContractM, dbo.oCMaa.Numar As oCMaa_Numar, dbo.oCMaa.Data As oCMaa_Data, dbo.oCMaa.DataIni As oCMaa_DataIni, dbo.oCMaa.SalTarifar As oCMaa_SalTarifar, dbo.oCMaa.Explicatii As oCMaa_Explicatii FROM dbo.oCMaa', 'oCMaa.Id'),
  (3947, 'PersoaneIntretinere', 'SELECT dbo.SalariatPersoaneIntretinere.Id As SalariatPersoaneIntretinere_Id, dbo.SalariatPersoaneIntretinere.IdSalariat As SalariatPersoaneIntretinere_IdSalariat, dbo.SalariatPersoaneIntretinere.Nume As SalariatPersoaneIntretinere_Nume, dbo.SalariatPersoaneIntretinere.CNP As SalariatPersoaneIntretinere_CNP, dbo.SalariatPersoaneIntretinere.DataStart As SalariatPersoaneIntretinere_DataStart, dbo.SalariatPersoaneIntretinere.DataStop As SalariatPersoaneIntretinere_DataStop, dbo.SalariatPersoaneIntretinere.DeducereCopilElev As SalariatPersoaneIntretinere_DeducereCopilElev FROM dbo.SalariatPersoaneIntretinere', 'SalariatPersoaneIntretinere.Id'),
  (9001, 'SalariatRetinereDatorii', 'SELECT dbo.SalariatRetinereDatorii.Id As SalariatRetinereDatorii_Id, dbo.SalariatRetinereDatorii.IdSalariat As SalariatRetinereDatorii_IdSalariat, dbo.SalariatRetinereDatorii.IdDatorie As SalariatRetinereDatorii_IdDatorie, dbo.SalariatRetinereDatorii.Data As SalariatRetinereDatorii_Data, dbo.SalariatRetinereDatorii.Valoare As SalariatRetinereDatorii_Valoare, dbo.SalariatRetinereDatorii.Explicatii As SalariatRetinereDatorii_Explicatii FROM dbo.SalariatRetinereDatorii', 'SalariatRetinereDatorii.Id'),
@@ -48,10 +49,15 @@ FROM (VALUES ('icgMain', 2020), ('icgMain', 2005), ('icgMain', 4054), ('iciFisa'
              ('icgCMunca', 2005), ('IcgPersoaneIntretinere', 3947), ('isgRetinere', 9001), ('IcgVenSup', 3977),
              ('icgDiurna', 4000), ('icgTichete', 112833), ('IcgCMedicale', 4054), ('IcgVenit6', 4063),
              ('IcgIstoricPontaj', 132925), ('icgCO', 82334), ('icgCoDrepturi', 145262),
-             ('icgAvansOcazional', 755552), ('icgCMaa', 2006)) AS g(grid, qid)
+             ('icgAvansOcazional', 755552), ('icgCMaa', 2006), ('icgLista', 9002)) AS g(grid, qid)
 JOIN _Interogari q ON q.Id = g.qid
 CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
 ON CONFLICT (Id) DO NOTHING;
+-- A certificate's type is picked from the list of types (double click on the cell while editing),
+-- which also brings the type's percentage into the row, so the save computes its indemnity.
+UPDATE _FieldProp SET cmModImput = 3, cmCodImput = '9002',
+    cmStrImput = 'uConcediiMedicale_IdTipConcediuMedical=xCMedTipuri_Id;dxCMedTipuri_Valoare=xCMedTipuri_Valoare'
+WHERE Id = 'IcgCMedicale.4054.ConcediiMedicale_IdTipConcediuMedical';
 
 -- The employees' reports (frmFastReport) read the company, the employee with the contract and these
 -- tables through the view below.
@@ -66,3 +72,24 @@ CREATE VIEW SalariatFisa AS
 INSERT INTO _NoduriBTN (Id, IdNod, Pozitie, tipItem, ico, MethodName, ToolTip, Aliniere) VALUES
  (9001, 4, 1, 1, 'Rapoarte', '#PrintRapoarte', 'Rapoarte salariati', 1);
 INSERT INTO _Icons (Id, ico, icoimage) VALUES (9001, 'Rapoarte', decode('89504e470d0a1a0a0000000d49484452000000100000001008000000003a98a0bd0000000467414d410000b18f0bfc6105000000206348524d00007a26000080840000fa00000080e8000075300000ea6000003a98000017709cba513c00000002624b474400ff878fccbf0000000774494d4507ea0c0f122e13768350ff000000254944415418d3634c6040052c0cde28fcad2c0c0cac48fcdf0c4c683a86b2000bc35654010058bb033bc1f2337b0000002574455874646174653a63726561746500323032362d31322d31355431383a34363a31392b30303a3030b1b863030000002574455874646174653a6d6f6469667900323032362d31322d31355431383a34363a31392b30303a3030c0e5dbbf0000000049454e44ae426082', 'hex'));
+
+-- The toolbars of the employee file's and the contract form's grids. A grid met for the first time
+-- keeps what its controls show at that moment, and a page's grid is first met while the page is
+-- still hidden (TabControl raises Selected before it shows the page), so every button would be
+-- stored hidden; these rows are the grids' shipped look: the add/edit/delete/save/columns buttons.
+INSERT INTO _GridProp (Id, PropName, icGridName, ParentName, ispIdInterogare, Valoare)
+SELECT 9100 + row_number() OVER (ORDER BY g.n, p.n) - 1, p.prop, g.grid, g.form, g.qid, p.val
+FROM (VALUES (1, 'icgCMunca', 'frmFisaSalariat', 2005), (2, 'IcgPersoaneIntretinere', 'frmFisaSalariat', 3947),
+             (3, 'isgRetinere', 'frmFisaSalariat', 9001), (4, 'IcgVenSup', 'frmFisaSalariat', 3977),
+             (5, 'icgDiurna', 'frmFisaSalariat', 4000), (6, 'icgTichete', 'frmFisaSalariat', 112833),
+             (7, 'IcgCMedicale', 'frmFisaSalariat', 4054), (8, 'IcgVenit6', 'frmFisaSalariat', 4063),
+             (9, 'IcgIstoricPontaj', 'frmFisaSalariat', 132925), (10, 'icgCO', 'frmFisaSalariat', 82334),
+             (11, 'icgCoDrepturi', 'frmFisaSalariat', 145262), (12, 'icgAvansOcazional', 'frmFisaSalariat', 755552),
+             (13, 'icgCMaa', 'frmFisaContractM', 2006)) AS g(n, grid, form, qid)
+CROSS JOIN (VALUES (1, 'ispSqlTop', '100'), (2, 'DenumireTabel', 'Denumirea Tabelului'), (3, 'isGridEditabil', 'True'),
+             (4, 'BaraSusVizibil', 'True'), (5, 'btnAddVizibil', 'True'), (6, 'btnEditVizibil', 'True'),
+             (7, 'btnDeleteVizibil', 'True'), (8, 'btnPrintVizibil', 'False'), (9, 'txtFindVizibil', 'False'),
+             (10, 'btnShowColumnsVizibil', 'True'), (11, 'BaraJosVizibil', 'False'), (12, 'BaraJosCountVizibil', 'False'),
+             (13, 'BaraJosSortVizibil', 'False'), (14, 'LabelButoaneVizibil', 'True'), (15, 'RowHeight', '25'),
+             (16, 'BtnFiltruShow', 'True')) AS p(n, prop, val)
+ON CONFLICT (Id) DO NOTHING;
