@@ -17,6 +17,7 @@ Partial Class frmFisaContractM
         Me.tabMain.Controls.Add(Me.pagActeAditionale)
         Me.tabMain.Size = New System.Drawing.Size(714, 369)
         Me.tabMain.Controls.SetChildIndex(Me.pagActeAditionale, 0)
+        Me.tabMain.Controls.SetChildIndex(Me.pagGenerale, 0)
         '
         'pagActeAditionale
         '
