@@ -78,6 +78,20 @@ Public Class SalariatTests
     End Sub
 
     <Fact>
+    Public Sub CertificatInContinuareFaraInitialEsteInvalid()
+        Sterge("ConcediiMedicale", 3)
+        ' Not initial, and no initial certificate named: the user's slip the check reports.
+        ist.InsertSQL("ConcediiMedicale", {"Id", "IdSalariat", "Serie", "Numar", "DataEmitere", "DataStart", "DataStop", "NumarZile", "IdTipConcediuMedical", "IdBoala", "IdCertificatInitial", "Initial", "CasaAsigurari", "Valid"},
+                      {"9301", "3", "CCMAM", "301", "2025.04.07", "2025.04.07", "2025.04.09", "3", "1", "1", "0", "False", "CASMB", "1"})
+        Dim frm = DeschideFisa(3)
+        frm.tab.SelectedTab = frm.pagCMedicale
+        Dim rand = frm.IcgCMedicale.Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("ConcediiMedicale_Id").Value = 9301)
+        Assert.False(frm.VerificareCMedicale(rand))
+        Assert.Equal(0, CInt(ist.executeScalar("SELECT Valid FROM ConcediiMedicale WHERE Id=9301")))
+        Inchide(frm)
+    End Sub
+
+    <Fact>
     Public Sub SalvareaConcediuluiRecalculeazaDrepturileCO()
         Sterge("SalCO", 2)
         Sterge("SalCoDrepturi", 2)

@@ -247,7 +247,8 @@ Public Class frmFisaSalariat
             AddToMessageCMed("Pentru codul ""10 – Reducerea cu 1/4 a duratei normale de lucru"" trebuie completată rubrica ""Avizul medicului expert"" numarul şi data avizului dat de medicul expert al asigurărilor sociale. Totodata, se vor mentiona şi numele, prenumele şi codul de parafa al medicului expert care a avizat.")
             Valid = False
         End If
-        ValidareStagiu(Valid, IdTipCM, rW)
+        ' A continuation without its initial certificate has no first day, so no stage to check.
+        If Not IsDBNull(rW("ConcediiMedicale_PrimaZiCM").Value) Then ValidareStagiu(Valid, IdTipCM, rW)
 
         If PrimaZiCM > dataStart Then
             If (dataStop.Subtract(PrimaZiCM).Days >= 90) AndAlso (NrAvizMedic = "") Then
