@@ -3,6 +3,7 @@ Imports appShared
 Imports CALLARO
 Imports torvaTia.IST_PUB
 Imports Xunit
+Imports System.Windows.Forms
 
 ''' <summary>
 ''' The import wizard (toolbar "Import" → frmImportExport) run through its pages on the files of
@@ -17,6 +18,39 @@ Public Class ImportExportTests
 
     Public Shared Function Fisier(nume As String) As String
         Return Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "tests", "date", nume))
+    End Function
+
+    ''' <summary>
+    ''' Runs job and answers the file dialog it opens as a user does: types cale in the dialog's
+    ''' file name box and presses Open.
+    ''' </summary>
+    Public Shared Sub AlegeFisier(job As Action, cale As String)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub() RaspundeDialog(t, cale)
+        t.Start()
+        Try
+            job()
+        Finally
+            t.Dispose()
+        End Try
+    End Sub
+
+    Private Shared Sub RaspundeDialog(t As Timer, cale As String)
+        Dim dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal AndAlso f.GetType().FullName.Contains("CommonDialog"))
+        If dialog Is Nothing Then Return
+        t.Stop()
+        Dim nume = Descendenti(dialog).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+        nume.Text = cale
+        Descendenti(dialog).OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
+    End Sub
+
+    Private Shared Iterator Function Descendenti(c As Control) As IEnumerable(Of Control)
+        For Each k As Control In c.Controls
+            Yield k
+            For Each d In Descendenti(k)
+                Yield d
+            Next
+        Next
     End Function
 
     ''' <summary>Runs the wizard as a user does: type, file, Next, then "Start import" on the option page.</summary>
@@ -155,6 +189,91 @@ Public Class ImportExportTests
             Assert.Equal(750D, CDec(v.Rows(1)("Valoare")))
         Finally
             StergeSalariati(CnpA, CnpB)
+        End Try
+    End Sub
+
+    ' The column-mapping import (#ImportSalariatiXLS → frmMappingColumns): a project on
+    ' SalariatiMapare.xlsx mapped onto Salariat, saved, opened again in a new window, transferred.
+    <Fact>
+    Public Sub MapareColoane_ProiectSalvatRedeschisSiTransferat()
+        Pornire.Porneste()
+        Dim nume = "TestMapare" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim folder = ISS.FolderGarneTo_Date & "\CALLARO\Import\" & nume
+        Const Cnp = "'1900101123450', '2910202123451'"
+        ist.ExecuteNQ("DELETE FROM Salariat WHERE CNP IN (" & Cnp & ")")
+        Try
+            ' The form asks to import its missing Excel picture: No keeps the placeholder.
+            Dim frm As torvaTia.frmMappingColumns = Nothing
+            Dialoguri.Raspunde(Sub()
+                                   frm = New torvaTia.frmMappingColumns
+                                   frm.Show()
+                               End Sub, DialogResult.No)
+            frm.btnAddNewPrj.PerformClick()
+            AlegeFisier(Sub() frm.btnBrowse.PerformClick(), Fisier("SalariatiMapare.xlsx"))
+            ' A project without a name is refused.
+            Assert.Contains("denumiți proiectul", Assert.Single(Dialoguri.Raspunde(Sub() frm.btnSavePrj.PerformClick())))
+            frm.txtNumeProiect.Text = nume
+            Assert.Contains("Import finalizat", Assert.Single(Dialoguri.Raspunde(Sub() frm.btnSavePrj.PerformClick())))
+
+            frm.btnAddTabelMapping.PerformClick()
+            Dim tabele = CType(frm.dgvTabeleMapping.DataSource, DataTable)
+            tabele.Rows(0)("db") = "Salariat"
+            tabele.Rows(0)("src") = "Table1"
+            frm.tabMain.SelectedTab = frm.pagColMapp
+            frm.cmbColumnsMapping.SelectedIndex = 0
+            For Each m In {"Id GetId NP", "Nume Split(0) NP", "Prenume Split(1) NP", "Denumire = NP", "CNP = CNP", "IdSocietate = IdSocietate", "idStare = Stare"}
+                frm.btnAddTabelMapping.PerformClick()
+                Dim v = CType(frm.dgvColumnsMapping.DataSource, DataView)
+                Dim r = v(v.Count - 1)
+                r("dbCol") = m.Split(" "c)(0)
+                r("relatie") = m.Split(" "c)(1)
+                r("srcCol") = m.Split(" "c)(2)
+            Next
+            ' The transfer waits for the mapping to be saved.
+            Assert.Equal("Salvează!", Assert.Single(Dialoguri.Raspunde(Sub() frm.btnTransfer.PerformClick())))
+            Assert.Contains("Import finalizat", Assert.Single(Dialoguri.Raspunde(Sub() frm.btnSavePrj.PerformClick())))
+            frm.Close()
+
+            Dim frm2 As torvaTia.frmMappingColumns = Nothing
+            Dialoguri.Raspunde(Sub()
+                                   frm2 = New torvaTia.frmMappingColumns
+                                   frm2.Show()
+                               End Sub, DialogResult.No)
+            AlegeFisier(Sub() frm2.btnOpenPrj.PerformClick(), folder & "\OpenFldrPath")
+            Assert.Equal(nume, frm2.txtNumeProiect.Text)
+            Assert.Equal("SalariatiMapare.xlsx", frm2.lblNumeFisiere.Text)
+            Assert.Equal("ok", Assert.Single(Dialoguri.Raspunde(Sub() frm2.btnTransfer.PerformClick())))
+            frm2.Close()
+
+            Dim sal = ist.GetTableFromSelect("SELECT Id, Nume, Prenume, Denumire, IdSocietate, idStare FROM Salariat WHERE CNP IN (" & Cnp & ") ORDER BY CNP")
+            Assert.Equal({"POPESCU/ION VASILE/POPESCU ION VASILE/1/11000", "DUMITRESCU/ELENA/DUMITRESCU ELENA/1/11000"},
+                         sal.Rows.Cast(Of DataRow).Select(Function(r) String.Join("/", r("Nume"), r("Prenume"), r("Denumire"), r("IdSocietate"), r("idStare"))).ToArray())
+            Assert.NotEqual(sal.Rows(0)("Id"), sal.Rows(1)("Id"))
+        Finally
+            ist.ExecuteNQ("DELETE FROM Salariat WHERE CNP IN (" & Cnp & ")")
+            If Directory.Exists(folder) Then Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    ' An image imported into _Icons from frmOpApp's add-images button, then found by its name.
+    <Fact>
+    Public Sub ImagineImportataInIcons()
+        Pornire.Porneste()
+        Dim cale = Fisier("SiglaFirma.png")
+        ist.ExecuteNQ("DELETE FROM _Icons WHERE ico = 'SiglaFirma.png'")
+        Try
+            Using f As New CALLARO.frmOpApp(Nothing)
+                f.Show()
+                Dim buton = CType(f.GetType().GetField("_btnAddImages", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), ToolStripButton)
+                AlegeFisier(Sub() buton.PerformClick(), cale)
+                Assert.Single(f.icgImagini.Tabel.Select("_Icons_ico = 'SiglaFirma.png'"))
+                f.Close()
+            End Using
+            Dim img = ist.GetImageSql("SiglaFirma.png")
+            Assert.Equal(Drawing.Image.FromFile(cale).Size, img.Size)
+        Finally
+            ist.ExecuteNQ("DELETE FROM _Icons WHERE ico = 'SiglaFirma.png'")
+            ist.FillTableInterogare(ISS.dtIcons)
         End Try
     End Sub
 End Class

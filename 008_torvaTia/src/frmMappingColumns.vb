@@ -516,6 +516,9 @@ Public Class frmMappingColumns
         ' Rows can only be added once DgvColoaneBinding has enabled the grid.
         e.Row("db") = cmbColumnsMapping.Text.Replace(" >>", "").Split(" ")(1).Trim
         e.Row("relatie") = "="
+        ' Mono's grid raises no RowsAdded for rows added through its data source: the new mapping
+        ' marks the project unsaved here.
+        btnSavePrj.Enabled = True
     End Sub
 
 

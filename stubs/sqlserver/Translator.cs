@@ -3,7 +3,8 @@
 // `[srv].[db].dbo.t` and `[db].dbo.t` become `db.t` and `dbo.t` becomes `t`. Bracketed names become
 // quoted lower-case names, N'..' becomes '..', LIKE becomes ILIKE (SQL Server compares without case),
 // ISNULL becomes coalesce, nvarchar(max)/ntext become text, CAST(.. AS BIT) becomes boolean and
-// COLLATE clauses are dropped. String +, boolean = integer, YEAR() etc. are PostgreSQL objects made
+// COLLATE clauses are dropped, INFORMATION_SCHEMA.TABLES lists the current database's tables only.
+// String +, boolean = integer, YEAR() etc. are PostgreSQL objects made
 // by setup.sql. Every name the statement spells is remembered so that result columns get back the
 // statement's spelling (PostgreSQL folds unquoted names to lower case).
 using System.Text;
@@ -141,6 +142,16 @@ static class Translator
                             outp.RemoveRange(sig[^4], sig[^2] - sig[^4]);
                         i = nx;
                         continue;
+                    }
+                    if (Is(tok, "INFORMATION_SCHEMA") && next?.Text == "." && Next(t, nx) is int tb && tb >= 0 && Is(t[tb], "TABLES"))
+                    {
+                        // SQL Server lists the current database's tables, spelled as created.
+                        var spelled = string.Join(", ", Program.SchemaNames.Select(kv => "('" + kv.Key.Replace("'", "''") + "', '" + kv.Value.Replace("'", "''") + "')"));
+                        outp.Add(new Tok(K.Ident, "(SELECT t.table_catalog, t.table_schema, coalesce(n.s, t.table_name::text) AS table_name, t.table_type FROM information_schema.tables t"
+                            + (spelled == "" ? "" : " LEFT JOIN (VALUES " + spelled + ") AS n(l, s) ON n.l = t.table_name::text")
+                            + (spelled == "" ? " CROSS JOIN (SELECT NULL::text AS s) n" : "") + " WHERE t.table_schema = current_schema()) AS tables"));
+                        i = tb;
+                        break;
                     }
                     if (tok.Kind == K.QIdent) { outp.Add(new Tok(K.QIdent, Quote(tok.Name), tok.Name)); break; }
                     string w = tok.Name.ToUpperInvariant();
