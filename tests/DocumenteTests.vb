@@ -1,10 +1,13 @@
 Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
 Imports torvaTia.IST_PUB
 Imports Xunit
 
 ''' <summary>
-''' A file attached to a document (frmMain.AddDoc / frmDocument's add button, below their file
-''' dialog) is stored in DocAtasate and opened again from a temporary copy.
+''' A document of the register opened from its grid (frmDocument): its attachments listed at once, a
+''' file attached with the form's add button (stored in DocAtasate) and opened again with a double
+''' click, from a temporary copy.
 ''' </summary>
 Public Class DocumenteTests
     <Fact>
@@ -12,18 +15,51 @@ Public Class DocumenteTests
         Pornire.Porneste()
         Dim ist As New Utile
         Dim fisier = ImportExportTests.Fisier("AnexaContract.txt")
+        ' The row frmMain.AddDoc adds for the document before its file dialog.
         Dim id = ist.GetNewId("DocAtasate")
         ist.ExecuteNQ("INSERT INTO DocAtasate (Id, codDoc, Data) VALUES (" & id & ", 13001, '2025-01-10')")
+        Dim temp = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "temp")
+        Dim inainte = If(Directory.Exists(temp), Directory.GetFiles(temp), {})
+        Dim deschis As String = Nothing
         Try
-            Assert.True(ist.InsertFileToSQL("DocAtasate", id, fisier, False))
-            Assert.Equal("AnexaContract.txt", ist.GetTableFromSelect("SELECT FileName FROM DocAtasate WHERE Id = " & id).Rows(0)(0))
-
-            Dim temp = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "temp")
-            Dim inainte = If(Directory.Exists(temp), Directory.GetFiles(temp), {})
-            ' Opening the copy needs the desktop's opener, which a test machine may lack (its message is answered).
-            Dialoguri.Raspunde(Sub() ist.OpenFileFromSql("DocAtasate", id))
+            ' The register's grid on the Documente node, as frmMain shows it.
+            Using gazda As New Form, registru As New torvaTia.isGrid With {.Name = "icgMain"}
+            gazda.Controls.Add(registru)
+            gazda.Show()
+            registru.ispIdInterogare = 649856
+            Using f As New CALLARO.frmDocument(13001, registru)
+                f.Show()
+                For i = 1 To 50
+                    Application.DoEvents()
+                Next
+                Assert.Equal(1, f.icgDoc.Tabel.Select("DocAtasate_Id = " & id).Length)
+                f.icgDoc.Grid.CurrentCell = f.icgDoc.Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("DocAtasate_Id").Value) = id).Cells("DocAtasate_FileName")
+                ImportExportTests.AlegeFisier(Sub() f.btnAddDoc.PerformClick(), fisier)
+                Assert.Equal("AnexaContract.txt", f.icgDoc.Tabel.Select("DocAtasate_Id = " & id)(0)("DocAtasate_FileName"))
+                ' A double click opens it: its copy goes to the desktop's opener (tests/date/deschidere's
+                ' stand-in, which writes the path down).
+                Dim cale = Environment.GetEnvironmentVariable("PATH")
+                Dim jurnal = Path.GetTempFileName()
+                Environment.SetEnvironmentVariable("PATH", ImportExportTests.Fisier("deschidere") & ":" & cale)
+                Environment.SetEnvironmentVariable("XDG_OPEN_JURNAL", jurnal)
+                Try
+                    Dim mesaje = Dialoguri.Raspunde(Sub() f.icgDoc.Grid.GetType().GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.icgDoc.Grid, {EventArgs.Empty}))
+                    Assert.Empty(mesaje)
+                    Dim limita = Date.Now.AddSeconds(10)
+                    While New FileInfo(jurnal).Length = 0 AndAlso Date.Now < limita
+                        Threading.Thread.Sleep(100)
+                    End While
+                Finally
+                    Environment.SetEnvironmentVariable("PATH", cale)
+                End Try
+                deschis = File.ReadAllText(jurnal).Trim()
+                File.Delete(jurnal)
+                f.Close()
+            End Using
+            End Using
             Dim copie = Assert.Single(Directory.GetFiles(temp).Except(inainte))
             Assert.EndsWith("AnexaContract.txt", copie)
+            Assert.Equal(copie, deschis)
             Assert.Equal(File.ReadAllBytes(fisier), File.ReadAllBytes(copie))
             File.Delete(copie)
         Finally

@@ -58,6 +58,15 @@ Public Class frmDocument
         t.Stop()
     End Sub
 
+    ''' <summary>
+    ''' The tab selected when the form opens raises no Selected event: it is set up here.
+    ''' </summary>
+    Private Sub frmDocument_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        crrTabPageName = tab.SelectedTab.Name
+        t.Interval = 5
+        t.Start()
+    End Sub
+
     Private Sub icgDoc__DubluClick(ByVal drGrid As System.Data.DataRow, ByRef Cancel As Boolean) Handles icgDoc._DubluClick
         ist.OpenFileFromSql("DocAtasate", CInt(drGrid("DocAtasate_Id")))
     End Sub

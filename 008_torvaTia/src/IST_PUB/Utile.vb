@@ -1525,7 +1525,13 @@ Public Class Utile
             fs.Close()
 
             ' deschiderea fisierului cu aplicatia default a sistemului pentru tipul de fisier
-            Process.Start(filePath)
+            ' (Mono's shell execute only runs executables: elsewhere than Windows the desktop's
+            ' opener, xdg-open, gets the file)
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                Process.Start("xdg-open", """" & filePath & """")
+            Else
+                Process.Start(filePath)
+            End If
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
