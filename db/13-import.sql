@@ -50,18 +50,23 @@ INSERT INTO Documente (Id, Denumire, DataDoc, idStare, Scadent, IdPartener, IdDe
 
 
 
--- The columns of the document grids (main grid, the attachments below it and in frmDocument) and of
--- frmDocument's record editor, shown in query order. Id = <control>.<query>.<column>.
+-- The columns of the document grids (main grid, the attachments below it and in frmDocument), of
+-- frmDocument's record editor and of frmOpApp's images, shown in query order. Id = <control>.<query>.<column>.
 INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
     asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
     cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
     asWidth)
-SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], split_part(c.m[1], '_', 2), 0,
+SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], split_part(ltrim(c.m[1], '_'), '_', 2), 0,
     CASE WHEN g.grid = 'iciFisa' THEN 130 ELSE 50 END, '', 0, 'Verdana; 8pt', -16777216, -1, true,
     CASE WHEN g.grid = 'iciFisa' THEN ((c.n - 1) / 18 * 360) || ' ' || ((c.n - 1) % 18 * 26)
          ELSE (c.n - 1)::text END, false, false, false,
     false, 0, 0, 0, 0, ' -1', '', '', CASE WHEN g.grid = 'iciFisa' THEN 200 ELSE 120 END
-FROM (VALUES ('icgMain', 649856), ('iciFisa', 649856), ('icgSecondPan', 649984), ('icgDoc', 649984)) AS g(grid, qid)
+FROM (VALUES ('icgMain', 649856), ('iciFisa', 649856), ('icgSecondPan', 649984), ('icgDoc', 649984),
+    ('icgImagini', 6)) AS g(grid, qid)
 JOIN _Interogari q ON q.Id = g.qid
 CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
 ON CONFLICT (Id) DO NOTHING;
+
+-- frmOpApp's images grid shows its top bar, which holds the add-images button (the designer hides it).
+INSERT INTO _GridProp (Id, PropName, icGridName, ParentName, ispIdInterogare, Valoare) VALUES
+ (13001, 'BaraSusVizibil', 'icgImagini', 'frmOpApp', 6, 'True');
