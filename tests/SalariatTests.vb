@@ -78,6 +78,20 @@ Public Class SalariatTests
     End Sub
 
     <Fact>
+    Public Sub CertificatInContinuareFaraInitialEsteInvalid()
+        Sterge("ConcediiMedicale", 3)
+        ' Not initial, and no initial certificate named: the user's slip the check reports.
+        ist.InsertSQL("ConcediiMedicale", {"Id", "IdSalariat", "Serie", "Numar", "DataEmitere", "DataStart", "DataStop", "NumarZile", "IdTipConcediuMedical", "IdBoala", "IdCertificatInitial", "Initial", "CasaAsigurari", "Valid"},
+                      {"9301", "3", "CCMAM", "301", "2025.04.07", "2025.04.07", "2025.04.09", "3", "1", "1", "0", "False", "CASMB", "1"})
+        Dim frm = DeschideFisa(3)
+        frm.tab.SelectedTab = frm.pagCMedicale
+        Dim rand = frm.IcgCMedicale.Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("ConcediiMedicale_Id").Value = 9301)
+        Assert.False(frm.VerificareCMedicale(rand))
+        Assert.Equal(0, CInt(ist.executeScalar("SELECT Valid FROM ConcediiMedicale WHERE Id=9301")))
+        Inchide(frm)
+    End Sub
+
+    <Fact>
     Public Sub SalvareaConcediuluiRecalculeazaDrepturileCO()
         Sterge("SalCO", 2)
         Sterge("SalCoDrepturi", 2)
@@ -106,10 +120,72 @@ Public Class SalariatTests
     End Sub
 
     <Fact>
+    Public Sub GenerareAvansCOScrieAvansurileLunilorConcediului()
+        Sterge("SalCO", 2)
+        Sterge("SalAvansOcazional", 2)
+        Sterge("SalVenituriIstoric", 2)
+        ' 30 June - 4 July 2025: 1 working day in June (20 working days), 4 in July (23); a CFS row beside it.
+        ist.InsertSQL("SalCO", {"Id", "IdSalariat", "idObiectTipuri", "DataIni", "DataFinal", "nrZileCalen", "nrZileLucr"},
+                      {"9201", "2", "1", "2025.06.30", "2025.07.04", "5", "5"})
+        ist.InsertSQL("SalCO", {"Id", "IdSalariat", "idObiectTipuri", "DataIni", "DataFinal", "nrZileCalen", "nrZileLucr"},
+                      {"9202", "2", "2", "2025.08.04", "2025.08.08", "5", "5"})
+        Dim frm = DeschideFisa(2)
+        frm.tab.SelectedTab = frm.pagCO
+        Dim mesaje = Dialoguri.Raspunde(Sub() frm.btnGenerareAvansCO.PerformClick())
+        Assert.Contains(" - 1 zile incepand cu 30", String.Join(" ", mesaje))
+        Dim dt = ist.GetTableFromSelect("SELECT IdTip, Data, Valoare, Detalii FROM SalAvansOcazional WHERE IdSalariat=2 ORDER BY Data")
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal(110, CInt(dt.Rows(0)("IdTip")))         ' the _Tipuri row of the CO advance
+        Assert.Equal(225D, CDec(dt.Rows(0)("Valoare")))      ' 4500 / 20 x 1
+        Assert.Equal(783D, CDec(dt.Rows(1)("Valoare")))      ' 4500 / 23 x 4
+        Assert.Equal(New Date(2025, 7, 1), CDate(dt.Rows(1)("Data")))
+        Assert.Equal("Avans CO - 4 din 5 zile", dt.Rows(1)("Detalii"))
+        Inchide(frm)
+    End Sub
+
+    <Fact>
+    Public Sub FisaContractuluiSalvezaUnActAditional()
+        ist.executeScalar("DELETE FROM oCMaa WHERE idContractM=3")
+        Pornire.Porneste()
+        ' The contracts' grid of the main window (query 2005) and the form of its contract 3.
+        Dim icgMain As New torvaTia.isGrid With {.Name = "icgMain"}
+        Dim gazda As New Form
+        gazda.Controls.Add(icgMain)
+        gazda.Show()
+        icgMain.ispIdInterogare = 2005
+        icgMain.Grid.CurrentCell = icgMain.Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("ContractM_Id").Value = 3).Cells("ContractM_Denumire")
+        Dim frm As New CALLARO.frmFisaContractM(icgMain.IdLinie, icgMain)
+        frm.Show()
+        frm.tab.SelectedTab = frm.pagGenerale
+        frm.tab.SelectedTab = frm.pagActeAditionale
+        ' The page is bound on the form's timer tick after the selection.
+        For i = 1 To 100
+            Application.DoEvents()
+            If frm.icgCMaa.ispIdInterogare = 2006 Then Exit For
+            Threading.Thread.Sleep(20)
+        Next
+        Dim icg = frm.icgCMaa
+        icg.InsertGrid()
+        Dim rand = icg.dtGrid.Rows.Find(icg.arrModifRows(0))
+        rand("oCMaa_Numar") = "AA-7"
+        rand("oCMaa_DataIni") = New Date(2026, 1, 1)
+        rand("oCMaa_SalTarifar") = 4300
+        icg.UpdateGrid(True)
+        Dim dt = ist.GetTableFromSelect("SELECT idContractM, SalTarifar FROM oCMaa WHERE Numar='AA-7'")
+        Assert.Equal(3, CInt(dt.Rows(0)("idContractM")))
+        Assert.Equal(4300D, CDec(dt.Rows(0)("SalTarifar")))
+        frm.Close()
+        frm.Dispose()
+        gazda.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub RaportulSalariatuluiArataDateleAngajatului()
         Dim frm = DeschideFisa(3)
-        Dim rap As New CALLARO.frmFastReport(frm.icgParinte.Grid.CurrentRow)
-        rap.Show()
+        ' The file's report button, on the contracts page's toolbar.
+        frm.tab.SelectedTab = frm.pagCMunca
+        frm.btnRaport.PerformClick()
+        Dim rap = Application.OpenForms.OfType(Of CALLARO.frmFastReport)().Single()
         Assert.Null(rap.trvMain.Nodes("nod_rsp"))
         rap.trvMain.SelectedNode = rap.trvMain.Nodes("nod_rsal").Nodes("rsalFisaAngajat")
         Dim pagina = rap.tabMain.TabPages.Cast(Of TabPage).Last()
