@@ -535,11 +535,15 @@ Public Class EcranTests
             ' user left.
             Using f = deschide()
                 f.Show()
+                ' (frmDocument fills its pages from a timer of its own, just after it is shown.)
+                Asteapta(Function() False, 1)
                 f.Close()
             End Using
             Dim marime As Size
             Using f = deschide()
                 f.Show()
+                ' (frmDocument fills its pages from a timer of its own, just after it is shown.)
+                Asteapta(Function() False, 1)
                 f.WindowState = FormWindowState.Normal
                 f.Size = New Size(700, 500)
                 Application.DoEvents()
