@@ -89,3 +89,6 @@ UPDATE _FieldProp SET cmModImput = 13 WHERE Id = 'icgMain.503127.Taskuri_Descrie
 UPDATE _FieldProp SET cmModImput = 3, cmCodImput = '8001',
     cmStrImput = 'uTaskuri_idUserOwner=Users_Id;dUsers1_NumePrenume=Users_NumePrenume'
     WHERE Id = 'icgMain.503127.Users1_NumePrenume';
+-- The task grid opens sorted by due time, then by title.
+UPDATE _FieldProp SET asSort = true, cmStrImput = '0 1' WHERE Id = 'icgMain.503127.Taskuri_Scadent';
+UPDATE _FieldProp SET asSort = true, cmStrImput = '0 2' WHERE Id = 'icgMain.503127.Taskuri_Task';

@@ -330,12 +330,12 @@ Public Class EcranTests
         End Try
     End Sub
     <Fact>
-    Public Sub CautareaFiltreazaIarColoaneleAscunseSiLatimileSePastreaza()
+    Public Sub CautareaOrdineaColoaneleAscunseSiLatimileGrilei()
         Pornire.Porneste()
         Const Insert As String = "INSERT INTO Taskuri (Id, Task, Descriere, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (@id, @task, @desc, @scadent, 0, @user, @user)"
-        Executa(Insert, ("@id", 8005), ("@task", "Inventar magazie"), ("@desc", "anual"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
-        Executa(Insert, ("@id", 8006), ("@task", "Revizie"), ("@desc", "inventar auto"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
-        Executa(Insert, ("@id", 8007), ("@task", "Raport"), ("@desc", "lunar"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
+        Executa(Insert, ("@id", 8005), ("@task", "Inventar magazie"), ("@desc", "anual"), ("@scadent", Today.AddDays(9)), ("@user", ISS.idUser))
+        Executa(Insert, ("@id", 8006), ("@task", "Revizie"), ("@desc", "inventar auto"), ("@scadent", Today.AddDays(8)), ("@user", ISS.idUser))
+        Executa(Insert, ("@id", 8007), ("@task", "Raport"), ("@desc", "lunar"), ("@scadent", Today.AddDays(9)), ("@user", ISS.idUser))
         Const Coloana As String = "icgMain.503127.Taskuri_Descriere"
         Const Latime As String = "icgMain.503127.Taskuri_Task"
         Try
@@ -350,6 +350,9 @@ Public Class EcranTests
                 Assert.Equal({8005, 8006}, grila.dvGrid.Cast(Of DataRowView).Select(Function(d) CInt(d("Taskuri_Id"))).OrderBy(Function(i) i))
                 Camp(Of ToolStripButton)(grila, "btnCancelFind").PerformClick()
                 Assert.Equal(3, grila.dvGrid.Count)
+                ' The grid's own order: due time, then title.
+                Assert.Equal({8006, 8005, 8007}, grila.dvGrid.Cast(Of DataRowView).Select(Function(d) CInt(d("Taskuri_Id"))))
+                Assert.Equal("Sort: Scadent ASC, Task ASC", Camp(Of ToolStripLabel)(grila, "lblSort").Text)
                 ' Show/hide columns: the description unticked, then the list closed saves the layout.
                 grila.btnShowColumns.PerformClick()
                 Dim bifa = Camp(Of Panel)(grila, "panShowColumn").Controls.OfType(Of CheckBox).Single(Function(c) c.Name = "Taskuri_Descriere")
