@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Windows.Forms
 Imports System.Xml
 Imports appShared
 Imports CALLARO
@@ -22,24 +23,126 @@ Public Class DeclaratiiTests
         Return doc
     End Function
 
-    <Fact>
-    Public Sub D112_2025_02_ScrieDeclaratiaStatului()
+    ' The CUI typed for a posted employee, and the prompt that asked for it.
+    Private Const CuiDetasare As String = "99887766"
+    Private Shared cerereCui As String
+
+    ''' <summary>
+    ''' The statement's window, Lichidare tab, button D112, as a user runs it (the culture frmMain
+    ''' sets): the filing-type dialog is answered with tipRect ("" the initial declaration, else
+    ''' the name of the rectifying type's button), a CUI prompt with CuiDetasare, every message box
+    ''' with raspuns. Returns the file written and the messages shown.
+    ''' </summary>
+    Private Shared Function D112DinStat(idStat As Integer, tipRect As String, raspuns As DialogResult, ByRef mesaje As List(Of String)) As String
+        Dim inainte = Date.Now.AddSeconds(-1)
+        Dim tip As New Timer With {.Interval = 100}
+        AddHandler tip.Tick,
+            Sub()
+                For Each f In Application.OpenForms.OfType(Of frmD112TipRectificativa).Where(Function(x) x.Modal).ToList()
+                    If tipRect = "" Then
+                        f.rbtDI.Checked = True
+                    Else
+                        f.rbtDR.Checked = True
+                        CType(f.panTipRect.Controls(tipRect), RadioButton).Checked = True
+                    End If
+                    f.btnOK.PerformClick()
+                Next
+                For Each f In Application.OpenForms.OfType(Of torvaTia.frmImput).Where(Function(x) x.Modal).ToList()
+                    cerereCui = f.Mesaj
+                    f.Controls.OfType(Of TextBox).First().Text = CuiDetasare
+                    CType(f.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                Next
+            End Sub
+        tip.Start()
+        cerereCui = Nothing
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ro-RO")
+        Try
+            mesaje = Dialoguri.Raspunde(
+                Sub()
+                    Dim frmGrid As New Form With {.Width = 1200, .Height = 700}
+                    Dim icg As New torvaTia.isGrid With {.Dock = DockStyle.Fill}
+                    frmGrid.Controls.Add(icg)
+                    frmGrid.Show()
+                    icg.ispWhereInterogare = "StatePlata_Id=" & idStat
+                    icg.ispIdInterogare = 3869
+                    Dim frm As New frmFisaStatPlata(idStat, icg)
+                    Try
+                        frm.Show()
+                        Application.DoEvents()
+                        frm.tab.SelectedTab = frm.pagLichidare
+                        frm.btnD112.PerformClick()
+                    Finally
+                        frm.Close()
+                        frmGrid.Close()
+                    End Try
+                End Sub, raspuns)
+        Finally
+            tip.Dispose()
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+        End Try
+        Dim folderD112 = ISS.FolderGarneTo_Date & "\XML\D112"
+        If Not Directory.Exists(folderD112) Then Return Nothing
+        Return Directory.GetFiles(folderD112).Where(Function(f) File.GetLastWriteTime(f) >= inainte).OrderBy(Function(f) File.GetLastWriteTime(f)).LastOrDefault()
+    End Function
+
+    ' One statement per period class (each class its own code), written from the statement's
+    ' window and read back: the employer, the three employees with their CNP and their own
+    ' sections, the co-insured spouse; from 2023 on the second employee's medical leave certificate
+    ' (section D).
+    <Theory>
+    <InlineData(12001, "2020.03", "")>
+    <InlineData(12002, "2020.11", "")>
+    <InlineData(12003, "2021.03", "")>
+    <InlineData(12004, "2022.07", "")>
+    <InlineData(12005, "2022.10", "")>
+    <InlineData(12006, "2023.03", "1005")>
+    <InlineData(12007, "2023.11", "1006")>
+    <InlineData(12008, "2024.02", "1007")>
+    <InlineData(12009, "2024.05", "1008")>
+    <InlineData(12010, "2025.02", "1009")>
+    Public Sub D112_DinLichidare_PentruFiecarePerioada(idStat As Integer, luna As String, certificat As String)
         Pornire.Porneste()
-        Dim drStat As DataRow = Nothing
-        Dim dt = Stat(12010, drStat)
-        Dim data As Date = drStat("StatePlata_DataStat")
-        Dim d As New D112_2025_02(data, New torvaTia.isDateTime(data, data.AddMonths(1).AddDays(-1)), False, 12010, drStat, dt)
-        Dim fisier As String = ""
-        Assert.Equal("", d.ScrieD112(0, fisier))
+        Dim mesaje As List(Of String) = Nothing
+        Dim fisier = D112DinStat(idStat, "", DialogResult.No, mesaje)
+        Assert.True(fisier IsNot Nothing, "no file; messages: " & String.Join(" / ", mesaje))
+        Assert.EndsWith(luna & ".XML", fisier)
+        Assert.Contains(mesaje, Function(m) m.Contains("D112 generat cu succes"))
         Dim doc = Citeste(fisier)
         Dim ns As New XmlNamespaceManager(doc.NameTable)
         ns.AddNamespace("d", "mfp:anaf:dgti:declaratie_unica:declaratie:v6")
-        Assert.Equal("2", doc.DocumentElement.GetAttribute("luna_r"))
+        Assert.Equal(CInt(luna.Substring(5)).ToString, doc.DocumentElement.GetAttribute("luna_r"))
+        Assert.Equal("0", doc.DocumentElement.GetAttribute("d_rec"))
         Assert.Equal("RO12345678", doc.SelectSingleNode("/d:declaratieUnica/d:angajator", ns).Attributes("cIf").Value)
-        Dim asig = doc.SelectNodes("/d:declaratieUnica/d:asigurat", ns)
-        Assert.Equal(3, asig.Count)
+        Assert.Equal(3, doc.SelectNodes("/d:declaratieUnica/d:asigurat", ns).Count)
+        Dim ion = doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='1800101400041']", ns)
+        Assert.Equal("Vasilescu", ion.Attributes("numeAsig").Value)
+        Assert.Equal("2820202400074", ion.SelectSingleNode("d:coAsigurati", ns).Attributes("cnp").Value)
+        ' His income tax (CalculStatPlata_IPV).
+        Assert.Equal("360", ion.Attributes("Timp_E3").Value)
         Dim ana = doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='2870505400052']", ns)
-        Assert.NotNull(ana.SelectSingleNode("d:asiguratD", ns))
-        Assert.Equal("2820202400074", doc.SelectSingleNode("//d:coAsigurati", ns).Attributes("cnp").Value)
+        Assert.Equal("264", ana.Attributes("Timp_E3").Value)
+        If certificat <> "" Then Assert.Equal(certificat, ana.SelectSingleNode("d:asiguratD", ns).Attributes("D_2").Value)
+    End Sub
+
+    ' The rectifying declaration (rectifying, type 2 in frmD112TipRectificativa): the REC file named
+    ' with its type and the day, its header d_rec/tip_rec; the posted employee's section with the
+    ' CUI typed at the prompt.
+    <Fact>
+    Public Sub D112Rectificativa_FisierRECcuTipul()
+        Pornire.Porneste()
+        Dim mesaje As List(Of String) = Nothing
+        Dim fisier = D112DinStat(12009, "rbtDB_2", DialogResult.No, mesaje)
+        Assert.True(fisier IsNot Nothing, "no file; messages: " & String.Join(" / ", mesaje))
+        Assert.EndsWith("D112_Exemplu_2024.05_REC _2_" & Today.ToString("dd.MM.yyyy") & ".XML", fisier)
+        Dim doc = Citeste(fisier)
+        Dim ns As New XmlNamespaceManager(doc.NameTable)
+        ns.AddNamespace("d", "mfp:anaf:dgti:declaratie_unica:declaratie:v6")
+        Assert.Equal("1", doc.DocumentElement.GetAttribute("d_rec"))
+        Assert.Equal("2", doc.DocumentElement.GetAttribute("tip_rec"))
+        Assert.Contains("Marin Dan", cerereCui)
+        Dim det = doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='1950909400063']/d:det1", ns)
+        Assert.Equal(CuiDetasare, det.Attributes("cif_detasat").Value)
+        Assert.Equal("06.05.2024", det.Attributes("dataD1").Value)
     End Sub
 End Class

@@ -2063,7 +2063,7 @@ noerr:
                 unicD112 = DataStat.Year & "." & pad & DataStat.Month
             End If
 
-            Dim path As String = appShared.ISS.FolderGarneTo_Date & " \XML\D112"
+            Dim path As String = appShared.ISS.FolderGarneTo_Date & "\XML\D112"
 
             ist.VerificareCreareFolderSetDrepturi(path)
 
@@ -2073,7 +2073,7 @@ noerr:
 
 
             Dim dsSchxml As String = dsD112.GetXmlSchema
-            Dim dsXml As String = dsD112.GetXml
+            Dim dsXml As String = dsD112.GetXml.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
             Dim returnXml As String
             Dim returnXmlRow As String
             Dim lines As New List(Of String)

@@ -287,11 +287,11 @@ Public Class D112_2020_10
             Else
                 unicD112 = DataStat.Year & "." & lun & DataStat.Month
             End If
-            Dim folder As String = FolderGarneTo_Date & " \XML\D112"
+            Dim folder As String = FolderGarneTo_Date & "\XML\D112"
             ist.VerificareCreareFolderSetDrepturi(folder)
             Dim srPath As String = folder & "\D112_" & unicD112 & ".XML"
             Dim strXmls As String = dsD112.GetXmlSchema()
-            Dim strXml As String = dsD112.GetXml()
+            Dim strXml As String = dsD112.GetXml().Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
             Dim rand As String
             Dim afisatE3 As String
             Dim arrAfisatE3 As New List(Of String)

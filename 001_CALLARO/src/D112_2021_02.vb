@@ -287,12 +287,12 @@ Public Class D112_2021_02
         Else
             unicD112 = DataStat.Year & "." & sLuna & DataStat.Month
         End If
-        Dim dir As String = appShared.ISS.FolderGarneTo_Date & " \XML\D112"
+        Dim dir As String = appShared.ISS.FolderGarneTo_Date & "\XML\D112"
         ist.VerificareCreareFolderSetDrepturi(dir)
         Dim file As String = dir & "\D112_" & unicD112 & ".XML"
 
         Dim XSDschema As String = dsD112.GetXmlSchema
-        Dim output As String = dsD112.GetXml
+        Dim output As String = dsD112.GetXml.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
         Dim line As String
         Dim arrOutputLines() As String
         Dim listCoAsig As New List(Of String)

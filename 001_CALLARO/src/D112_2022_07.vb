@@ -318,12 +318,12 @@ Public Class D112_2022_07
                 unicD112 = DataStat.Year & "." & ZiCurentaLuna & DataStat.Month
             End If
 
-            Dim fol As String = appShared.ISS.FolderGarneTo_Date & " \XML\D112"
+            Dim fol As String = appShared.ISS.FolderGarneTo_Date & "\XML\D112"
             ist.VerificareCreareFolderSetDrepturi(fol)
 
             Dim NumeXMLSalvat As String = fol & "\D112_" & unicD112 & ".XML"
             Dim tmpx As String = dsD112.GetXmlSchema
-            Dim tmpc As String = dsD112.GetXml
+            Dim tmpc As String = dsD112.GetXml.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
 
             Dim aRows As New List(Of String)
             ' Split is given vbCrLf where a Char is expected, so only its first character, the CR,

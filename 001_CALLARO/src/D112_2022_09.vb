@@ -323,14 +323,14 @@ Public Class D112_2022_09
                     unicD112 = DataStat.Year & "." & mn & DataStat.Month
                 End If
 
-                Dim FolderGarneTo As String = FolderGarneTo_Date & " \XML\D112"
+                Dim FolderGarneTo As String = FolderGarneTo_Date & "\XML\D112"
                 ist.VerificareCreareFolderSetDrepturi(FolderGarneTo)
 
                 Dim locatie_fisier = FolderGarneTo & "\D112_" & unicD112 & ".XML"
 
                 dsD112.GetXmlSchema() 'necesar pt inchidere taguri
 
-                Dim pXmlStr As String = dsD112.GetXml()
+                Dim pXmlStr As String = dsD112.GetXml().Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
                 Dim l As String
                 Dim lstAsiguratD As New List(Of String)
                 Dim pD112String As String

@@ -349,7 +349,7 @@ Partial Public Class D112_2023_02
 
 
             'sa stie ce folder sa foloseasca
-            Dim dir1 As String = appShared.ISS.FolderGarneTo_Date & " \XML\D112"
+            Dim dir1 As String = appShared.ISS.FolderGarneTo_Date & "\XML\D112"
             ist.VerificareCreareFolderSetDrepturi(dir1)
 
             'sa stie ce numar de fisier sa ofere
@@ -362,7 +362,7 @@ Partial Public Class D112_2023_02
             'sa stie ce format sa imbrace (din xsd-ul pt. formatare)
             dsD112.GetXmlSchema()
 
-            Dim sirXML As String = dsD112.GetXml()
+            Dim sirXML As String = dsD112.GetXml().Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
             'interventii pe xml
             Dim sectiuneLunaRectif As String = ""
             Dim pos As Int32

@@ -348,7 +348,7 @@ Partial Public Class D112_2023_11
             Else
                 unicD112 = DataStat.Year & "." & _luna & DataStat.Month
             End If
-            Dim directorFiserXML As String = appShared.ISS.FolderGarneTo_Date & " \XML\D112"
+            Dim directorFiserXML As String = appShared.ISS.FolderGarneTo_Date & "\XML\D112"
             ist.VerificareCreareFolderSetDrepturi(directorFiserXML)
 
             Dim numeSocietate As String = appShared.ISS.dtSocietati.Select("_Tipuri_Tip='Principală'")(0)("Societati_Denumire")
@@ -357,7 +357,7 @@ Partial Public Class D112_2023_11
 
             Dim numeFisier As String = directorFiserXML & "\D112_" & numeSocietate & "_" & unicD112 & ".XML"
             Dim xmlSchema As String = dsD112.GetXmlSchema()
-            Dim xml As String = dsD112.GetXml
+            Dim xml As String = dsD112.GetXml.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
             Dim s As String
             Dim listAsigD As List(Of String) = New List(Of String)
             ' Splitting on CR leaves each later line starting with the LF, which Substring(1)

@@ -316,7 +316,7 @@ Partial Public Class D112_2024_01
                 unicD112 = DataStat.Year & "." & luna & DataStat.Month
             End If
 
-            Dim fd112 As String = appShared.ISS.FolderGarneTo_Date & " \XML\D112"
+            Dim fd112 As String = appShared.ISS.FolderGarneTo_Date & "\XML\D112"
 
             ist.VerificareCreareFolderSetDrepturi(fd112)
             Dim numeFirma As String = appShared.ISS.dtSocietati.Select("_Tipuri_Tip='Principală'")(0)("Societati_Denumire")
@@ -326,7 +326,7 @@ Partial Public Class D112_2024_01
             Dim numeFD112 As String = fd112 & "\D112_" & numeFirma & "_" & unicD112 & ".XML"
 
             dsD112.GetXmlSchema()
-            Dim xmlConstituent As String = dsD112.GetXml()
+            Dim xmlConstituent As String = dsD112.GetXml().Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
             Dim linie, linieXml As String
             Dim arrDR As New List(Of String)
             linieXml = ""

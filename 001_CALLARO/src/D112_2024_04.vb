@@ -357,7 +357,7 @@ Partial Public Class D112_2024_04
             unicD112 = DataStat.Year & "." & luna_r & DataStat.Month
         End If
 
-        Dim fo As String = appShared.ISS.FolderGarneTo_Date & " \XML\D112"
+        Dim fo As String = appShared.ISS.FolderGarneTo_Date & "\XML\D112"
         ist.VerificareCreareFolderSetDrepturi(fo)
         Dim dt0 As DataTable = appShared.ISS.dtSocietati
         Dim soc As String = dt0.Select("_Tipuri_Tip='Principală'")(0).Item("Societati_Denumire")
@@ -367,7 +367,7 @@ Partial Public Class D112_2024_04
         ' The result has the form fo\D112_<first word>_2024.04.XML.
         Dim denumireFisXML As String = fo & "\D112_" & soc & "_" & unicD112 & ".XML"
         Dim ds As String = Me.dsD112.GetXmlSchema
-        ds = Me.dsD112.GetXml
+        ds = Me.dsD112.GetXml.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
 
         Dim x, linie As String
         Dim lstAsigD As New List(Of String)
