@@ -150,3 +150,29 @@ INSERT INTO ConcediiMedicale (Id, IdSalariat, Serie, Numar, DataEmitere, DataSta
 -- the employer he was posted to.
 UPDATE CalculStatPlata SET ZileDetasareD1 = 5 WHERE Id = 12027;
 UPDATE MatrixPontaj SET OreDet = 20, z06 = 'D1', z07 = 'D1', z08 = 'D1', z09 = 'D1', z10 = 'D1' WHERE Id = 12027;
+-- The D112 comparison's sections (one grid each, in Id order; the viewer takes Ids from 193 on):
+-- the insured person's tables, which it filters by the employee chosen on its left.
+INSERT INTO xD112Format (Id, IdX, denumire, tabel) VALUES
+ (12193, '<asigurat>', 'Asigurat', 1),
+ (12194, '<coAsigurati>', 'Coasigurați', 1),
+ (12195, '<asiguratA>', 'Secțiunea A: asigurat cu contract de muncă, fără concedii', 1),
+ (12196, '<asiguratB1>', 'Secțiunea B1: venituri și timp lucrat', 1),
+ (12197, '<asiguratB2>', 'Secțiunea B2: șomaj', 1),
+ (12198, '<asiguratB3>', 'Secțiunea B3: concedii și indemnizații', 1),
+ (12199, '<asiguratB4>', 'Secțiunea B4: contribuții de asigurări sociale', 1),
+ (12200, '<asiguratC>', 'Secțiunea C: venituri din alte activități', 1),
+ (12201, '<asiguratD>', 'Secțiunea D: certificate de concediu medical', 1),
+ (12202, '<asiguratE1>', 'Secțiunea E1: impozit pe venit', 1),
+ (12203, '<asiguratE2>', 'Secțiunea E2', 1),
+ (12204, '<asiguratE3>', 'Secțiunea E3: impozit pe venit (detaliu)', 1),
+ (12205, '<asiguratA>A_1', 'Tip asigurat', 0),
+ (12206, '<asigurat>numeAsig', 'Nume', 0),
+ (12207, '<asigurat>prenAsig', 'Prenume', 0);
+-- The comparison's employee list (icViewer_D112.icgAsigurat, query 2020) shows the name and the CNP.
+INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
+    asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
+    cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
+    asWidth) VALUES
+ ('icgAsigurat.2020.Salariat_Denumire', 'icgAsigurat', 2020, 'Salariat_Denumire', 'Salariat', 0, 50, '', 0, 'Verdana; 8pt', -16777216, -1, true, '0', false, false, false, false, 0, 0, 0, 0, ' -1', '', '', 160),
+ ('icgAsigurat.2020.Salariat_CNP', 'icgAsigurat', 2020, 'Salariat_CNP', 'CNP', 0, 50, '', 0, 'Verdana; 8pt', -16777216, -1, true, '1', false, false, false, false, 0, 0, 0, 0, ' -1', '', '', 110)
+    ON CONFLICT (Id) DO NOTHING;

@@ -145,4 +145,73 @@ Public Class DeclaratiiTests
         Assert.Equal(CuiDetasare, det.Attributes("cif_detasat").Value)
         Assert.Equal("06.05.2024", det.Attributes("dataD1").Value)
     End Sub
+
+    ' Yes to "open the folder" after the file is written: outside Windows there is no explorer.exe;
+    ' the job still ends, telling so, and the declaration stays written.
+    <Fact>
+    Public Sub D112_DeschideFolderul_FaraExplorer()
+        Pornire.Porneste()
+        Dim mesaje As List(Of String) = Nothing
+        Dim fisier = D112DinStat(12010, "", DialogResult.Yes, mesaje)
+        Assert.True(File.Exists(fisier))
+        Assert.Contains(mesaje, Function(m) m.Contains("D112 generat cu succes"))
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Assert.Equal(2, mesaje.Count)
+    End Sub
+
+    ' The comparison (toolbar "D112 comparativ"): two declarations picked in its file dialog and
+    ' loaded, the second employee chosen on the left; her sections show one row per month.
+    <Fact>
+    Public Sub D112Comparativ_DouaDeclaratiiAlaturi()
+        Pornire.Porneste()
+        Dim mesaje As List(Of String) = Nothing
+        Dim fisiere = {D112DinStat(12006, "", DialogResult.No, mesaje), D112DinStat(12009, "", DialogResult.No, mesaje)}
+        Dim frm As New frmComparD112
+        Dim alege As New Timer With {.Interval = 100}
+        AddHandler alege.Tick,
+            Sub()
+                For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso TypeOf x.AcceptButton Is Button).ToList()
+                    Dim nume = Controale(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                    nume.Text = String.Join(" ", fisiere.Select(Function(x) """" & Path.GetFullPath(x) & """"))
+                    CType(f.AcceptButton, Button).PerformClick()
+                Next
+            End Sub
+        alege.Start()
+        Try
+            frm.Show()
+            frm.icViewer.btnFillListaFiles.PerformClick()
+            alege.Stop()
+            Dim lista = frm.icViewer.DataGridView1
+            Assert.Equal({"2023-03", "2024-05"}, lista.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("data").Value)).OrderBy(Function(x) x).ToArray())
+            For Each r As DataGridViewRow In lista.Rows
+                r.Selected = True
+            Next
+            frm.icViewer.btnLoad.PerformClick()
+            Dim angajati = frm.icViewer.icgAsigurat.Grid
+            ' The employees' grid fills in the background.
+            Dim asteapta = Date.Now.AddSeconds(20)
+            Do While angajati.Rows.Count = 0 AndAlso Date.Now < asteapta
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Loop
+            angajati.CurrentCell = angajati.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Salariat_CNP").Value) = "2870505400052").Cells("Salariat_Denumire")
+            Dim grid = Function(nume As String) frm.icViewer.pan2.Controls.OfType(Of DataGridView).First(Function(g) g.Name = nume)
+            Dim certificate = grid("asiguratD")
+            Assert.True(certificate.Visible)
+            Assert.Equal({"1005", "1008"}, certificate.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("D_2").Value)).OrderBy(Function(x) x).ToArray())
+            Assert.Equal(2, grid("asigurat").Rows.Count)
+            Assert.Equal("Nume", grid("asigurat").Columns("numeAsig").HeaderText)
+        Finally
+            alege.Dispose()
+            frm.Close()
+        End Try
+    End Sub
+
+    Private Shared Iterator Function Controale(c As Control) As IEnumerable(Of Control)
+        For Each x As Control In c.Controls
+            Yield x
+            For Each y In Controale(x)
+                Yield y
+            Next
+        Next
+    End Function
 End Class

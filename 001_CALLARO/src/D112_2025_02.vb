@@ -123,7 +123,13 @@ Partial Public Class D112_2025_02
         If mesaj <> "" Then
             MsgBox(mesaj, , Nothing)
         ElseIf MsgBox("D112 generat cu succes. Deschid locația în care am salvat fișierul? ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Process.Start("explorer.exe", IO.Path.GetDirectoryName(fileXML))
+            ' As where the file is written: a folder that can't be opened (no explorer.exe outside
+            ' Windows) is told, the declaration stays written.
+            Try
+                Process.Start("explorer.exe", IO.Path.GetDirectoryName(fileXML))
+            Catch ex As Exception
+                MsgBox(ex.Message)
+            End Try
         End If
     End Sub
 

@@ -206,10 +206,12 @@ Public Class icViewer_D112
     dtAfiss.Columns.AddRange({New DataColumn("data"), New DataColumn("xmlName"), New DataColumn("xmlPath")})
     For Each fName In [of].FileNames
       Dim drx As DataRow = dtAfiss.NewRow
-      Dim ss() = fName.Split("\")
-      ' The file name must hold 6 characters after "D112_". Example: "D112_ABCDEF.XML" gives
-      ' "ABCD-EF". The replaces are case-sensitive, so ".xml" is not removed.
-      drx("data") = ss(ss.Length - 1).Replace(".XML", "").Replace("D112_", "").Substring(0, 4) & "-" & ss(ss.Length - 1).Replace(".XML", "").Replace("D112_", "").Substring(4, 2)
+      ' The name without its folder, whatever the system's separator.
+      Dim ss() = {IO.Path.GetFileName(fName)}
+      ' The month the file is for, as the declarations name their files: D112_<company>_2024.05.XML,
+      ' D112_2020.03.XML (a rectifying one goes on with _REC ...) give 2024-05, 2020-03.
+      Dim luna = System.Text.RegularExpressions.Regex.Match(ss(ss.Length - 1), "(\d{4})\.?(\d{2})")
+      drx("data") = luna.Groups(1).Value & "-" & luna.Groups(2).Value
       drx("xmlName") = ss(ss.Length - 1)
       drx("xmlPath") = fName
       dtAfiss.Rows.Add(drx)
