@@ -176,3 +176,13 @@ INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLa
  ('icgAsigurat.2020.Salariat_Denumire', 'icgAsigurat', 2020, 'Salariat_Denumire', 'Salariat', 0, 50, '', 0, 'Verdana; 8pt', -16777216, -1, true, '0', false, false, false, false, 0, 0, 0, 0, ' -1', '', '', 160),
  ('icgAsigurat.2020.Salariat_CNP', 'icgAsigurat', 2020, 'Salariat_CNP', 'CNP', 0, 50, '', 0, 'Verdana; 8pt', -16777216, -1, true, '1', false, false, false, false, 0, 0, 0, 0, ' -1', '', '', 110)
     ON CONFLICT (Id) DO NOTHING;
+-- Dividends paid last year (D205 is for the year before the current one, so the rows are dated
+-- in it): one shareholder paid twice, another paid dividends and one other income.
+INSERT INTO Dividende (Id, Data, cifR, den1, tipvenit1, baza1, imp1) VALUES
+ (12001, make_date(extract(year FROM now())::int - 1, 5, 20), '1800101400041', 'Vasilescu Ion', '08', 10000, 800),
+ (12002, make_date(extract(year FROM now())::int - 1, 11, 20), '1800101400041', 'Vasilescu Ion', '08', 5000, 400),
+ (12003, make_date(extract(year FROM now())::int - 1, 5, 20), '2870505400052', 'Georgescu Ana', '08', 4000, 320),
+ (12004, make_date(extract(year FROM now())::int - 1, 6, 30), '2870505400052', 'Georgescu Ana', '01', 1000, 100);
+-- The D205 in the tree (the main window calls the node's method).
+INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName, secondPan) VALUES
+ (12001, 1, 12001, 1, 'Declaratia 205 (dividende)', 'Folder', 'Folder', 0, '', '', false, '#GenerareD205', NULL);

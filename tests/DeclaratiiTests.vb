@@ -206,6 +206,37 @@ Public Class DeclaratiiTests
         End Try
     End Sub
 
+    ' D205 from the tree's method #GenerareD205 (the main window without its start, which the
+    ' test has already done): last year's Dividende rows, one beneficiary per CNP and income type,
+    ' the dividends ("08") summed in section II, the tax as the total to pay, the company as payer.
+    <Fact>
+    Public Sub D205_DinDividendeleAnului()
+        Pornire.Porneste()
+        Dim main = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmMain)), frmMain)
+        GC.SuppressFinalize(main)
+        GetType(frmMain).GetField("ist", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(main, New torvaTia.IST_PUB.Utile)
+        Dim mesaje = Dialoguri.Raspunde(Sub() ist.CallMet(main, "#GenerareD205"), DialogResult.No)
+        Assert.Contains(mesaje, Function(m) m.Contains("D205 generat cu succes"))
+        Dim an = Today.Year - 1
+        Dim doc = Citeste(ISS.FolderGarneTo_Date & "\XML\D205\D205_" & an & "12.XML")
+        Dim ns As New XmlNamespaceManager(doc.NameTable)
+        ns.AddNamespace("d", doc.DocumentElement.NamespaceURI)
+        Dim d = doc.DocumentElement
+        Assert.Equal("declaratie205", d.LocalName)
+        Assert.Equal(an.ToString, d.GetAttribute("an"))
+        Assert.Equal("0", d.GetAttribute("d_rec"))
+        Assert.Equal("RO12345678", d.GetAttribute("cui"))
+        Assert.Equal("Exemplu Salarii SRL", d.GetAttribute("den"))
+        Assert.Equal("1520", d.GetAttribute("totalPlata_A"))
+        Dim s2 = d.SelectSingleNode("d:sect_II", ns)
+        Assert.Equal({"08", "2", "19000", "1520"}, {"tip_venit", "nrben", "Tbaza", "Timp"}.Select(Function(a) s2.Attributes(a).Value).ToArray())
+        Assert.Equal(3, d.SelectNodes("d:benef", ns).Count)
+        Dim ion = d.SelectSingleNode("d:benef[@cifR='1800101400041']", ns)
+        Assert.Equal({"08", "15000", "1200"}, {"tip_venit1", "baza1", "imp1"}.Select(Function(a) ion.Attributes(a).Value).ToArray())
+        Dim alta = d.SelectSingleNode("d:benef[@cifR='2870505400052' and @tip_venit1='01']", ns)
+        Assert.Equal("100", alta.Attributes("imp1").Value)
+    End Sub
+
     Private Shared Iterator Function Controale(c As Control) As IEnumerable(Of Control)
         For Each x As Control In c.Controls
             Yield x

@@ -1214,15 +1214,17 @@ Partial Public Class frmMain
         rowD205("luna") = 12
         rowD205("an") = dataD205.Year
         rowD205("d_rec") = rectif
-        rowD205("nume_declar") = "POPESCU"
-        rowD205("prenume_declar") = "ION"
-        rowD205("functie_declar") = "DIRECTOR GENERAL"
-        rowD205("cui") = "1234567"
-        rowD205("den") = "EXEMPLU SRL"
-        rowD205("adresa") = "ORAS, STR. EXEMPLU NR. 1"
-        rowD205("telefon") = "0200000000"
-        rowD205("fax") = "0200000001"
-        rowD205("mail") = "office@exemplu.example"
+        ' The declarant and the payer: the main company (type 20), as the D112 takes them.
+        Dim drSoc As DataRow = ISS.dtSocietati.Select("Societati_IdObiectTipuri=20")(0)
+        rowD205("nume_declar") = drSoc("Societati_Nume")
+        rowD205("prenume_declar") = drSoc("Societati_Prenume")
+        rowD205("functie_declar") = drSoc("Societati_Functie")
+        rowD205("cui") = drSoc("Societati_CIF")
+        rowD205("den") = drSoc("Societati_Denumire")
+        rowD205("adresa") = drSoc("Societati_AdresaSediuSocial")
+        rowD205("telefon") = drSoc("Societati_TelSS")
+        rowD205("fax") = drSoc("Societati_FaxSS")
+        rowD205("mail") = drSoc("Societati_EmailSS")
         rowD205("totalPlata_A") = 0
         ' Rows in benef and sect_II carry the same declaratie205_Id, which ties them to this
         ' header in the XML.
@@ -1241,9 +1243,8 @@ Partial Public Class frmMain
                     Timp08 += CInt(drBen("imp1"))
             End Select
         Next
-        ' This is the plain sum of all "08" bases, all "08" taxes and the beneficiary count.
-        ' Example: bases 1000 + 500, taxes 50 + 25, two beneficiaries gives 1577.
-        rowD205("totalPlata_A") = TBaza08 + Timp08 + nrben08
+        ' The total to pay is the tax withheld on the "08" incomes.
+        rowD205("totalPlata_A") = Timp08
 
 
         ' The sect_II summary row is written only when at least one "08" beneficiary exists.
@@ -1260,7 +1261,7 @@ Partial Public Class frmMain
         End If
 
 
-        Dim Folder_D205 As String = ISS.FolderGarneTo_Date & " \XML\D205"
+        Dim Folder_D205 As String = ISS.FolderGarneTo_Date & "\XML\D205"
         If Not IO.Directory.Exists(Folder_D205) Then IO.Directory.CreateDirectory(Folder_D205)
 
         Dim FileName As String = Folder_D205 & "\D205_" & unicD205 & ".XML"
@@ -1271,7 +1272,7 @@ Partial Public Class frmMain
 
         Dim lista As New List(Of String)
 
-        strXML = dsD205.GetXml
+        strXML = dsD205.GetXml.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
         ' GetXml lines are split on CR. The LF left at the start of each piece is removed below,
         ' and the lines are rejoined with vbNewLine, so the file starts with an empty line.
         Dim AllLines() As String = strXML.Split(ControlChars.Cr)
@@ -1304,7 +1305,12 @@ Partial Public Class frmMain
         wrtr.Close()
 
         If MsgBox("D205 generat cu succes. Deschid locația în care am salvat fișierul? ", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-            Process.Start("explorer.exe", Folder_D205)
+            ' A folder that can't be opened (no explorer.exe outside Windows) is told; the file stays.
+            Try
+                Process.Start("explorer.exe", Folder_D205)
+            Catch ex As Exception
+                MsgBox(ex.Message)
+            End Try
         End If
 
 
@@ -1342,7 +1348,7 @@ Partial Public Class frmMain
         drNew = dsD205.Tables("benef").NewRow
 
         drNew("id_inreg") = id
-        drNew("tip_venit1") = "08"
+        drNew("tip_venit1") = dr("tipvenit1")
         drNew("den1") = dr("den1")
         drNew("Rezid") = 1
         drNew("cifR") = dr("cifR")
