@@ -1274,7 +1274,7 @@ Public Class D112_2020_04
                 End If
                 ' Any other long certificate without the notice makes mesaj non-empty, which
                 ' blocks the file.
-                mesaj &= vbNewLine & MsgBox(NumePrenume & vbNewLine & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS")
+                mesaj &= vbNewLine & NumePrenume & vbNewLine & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS"
 
             End If
 

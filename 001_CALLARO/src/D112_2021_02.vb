@@ -1698,7 +1698,7 @@ Public Class D112_2021_02
                 End If
                 ' The message box is shown and m becomes non-empty, so the declaration file is
                 ' not written.
-                m &= vbNewLine & MsgBox(NumePrenume & vbNewLine & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS")
+                m &= vbNewLine & NumePrenume & vbNewLine & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS"
             End If
         Else
             drD112New("D_13") = drCM("ConcediiMedicale_NrAvizMedic")

@@ -1833,7 +1833,7 @@ Public Class D112_2022_07
                     ' The message box's result is appended, so the returned text is non-empty and
                     ' the file is not written. The type 12 with diagnostic 014 case, up to 183
                     ' days, only warns.
-                    raspunsSalvat &= vbCrLf & MsgBox(NumePrenume & vbCrLf & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS")
+                    raspunsSalvat &= vbCrLf & NumePrenume & vbCrLf & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS"
                 End If
             End If
 

@@ -310,7 +310,7 @@ Partial Public Class D112_2023_02
                 End If
 
                 If Not tbcIntre91si183 Then
-                    fMsg = fMsg & vbCrLf & MsgBox(NumePrenume & vbCrLf & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS")
+                    fMsg = fMsg & vbCrLf & NumePrenume & vbCrLf & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS"
                 End If
             End If
 

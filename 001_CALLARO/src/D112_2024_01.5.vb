@@ -326,13 +326,13 @@ Partial Public Class D112_2024_01
                         If DifZile <= 183 Then
                             MsgBox("Atentie la " & NumePrenume & vbNewLine & "Concediile medicale mai mari de 90 de zile, dar mai putin de 183 zile." & vbNewLine & "Cod indemnizatie=12 (Tuberculoza) si Cod diagnostic=014 (Tuberculoza aparatului respirator).Intre 91 si 183 ar trebui completat si <Nr. aviz medic expert al CASS>.")
                         Else
-                            mesajeCMInitiale = mesajeCMInitiale & vbNewLine & MsgBox(NumePrenume & vbNewLine & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS")
+                            mesajeCMInitiale = mesajeCMInitiale & vbNewLine & NumePrenume & vbNewLine & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS"
                         End If
                     End If
                 Else
                     ' This shows the dialog immediately and also extends the returned message
                     ' text.
-                    mesajeCMInitiale = mesajeCMInitiale & vbNewLine & MsgBox(NumePrenume & vbNewLine & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS")
+                    mesajeCMInitiale = mesajeCMInitiale & vbNewLine & NumePrenume & vbNewLine & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS"
                 End If
             End If
 

@@ -399,10 +399,10 @@ Partial Public Class D112_2024_04
                     If cmDataStop.Subtract(cmPrimaZiCM).Days >= 90 AndAlso cmDataStop.Subtract(cmPrimaZiCM).Days <= 183 Then
                         MsgBox("Atentie la " & NumePrenume + vbCrLf & "Concediile medicale mai mari de 90 de zile, dar mai putin de 183 zile." + vbCrLf & "Cod indemnizatie=12 (Tuberculoza) si Cod diagnostic=014 (Tuberculoza aparatului respirator).Intre 91 si 183 ar trebui completat si <Nr. aviz medic expert al CASS>.")
                     Else
-                        erori = erori & vbCrLf & MsgBox(NumePrenume & vbCrLf & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS")
+                        erori = erori & vbCrLf & NumePrenume & vbCrLf & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS"
                     End If
                 Else
-                    erori = erori & vbCrLf & MsgBox(NumePrenume & vbCrLf & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS")
+                    erori = erori & vbCrLf & NumePrenume & vbCrLf & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS"
                 End If
             End If
         Else
