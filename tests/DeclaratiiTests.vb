@@ -71,6 +71,8 @@ Public Class DeclaratiiTests
                         frm.Show()
                         Application.DoEvents()
                         frm.tab.SelectedTab = frm.pagLichidare
+                        ' The button stands in the statement grid's bar, where the user clicks it.
+                        Assert.True(frm.btnD112.Visible)
                         frm.btnD112.PerformClick()
                     Finally
                         frm.Close()

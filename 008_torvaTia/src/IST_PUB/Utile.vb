@@ -785,6 +785,8 @@ Public Class Utile
 
 
         For Each stsi As ToolStripItem In items
+            ' Taken out of its bar first: Mono's Add leaves it tied to the old (hidden) bar.
+            baraSursa.Items.Remove(stsi)
             baraDestinatie.Items.Add(stsi)
             stsi.Visible = True
         Next
