@@ -66,6 +66,13 @@ Public Class DeclaratiiTests
                     frmGrid.Show()
                     icg.ispWhereInterogare = "StatePlata_Id=" & idStat
                     icg.ispIdInterogare = 3869
+                    ' The statement's row is in the list (it loads in the background), as when the
+                    ' user double-clicks it.
+                    Dim asteapta = Date.Now.AddSeconds(20)
+                    Do While icg.Grid.Rows.Count = 0 AndAlso Date.Now < asteapta
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(50)
+                    Loop
                     Dim frm As New frmFisaStatPlata(idStat, icg)
                     Try
                         frm.Show()
@@ -85,7 +92,9 @@ Public Class DeclaratiiTests
         End Try
         Dim folderD112 = ISS.FolderGarneTo_Date & "\XML\D112"
         If Not Directory.Exists(folderD112) Then Return Nothing
-        Return Directory.GetFiles(folderD112).Where(Function(f) File.GetLastWriteTime(f) >= inainte).OrderBy(Function(f) File.GetLastWriteTime(f)).LastOrDefault()
+        ' The folder is every test run's on this machine: only this statement's month is looked at.
+        Dim luna = CDate(New torvaTia.isInterog(3869, "StatePlata_Id=" & idStat).ispDataTable.Rows(0)("StatePlata_DataStat")).ToString("yyyy.MM")
+        Return Directory.GetFiles(folderD112).Where(Function(f) Path.GetFileName(f).Contains(luna) AndAlso File.GetLastWriteTime(f) >= inainte).OrderBy(Function(f) File.GetLastWriteTime(f)).LastOrDefault()
     End Function
 
     ' One statement per period class (each class its own code), written from the statement's
@@ -158,6 +167,25 @@ Public Class DeclaratiiTests
         Assert.True(File.Exists(fisier))
         Assert.Contains(mesaje, Function(m) m.Contains("D112 generat cu succes"))
         If Environment.OSVersion.Platform = PlatformID.Unix Then Assert.Equal(2, mesaje.Count)
+    End Sub
+
+    ' A medical leave running for more than 90 days without the CASS expert's notice number: the
+    ' declaration is not written and the message names the employee and the rule (its text only).
+    <Fact>
+    Public Sub D112_ConcediuPeste90ZileFaraAviz_NuSeScrie()
+        Pornire.Porneste()
+        ' The February 2024 certificate continues a leave that began on 1 October 2023.
+        ist.ExecuteNQ("UPDATE ConcediiMedicale SET PrimaZiCM = '2023-10-01' WHERE Id = 12071")
+        Try
+            Dim mesaje As List(Of String) = Nothing
+            Dim fisier = D112DinStat(12008, "", DialogResult.OK, mesaje)
+            Assert.Null(fisier)
+            Dim m = mesaje.Single(Function(x) x.Contains("90 de zile"))
+            Assert.Contains("Georgescu Ana" & vbNewLine & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS", m)
+            Assert.DoesNotContain(vbNewLine & "1" & vbNewLine, m & vbNewLine)
+        Finally
+            ist.ExecuteNQ("UPDATE ConcediiMedicale SET PrimaZiCM = '2024-02-05' WHERE Id = 12071")
+        End Try
     End Sub
 
     ' The comparison (toolbar "D112 comparativ"): two declarations picked in its file dialog and
