@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Windows.Forms
 Imports System.Xml
 Imports appShared
 Imports CALLARO
@@ -22,24 +23,256 @@ Public Class DeclaratiiTests
         Return doc
     End Function
 
-    <Fact>
-    Public Sub D112_2025_02_ScrieDeclaratiaStatului()
+    ' The CUI typed for a posted employee, and the prompt that asked for it.
+    Private Const CuiDetasare As String = "99887766"
+    Private Shared cerereCui As String
+
+    ''' <summary>
+    ''' The statement's window, Lichidare tab, button D112, as a user runs it (the culture frmMain
+    ''' sets): the filing-type dialog is answered with tipRect ("" the initial declaration, else
+    ''' the name of the rectifying type's button), a CUI prompt with CuiDetasare, every message box
+    ''' with raspuns. Returns the file written and the messages shown.
+    ''' </summary>
+    Private Shared Function D112DinStat(idStat As Integer, tipRect As String, raspuns As DialogResult, ByRef mesaje As List(Of String)) As String
+        Dim inainte = Date.Now.AddSeconds(-1)
+        Dim tip As New Timer With {.Interval = 100}
+        AddHandler tip.Tick,
+            Sub()
+                For Each f In Application.OpenForms.OfType(Of frmD112TipRectificativa).Where(Function(x) x.Modal).ToList()
+                    If tipRect = "" Then
+                        f.rbtDI.Checked = True
+                    Else
+                        f.rbtDR.Checked = True
+                        CType(f.panTipRect.Controls(tipRect), RadioButton).Checked = True
+                    End If
+                    f.btnOK.PerformClick()
+                Next
+                For Each f In Application.OpenForms.OfType(Of torvaTia.frmImput).Where(Function(x) x.Modal).ToList()
+                    cerereCui = f.Mesaj
+                    f.Controls.OfType(Of TextBox).First().Text = CuiDetasare
+                    CType(f.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                Next
+            End Sub
+        tip.Start()
+        cerereCui = Nothing
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ro-RO")
+        Try
+            mesaje = Dialoguri.Raspunde(
+                Sub()
+                    Dim frmGrid As New Form With {.Width = 1200, .Height = 700}
+                    Dim icg As New torvaTia.isGrid With {.Dock = DockStyle.Fill}
+                    frmGrid.Controls.Add(icg)
+                    frmGrid.Show()
+                    icg.ispWhereInterogare = "StatePlata_Id=" & idStat
+                    icg.ispIdInterogare = 3869
+                    ' The statement's row is in the list (it loads in the background), as when the
+                    ' user double-clicks it.
+                    Dim asteapta = Date.Now.AddSeconds(20)
+                    Do While icg.Grid.Rows.Count = 0 AndAlso Date.Now < asteapta
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(50)
+                    Loop
+                    Dim frm As New frmFisaStatPlata(idStat, icg)
+                    Try
+                        frm.Show()
+                        Application.DoEvents()
+                        frm.tab.SelectedTab = frm.pagLichidare
+                        ' The button stands in the statement grid's bar, where the user clicks it.
+                        Assert.True(frm.btnD112.Visible)
+                        frm.btnD112.PerformClick()
+                    Finally
+                        frm.Close()
+                        frmGrid.Close()
+                    End Try
+                End Sub, raspuns)
+        Finally
+            tip.Dispose()
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+        End Try
+        Dim folderD112 = ISS.FolderGarneTo_Date & "\XML\D112"
+        If Not Directory.Exists(folderD112) Then Return Nothing
+        ' The folder is every test run's on this machine: only this statement's month is looked at.
+        Dim luna = CDate(New torvaTia.isInterog(3869, "StatePlata_Id=" & idStat).ispDataTable.Rows(0)("StatePlata_DataStat")).ToString("yyyy.MM")
+        Return Directory.GetFiles(folderD112).Where(Function(f) Path.GetFileName(f).Contains(luna) AndAlso File.GetLastWriteTime(f) >= inainte).OrderBy(Function(f) File.GetLastWriteTime(f)).LastOrDefault()
+    End Function
+
+    ' One statement per period class (each class its own code), written from the statement's
+    ' window and read back: the employer, the three employees with their CNP and their own
+    ' sections, the co-insured spouse; from 2023 on the second employee's medical leave certificate
+    ' (section D).
+    <Theory>
+    <InlineData(12001, "2020.03", "")>
+    <InlineData(12002, "2020.11", "")>
+    <InlineData(12003, "2021.03", "")>
+    <InlineData(12004, "2022.07", "")>
+    <InlineData(12005, "2022.10", "")>
+    <InlineData(12006, "2023.03", "1005")>
+    <InlineData(12007, "2023.11", "1006")>
+    <InlineData(12008, "2024.02", "1007")>
+    <InlineData(12009, "2024.05", "1008")>
+    <InlineData(12010, "2025.02", "1009")>
+    Public Sub D112_DinLichidare_PentruFiecarePerioada(idStat As Integer, luna As String, certificat As String)
         Pornire.Porneste()
-        Dim drStat As DataRow = Nothing
-        Dim dt = Stat(12010, drStat)
-        Dim data As Date = drStat("StatePlata_DataStat")
-        Dim d As New D112_2025_02(data, New torvaTia.isDateTime(data, data.AddMonths(1).AddDays(-1)), False, 12010, drStat, dt)
-        Dim fisier As String = ""
-        Assert.Equal("", d.ScrieD112(0, fisier))
+        Dim mesaje As List(Of String) = Nothing
+        Dim fisier = D112DinStat(idStat, "", DialogResult.No, mesaje)
+        Assert.True(fisier IsNot Nothing, "no file; messages: " & String.Join(" / ", mesaje))
+        Assert.EndsWith(luna & ".XML", fisier)
+        Assert.Contains(mesaje, Function(m) m.Contains("D112 generat cu succes"))
         Dim doc = Citeste(fisier)
         Dim ns As New XmlNamespaceManager(doc.NameTable)
         ns.AddNamespace("d", "mfp:anaf:dgti:declaratie_unica:declaratie:v6")
-        Assert.Equal("2", doc.DocumentElement.GetAttribute("luna_r"))
+        Assert.Equal(CInt(luna.Substring(5)).ToString, doc.DocumentElement.GetAttribute("luna_r"))
+        Assert.Equal("0", doc.DocumentElement.GetAttribute("d_rec"))
         Assert.Equal("RO12345678", doc.SelectSingleNode("/d:declaratieUnica/d:angajator", ns).Attributes("cIf").Value)
-        Dim asig = doc.SelectNodes("/d:declaratieUnica/d:asigurat", ns)
-        Assert.Equal(3, asig.Count)
+        Assert.Equal(3, doc.SelectNodes("/d:declaratieUnica/d:asigurat", ns).Count)
+        Dim ion = doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='1800101400041']", ns)
+        Assert.Equal("Vasilescu", ion.Attributes("numeAsig").Value)
+        Assert.Equal("2820202400074", ion.SelectSingleNode("d:coAsigurati", ns).Attributes("cnp").Value)
+        ' His income tax (CalculStatPlata_IPV).
+        Assert.Equal("360", ion.Attributes("Timp_E3").Value)
         Dim ana = doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='2870505400052']", ns)
-        Assert.NotNull(ana.SelectSingleNode("d:asiguratD", ns))
-        Assert.Equal("2820202400074", doc.SelectSingleNode("//d:coAsigurati", ns).Attributes("cnp").Value)
+        Assert.Equal("264", ana.Attributes("Timp_E3").Value)
+        If certificat <> "" Then Assert.Equal(certificat, ana.SelectSingleNode("d:asiguratD", ns).Attributes("D_2").Value)
     End Sub
+
+    ' The rectifying declaration (rectifying, type 2 in frmD112TipRectificativa): the REC file named
+    ' with its type and the day, its header d_rec/tip_rec; the posted employee's section with the
+    ' CUI typed at the prompt.
+    <Fact>
+    Public Sub D112Rectificativa_FisierRECcuTipul()
+        Pornire.Porneste()
+        Dim mesaje As List(Of String) = Nothing
+        Dim fisier = D112DinStat(12009, "rbtDB_2", DialogResult.No, mesaje)
+        Assert.True(fisier IsNot Nothing, "no file; messages: " & String.Join(" / ", mesaje))
+        Assert.EndsWith("D112_Exemplu_2024.05_REC _2_" & Today.ToString("dd.MM.yyyy") & ".XML", fisier)
+        Dim doc = Citeste(fisier)
+        Dim ns As New XmlNamespaceManager(doc.NameTable)
+        ns.AddNamespace("d", "mfp:anaf:dgti:declaratie_unica:declaratie:v6")
+        Assert.Equal("1", doc.DocumentElement.GetAttribute("d_rec"))
+        Assert.Equal("2", doc.DocumentElement.GetAttribute("tip_rec"))
+        Assert.Contains("Marin Dan", cerereCui)
+        Dim det = doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='1950909400063']/d:det1", ns)
+        Assert.Equal(CuiDetasare, det.Attributes("cif_detasat").Value)
+        Assert.Equal("06.05.2024", det.Attributes("dataD1").Value)
+    End Sub
+
+    ' Yes to "open the folder" after the file is written: outside Windows there is no explorer.exe;
+    ' the job still ends, telling so, and the declaration stays written.
+    <Fact>
+    Public Sub D112_DeschideFolderul_FaraExplorer()
+        Pornire.Porneste()
+        Dim mesaje As List(Of String) = Nothing
+        Dim fisier = D112DinStat(12010, "", DialogResult.Yes, mesaje)
+        Assert.True(File.Exists(fisier))
+        Assert.Contains(mesaje, Function(m) m.Contains("D112 generat cu succes"))
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Assert.Equal(2, mesaje.Count)
+    End Sub
+
+    ' A medical leave running for more than 90 days without the CASS expert's notice number: the
+    ' declaration is not written and the message names the employee and the rule (its text only).
+    <Fact>
+    Public Sub D112_ConcediuPeste90ZileFaraAviz_NuSeScrie()
+        Pornire.Porneste()
+        ' The February 2024 certificate continues a leave that began on 1 October 2023.
+        ist.ExecuteNQ("UPDATE ConcediiMedicale SET PrimaZiCM = '2023-10-01' WHERE Id = 12071")
+        Try
+            Dim mesaje As List(Of String) = Nothing
+            Dim fisier = D112DinStat(12008, "", DialogResult.OK, mesaje)
+            Assert.Null(fisier)
+            Dim m = mesaje.Single(Function(x) x.Contains("90 de zile"))
+            Assert.Contains("Georgescu Ana" & vbNewLine & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS", m)
+            Assert.DoesNotContain(vbNewLine & "1" & vbNewLine, m & vbNewLine)
+        Finally
+            ist.ExecuteNQ("UPDATE ConcediiMedicale SET PrimaZiCM = '2024-02-05' WHERE Id = 12071")
+        End Try
+    End Sub
+
+    ' The comparison (toolbar "D112 comparativ"): two declarations picked in its file dialog and
+    ' loaded, the second employee chosen on the left; her sections show one row per month.
+    <Fact>
+    Public Sub D112Comparativ_DouaDeclaratiiAlaturi()
+        Pornire.Porneste()
+        Dim mesaje As List(Of String) = Nothing
+        Dim fisiere = {D112DinStat(12006, "", DialogResult.No, mesaje), D112DinStat(12009, "", DialogResult.No, mesaje)}
+        Dim frm As New frmComparD112
+        Dim alege As New Timer With {.Interval = 100}
+        AddHandler alege.Tick,
+            Sub()
+                For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso TypeOf x.AcceptButton Is Button).ToList()
+                    Dim nume = Controale(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                    nume.Text = String.Join(" ", fisiere.Select(Function(x) """" & Path.GetFullPath(x) & """"))
+                    CType(f.AcceptButton, Button).PerformClick()
+                Next
+            End Sub
+        alege.Start()
+        Try
+            frm.Show()
+            frm.icViewer.btnFillListaFiles.PerformClick()
+            alege.Stop()
+            Dim lista = frm.icViewer.DataGridView1
+            Assert.Equal({"2023-03", "2024-05"}, lista.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("data").Value)).OrderBy(Function(x) x).ToArray())
+            For Each r As DataGridViewRow In lista.Rows
+                r.Selected = True
+            Next
+            frm.icViewer.btnLoad.PerformClick()
+            Dim angajati = frm.icViewer.icgAsigurat.Grid
+            ' The employees' grid fills in the background.
+            Dim asteapta = Date.Now.AddSeconds(20)
+            Do While angajati.Rows.Count = 0 AndAlso Date.Now < asteapta
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Loop
+            angajati.CurrentCell = angajati.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Salariat_CNP").Value) = "2870505400052").Cells("Salariat_Denumire")
+            Dim grid = Function(nume As String) frm.icViewer.pan2.Controls.OfType(Of DataGridView).First(Function(g) g.Name = nume)
+            Dim certificate = grid("asiguratD")
+            Assert.True(certificate.Visible)
+            Assert.Equal({"1005", "1008"}, certificate.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("D_2").Value)).OrderBy(Function(x) x).ToArray())
+            Assert.Equal(2, grid("asigurat").Rows.Count)
+            Assert.Equal("Nume", grid("asigurat").Columns("numeAsig").HeaderText)
+        Finally
+            alege.Dispose()
+            frm.Close()
+        End Try
+    End Sub
+
+    ' D205 from the tree's method #GenerareD205 (the main window without its start, which the
+    ' test has already done): last year's Dividende rows, one beneficiary per CNP and income type,
+    ' the dividends ("08") summed in section II, the tax as the total to pay, the company as payer.
+    <Fact>
+    Public Sub D205_DinDividendeleAnului()
+        Pornire.Porneste()
+        Dim main = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(frmMain)), frmMain)
+        GC.SuppressFinalize(main)
+        GetType(frmMain).GetField("ist", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(main, New torvaTia.IST_PUB.Utile)
+        Dim mesaje = Dialoguri.Raspunde(Sub() ist.CallMet(main, "#GenerareD205"), DialogResult.No)
+        Assert.Contains(mesaje, Function(m) m.Contains("D205 generat cu succes"))
+        Dim an = Today.Year - 1
+        Dim doc = Citeste(ISS.FolderGarneTo_Date & "\XML\D205\D205_" & an & "12.XML")
+        Dim ns As New XmlNamespaceManager(doc.NameTable)
+        ns.AddNamespace("d", doc.DocumentElement.NamespaceURI)
+        Dim d = doc.DocumentElement
+        Assert.Equal("declaratie205", d.LocalName)
+        Assert.Equal(an.ToString, d.GetAttribute("an"))
+        Assert.Equal("0", d.GetAttribute("d_rec"))
+        Assert.Equal("RO12345678", d.GetAttribute("cui"))
+        Assert.Equal("Exemplu Salarii SRL", d.GetAttribute("den"))
+        Assert.Equal("1520", d.GetAttribute("totalPlata_A"))
+        Dim s2 = d.SelectSingleNode("d:sect_II", ns)
+        Assert.Equal({"08", "2", "19000", "1520"}, {"tip_venit", "nrben", "Tbaza", "Timp"}.Select(Function(a) s2.Attributes(a).Value).ToArray())
+        Assert.Equal(3, d.SelectNodes("d:benef", ns).Count)
+        Dim ion = d.SelectSingleNode("d:benef[@cifR='1800101400041']", ns)
+        Assert.Equal({"08", "15000", "1200"}, {"tip_venit1", "baza1", "imp1"}.Select(Function(a) ion.Attributes(a).Value).ToArray())
+        Dim alta = d.SelectSingleNode("d:benef[@cifR='2870505400052' and @tip_venit1='01']", ns)
+        Assert.Equal("100", alta.Attributes("imp1").Value)
+    End Sub
+
+    Private Shared Iterator Function Controale(c As Control) As IEnumerable(Of Control)
+        For Each x As Control In c.Controls
+            Yield x
+            For Each y In Controale(x)
+                Yield y
+            Next
+        Next
+    End Function
 End Class
