@@ -54,8 +54,9 @@ Public Class frmDocument
     ''' returns.
     ''' </summary>
     Private Sub t_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles t.Tick
-        Call MyIni(crrTabPageName)
+        ' Stopped first: the page is filled once, even when filling it fails.
         t.Stop()
+        Call MyIni(crrTabPageName)
     End Sub
 
     ''' <summary>
