@@ -24,8 +24,8 @@ INSERT INTO _Tipuri (Id, Obiect, Tip, Denumire, Pozitie) VALUES (15000, 'Interog
 INSERT INTO _Procese (Id, Denumire, IdConcept, IdStareFinal, MethodName, ico) VALUES
  (15000, 'Inchidere document', 1, 5, '', 'Folder');
 
--- Blank placeholder images for the buttons and pictures of the options window and the query
--- builder (a 16x16 transparent PNG).
+-- Blank placeholder images for the buttons and pictures of the options window, the query
+-- builder and the node editor (a 16x16 transparent PNG).
 INSERT INTO _Icons (Id, ico, icoimage) VALUES
  (15000, 'refresh.ico', decode('89504e470d0a1a0a0000000d49484452000000100000001008060000001ff3ff610000001249444154789c63601805a360148c020800000410000155375ad00000000049454e44ae426082', 'hex')),
  (15001, 'down.ico', decode('89504e470d0a1a0a0000000d49484452000000100000001008060000001ff3ff610000001249444154789c63601805a360148c020800000410000155375ad00000000049454e44ae426082', 'hex')),
@@ -34,4 +34,23 @@ INSERT INTO _Icons (Id, ico, icoimage) VALUES
  (15004, 'BO-out.ico', decode('89504e470d0a1a0a0000000d49484452000000100000001008060000001ff3ff610000001249444154789c63601805a360148c020800000410000155375ad00000000049454e44ae426082', 'hex')),
  (15005, 'CkBoxDa.ico', decode('89504e470d0a1a0a0000000d49484452000000100000001008060000001ff3ff610000001249444154789c63601805a360148c020800000410000155375ad00000000049454e44ae426082', 'hex')),
  (15006, 'CkBoxNU.ico', decode('89504e470d0a1a0a0000000d49484452000000100000001008060000001ff3ff610000001249444154789c63601805a360148c020800000410000155375ad00000000049454e44ae426082', 'hex')),
- (15007, '32 Folder.png', decode('89504e470d0a1a0a0000000d49484452000000100000001008060000001ff3ff610000001249444154789c63601805a360148c020800000410000155375ad00000000049454e44ae426082', 'hex'));
+ (15007, '32 Folder.png', decode('89504e470d0a1a0a0000000d49484452000000100000001008060000001ff3ff610000001249444154789c63601805a360148c020800000410000155375ad00000000049454e44ae426082', 'hex')),
+ (15008, 'add.ico', decode('89504e470d0a1a0a0000000d49484452000000100000001008060000001ff3ff610000001249444154789c63601805a360148c020800000410000155375ad00000000049454e44ae426082', 'hex')),
+ (15009, 'emptyBTN.ico', decode('89504e470d0a1a0a0000000d49484452000000100000001008060000001ff3ff610000001249444154789c63601805a360148c020800000410000155375ad00000000049454e44ae426082', 'hex'));
+
+-- The columns of the options window's grids, shown in query order (a column the program meets
+-- first is hidden until someone shows it); keys and the password stay hidden.
+INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
+    asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
+    cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
+    asWidth)
+SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], regexp_replace(c.m[1], '^_?[^_]+_', ''), 0, 50, '', 0,
+    'Verdana; 8pt', -16777216, -1, c.m[1] NOT LIKE '%\_Id' ESCAPE '\' AND c.m[1] <> 'Users_pass', (c.n - 1)::text,
+    false, false, false, false, 0, 0, 0, 0, ' -1', '', '', 100
+FROM (VALUES ('icgUsers', 148549), ('icgRol', 150381), ('IcgRolKey', 150382), ('icgConcepte', 500529),
+    ('icgStari', 500530), ('icgProcese', 500531), ('icgRolKeyProces', 3), ('icgOpApp', 150746),
+    ('icgListeAnexe', 4), ('icgListaAnexa', 15000), ('icgListaAnexa', 15001), ('icgImagini', 6),
+    ('icgSocietate', 4194)) AS g(grid, qid)
+JOIN _Interogari q ON q.Id = g.qid
+CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
+ON CONFLICT (Id) DO NOTHING;

@@ -148,4 +148,328 @@ Public Class OptiuniTests
             Utilizator()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Runs job; the first modal window of type T that opens meanwhile is handed to raspunde (as a
+    ''' user fills it in and clicks), and message boxes are answered Yes.
+    ''' </summary>
+    Private Shared Sub CuDialog(Of T As Form)(job As Action, raspunde As Action(Of T))
+        Dim facut = False
+        Dim tm As New Timer With {.Interval = 200}
+        AddHandler tm.Tick,
+            Sub()
+                For Each f In Application.OpenForms.OfType(Of T)().ToList()
+                    If Not facut AndAlso f.Modal AndAlso f.Visible Then
+                        facut = True
+                        raspunde(f)
+                    End If
+                Next
+            End Sub
+        tm.Start()
+        Try
+            Dialoguri.Raspunde(job)
+        Finally
+            tm.Dispose()
+        End Try
+        Assert.True(facut, GetType(T).Name & " did not open")
+    End Sub
+
+    Private Shared Function Membru(obj As Object, nume As String) As Object
+        Dim t = obj.GetType()
+        Dim p = t.GetProperty(nume, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
+        If p IsNot Nothing Then Return p.GetValue(obj)
+        Return t.GetField(nume, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(obj)
+    End Function
+
+    Private Shared Sub Sterge(sql As String, id As Integer)
+        Using cnn As New SqlConnection(ISS.GetCnnStringCALLARO)
+            cnn.Open()
+            Dim cmd As New SqlCommand(sql, cnn)
+            cmd.Parameters.AddWithValue("@id", id)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DrepturileRoluluiSiResetareaParolei()
+        Pornire.Porneste()
+        Dim ist As New Utile
+        ' A second user, whose password the implementer resets.
+        Dim dr As DataRow = ISS.dtUsers.NewRow
+        dr("Id") = ist.GetNewId("User")
+        dr("username") = "t15-" & dr("Id").ToString
+        dr("NumePrenume") = "Test Optiuni"
+        dr("idRol") = 1
+        dr("activ") = True
+        dr("pass") = New torvaTia.isCriptare(dr("Id")).SetData("veche")
+        ISS.dtUsers.Rows.Add(dr)
+        ist.UpdateDataTable(ISS.dtUsers)
+        Dim maxCheie = CLng(Scalar("SELECT COALESCE(MAX(Id), 0) FROM UserRolKey"))
+        Implementare()
+        Try
+            Using f As New CALLARO.frmOpApp(Nothing)
+                f.Show()
+                ' Rights: with the role selected, the refresh button of the rights grid gives it one
+                ' key per query, all rights on; pressed again it adds none.
+                f.icgRol.Grid.Rows(0).Selected = True
+                Dim idRol = CInt(f.icgRol.Grid.Rows(0).Cells("UserRol_Id").Value)
+                Apasa(f, "btnGetRolKeys_Click")
+                Dim chei = CLng(Scalar("SELECT COUNT(*) FROM UserRolKey WHERE IdRol = " & idRol & " AND UserView = 1 AND UserDel = 1"))
+                Assert.Equal(CLng(ISS.dtInterogari.Rows.Count), chei)
+                Apasa(f, "btnGetRolKeys_Click")
+                Assert.Equal(chei, CLng(Scalar("SELECT COUNT(*) FROM UserRolKey WHERE IdRol = " & idRol)))
+                Assert.True(f.IcgRolKey.Tabel.Rows.Count > 0)
+                ' A double click on the user resets the password to "default".
+                Dim grila = f.icgUsers.Grid
+                grila.CurrentCell = grila.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("Users_Id").Value) = CInt(dr("Id"))).Cells("Users_username")
+                Dim mesaje = Dialoguri.Raspunde(Sub() Apasa(f, "dgvUseri_DoubleClick"))
+                Assert.Contains(mesaje, Function(m) m.Contains("resetat"))
+                f.Close()
+            End Using
+            Dim pass = ist.GetDataRow("Users", dr("Id"))("pass")
+            Assert.Equal("default", New torvaTia.isCriptare(dr("Id")).GetData(pass))
+        Finally
+            Sterge("DELETE FROM UserRolKey WHERE Id > @id", maxCheie)
+            Sterge("DELETE FROM Users WHERE Id = @id", dr("Id"))
+            ISS.dtUsers.Rows.Remove(dr)
+            Call New Utile().FillTable(ISS.dtUserRolKey, "", True)
+            Utilizator()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub OCopieEsuataOpresteActualizarea()
+        Pornire.Porneste()
+        Dim ist As New Utile
+        Dim folder = ISS.FolderGarneTo_Date
+        Assert.True(ist.ExecuteNQ("UPDATE _OpApp SET Valoare = '99' WHERE Id = 0", Nothing))
+        Try
+            ' The backup folder does not exist: BACKUP fails, no script runs, the version stays.
+            ISS.FolderGarneTo_Date = Path.Combine(Path.GetTempPath(), "lipsa-" & Guid.NewGuid().ToString("N"))
+            Using f As New torvaTia.frmUpdateDB(99, ISS.VersBuild)
+                Dim mesaje = Dialoguri.Raspunde(Sub() Apasa(f, "btnOK_Click"))
+                Assert.NotEmpty(mesaje)
+                Assert.DoesNotContain("succes", f.txtMesaj.Text)
+            End Using
+            Assert.Equal("99", CStr(Scalar("SELECT Valoare FROM _OpApp WHERE Id = 0")))
+        Finally
+            ISS.FolderGarneTo_Date = folder
+            ist.ExecuteNQ("UPDATE _OpApp SET Valoare = '" & ISS.VersBuild & "' WHERE Id = 0", Nothing)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The program's main window as its start builds it (the splash's licence check, the database,
+    ''' the login), with the login form answered Yes: LoginApp's own Yes branch sets implementation
+    ''' mode. The licence check runs in a folder of its own, as in Pornire.
+    ''' </summary>
+    Private Shared Function FereastraImplementare() As CALLARO.frmMain
+        Const Cheie As String = "Microsoft\Event Manager"
+        Dim marcaj As Object
+        Using k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Cheie)
+            marcaj = k.GetValue("EventID")
+            k.DeleteValue("EventID", False)
+        End Using
+        Dim folderLicenta = seldaza.valloch.Folder
+        seldaza.valloch.Folder = Path.Combine(Path.GetTempPath(), "callaro-t15-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(seldaza.valloch.Folder)
+        Dim frm As CALLARO.frmMain = Nothing
+        Try
+            CuDialog(Of torvaTia.frmLogin)(Sub() frm = New CALLARO.frmMain, Sub(l) l.DialogResult = DialogResult.Yes)
+        Finally
+            seldaza.valloch.Folder = folderLicenta
+            Using k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Cheie)
+                If marcaj Is Nothing Then k.DeleteValue("EventID", False) Else k.SetValue("EventID", marcaj)
+            End Using
+        End Try
+        Assert.True(ISS.AppOnImplementare)
+        frm.Show()
+        Return frm
+    End Function
+
+    Private Shared Function RandNod(id As String) As DataRow
+        Return New Utile().GetDataRow("_Noduri", CInt(id))
+    End Function
+
+    <Fact>
+    Public Sub ArboreleSeEditeazaInModulImplementare()
+        Pornire.Porneste()
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Dim culturaUI = Threading.Thread.CurrentThread.CurrentUICulture
+        Dim ordine As New DataTable
+        Call New SqlDataAdapter("SELECT Id, IndexNod FROM _Noduri", ISS.GetCnnStringCALLARO).Fill(ordine)
+        Dim idMaxim = CInt(Scalar("SELECT MAX(Id) FROM _Noduri"))
+        Dim frm As CALLARO.frmMain = Nothing
+        Try
+            frm = FereastraImplementare()
+            Dim trv = DirectCast(Membru(frm, "trvCALLARO"), TreeView)
+            Assert.True(DirectCast(Membru(frm, "barTree"), ToolStrip).Visible)
+            ' Under the "Nave" folder: a new folder with two files (selecting a node runs its
+            ' method, so the test stays among nodes that only show grids).
+            trv.SelectedNode = trv.Nodes.Find("14000", True)(0)
+            Apasa(frm, "btnAddFolder_Click")
+            Dim folder = trv.SelectedNode
+            Assert.Equal("Folder nou", RandNod(folder.Name)("Denumire"))
+            Assert.True(CBool(RandNod(folder.Name)("tipFolder")))
+            Apasa(frm, "btnAddFisier_Click")
+            Dim fisier = trv.SelectedNode
+            trv.SelectedNode = folder
+            Apasa(frm, "btnAddFisier_Click")
+            Dim alDoilea = trv.SelectedNode
+            Assert.Equal(CInt(folder.Name), CInt(RandNod(fisier.Name)("idp")))
+            Assert.False(CBool(RandNod(fisier.Name)("tipFolder")))
+            ' Rename the first file (the label edited in the tree).
+            frm.GetType().GetMethod("trvCALLARO_AfterLabelEdit", BindingFlags.NonPublic Or BindingFlags.Instance).
+                Invoke(frm, {trv, New NodeLabelEditEventArgs(fisier, "Departamente")})
+            Assert.Equal("Departamente", RandNod(fisier.Name)("Denumire"))
+            ' Move the second file up, before the first.
+            trv.SelectedNode = alDoilea
+            Apasa(frm, "btnUpNod_Click")
+            Assert.Equal(0, alDoilea.Index)
+            Assert.Equal(0, CInt(RandNod(alDoilea.Name)("IndexNod")))
+            Assert.Equal(1, CInt(RandNod(fisier.Name)("IndexNod")))
+            ' Copy the first file and paste it into the folder: a row of its own, a node of its own.
+            trv.SelectedNode = fisier
+            Apasa(frm, "btnCopyNode_Click")
+            trv.SelectedNode = folder
+            Apasa(frm, "btnPasteNode_Click")
+            Dim copie = folder.LastNode
+            Assert.NotEqual(fisier.Name, copie.Name)
+            Assert.Equal("Departamente", RandNod(copie.Name)("Denumire"))
+            Assert.Equal(CInt(folder.Name), CInt(RandNod(copie.Name)("idp")))
+            ' Delete the copy: the original stays.
+            trv.SelectedNode = copie
+            Apasa(frm, "btnDeleteNod_Click")
+            Assert.Null(RandNod(copie.Name))
+            Assert.NotNull(RandNod(fisier.Name))
+            ' A folder that still holds files is not deleted.
+            trv.SelectedNode = folder
+            Dim mesaje = Dialoguri.Raspunde(Sub() Apasa(frm, "btnDeleteNod_Click"))
+            Assert.Contains(mesaje, Function(m) m.Contains("fișierele"))
+            Assert.NotNull(RandNod(folder.Name))
+        Finally
+            If frm IsNot Nothing Then frm.Dispose()
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+            Threading.Thread.CurrentThread.CurrentUICulture = culturaUI
+            Sterge("DELETE FROM _Noduri WHERE Id > @id", idMaxim)
+            For Each r As DataRow In ordine.Rows
+                Using cnn As New SqlConnection(ISS.GetCnnStringCALLARO)
+                    cnn.Open()
+                    Dim cmd As New SqlCommand("UPDATE _Noduri SET IndexNod = @i WHERE Id = @id", cnn)
+                    cmd.Parameters.AddWithValue("@i", r("IndexNod"))
+                    cmd.Parameters.AddWithValue("@id", r("Id"))
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+            Utilizator()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NodulSeConfigureazaCuButoaneAccesSiPivot()
+        Pornire.Porneste()
+        Implementare()
+        Dim ist As New Utile
+        Dim dtNoduri As New DataTable("_Noduri")
+        Dim dtBTN As New DataTable("_NoduriBTN")
+        ist.FillTable(dtNoduri, "", True)
+        ist.FillTable(dtBTN, "", True)
+        ' A file node under the root, as the tree's "add file" leaves it.
+        Dim dr = dtNoduri.NewRow
+        dr("Id") = ist.GetNewId("Noduri")
+        dr("idp") = 1
+        dr("IndexNod") = 99
+        dr("LevelNod") = 1
+        dr("Denumire") = "Fisier nou"
+        dr("icon") = "32 Folder.png"
+        dr("icoNodSelectat") = "32 Folder.png"
+        dr("codSQL") = 15001
+        dr("ispWhere") = ""
+        dr("Acces") = ""
+        dr("tipFolder") = False
+        dtNoduri.Rows.Add(dr)
+        ist.UpdateDataTable(dtNoduri)
+        Dim id = CInt(dr("Id"))
+        Dim nod As New TreeNode("Fisier nou") With {.Name = id.ToString, .Tag = New ArrayList From {dr}}
+        Try
+            Using f As New torvaTia.frmNod(nod, dtBTN)
+                f.Show()
+                Assert.Contains("Departamente", f.txtInterogare.Text)
+                f.txtDenumire.Text = "Departamente"
+                f.txtWhere.Text = "Departamente_Id > 0"
+                f.txtAcces.Text = "Admin"
+                ' A toolbar button, then its method and tooltip in the button's own dialog.
+                Apasa(f, "btnAddButton_Click")
+                Dim buton = f.bara.Items.OfType(Of ToolStripButton).Last()
+                CuDialog(Of torvaTia.frmNodEditButton)(
+                    Sub() f.EditBtn(buton, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)),
+                    Sub(d)
+                        d.txtCallMethode.Text = "#RefreshMain"
+                        d.txtToolTip.Text = "Reîncarcă"
+                        Apasa(d, "btnOK_Click")
+                    End Sub)
+                ' The pivot: average of the group column by name.
+                CuDialog(Of torvaTia.frmTabelPivot)(
+                    Sub() Apasa(f, "btnTabPiv_Click"),
+                    Sub(p)
+                        p.rbtAVERAGE.Checked = True
+                        p.lstVertical.SelectedItem = "Departamente.Denumire"
+                        p.lstOrizontal.SelectedItem = "Departamente.Grup"
+                        Apasa(p, "btnOK_Click")
+                    End Sub)
+                Apasa(f, "btnOK_Click")
+            End Using
+            Dim salvat = ist.GetDataRow("_Noduri", id)
+            Assert.Equal("Departamente", salvat("Denumire"))
+            Assert.Equal("Departamente_Id > 0", salvat("ispWhere"))
+            Assert.Equal("Admin", New torvaTia.isCriptare("").GetData(salvat("Acces"), id))
+            Assert.Equal("AVG;Departamente.Denumire;Departamente.Grup;200", salvat("TabelPivot"))
+            Dim btn = ist.GetDataRow("SELECT * FROM _NoduriBTN WHERE IdNod = " & id)
+            Assert.Equal("#RefreshMain", btn("MethodName"))
+            Assert.Equal("Reîncarcă", btn("ToolTip"))
+        Finally
+            Sterge("DELETE FROM _NoduriBTN WHERE IdNod = @id", id)
+            Sterge("DELETE FROM _Noduri WHERE Id = @id", id)
+            Utilizator()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ColoaneleGrileiSeProiecteazaInFieldProp()
+        Pornire.Porneste()
+        Implementare()
+        Dim ist As New Utile
+        Try
+            Using frm As New Form With {.Name = "frmTest15"}
+                Dim grila As New torvaTia.isGrid With {.Name = "icgTest15"}
+                frm.Controls.Add(grila)
+                frm.Show()
+                grila.ispIdInterogare = 15001
+                ' A grid met for the first time shows no column until the implementer shows it.
+                Dim col = DirectCast(grila.Grid.Columns("Departamente_Denumire"), torvaTia.isColumn)
+                Assert.False(col.Visible)
+                ' The implementation panel (the grid's "OI" button): a caption, shown, saved.
+                Apasa(grila, "btnSetOnImp_Click")
+                Assert.True(grila.GridOnImplementare)
+                col.ispLabelText = "Departament"
+                col.ispVizibil = True
+                Apasa(grila, "btnSalvareOnImp_Click")
+                Assert.False(grila.GridOnImplementare)
+            End Using
+            Dim fp = ist.GetDataRow("SELECT * FROM _FieldProp WHERE Id = 'icgTest15.15001.Departamente_Denumire'")
+            Assert.Equal("Departament", fp("asLabelText"))
+            Assert.True(CBool(fp("asVizibil")))
+            Assert.NotNull(ist.GetDataRow("SELECT * FROM _FieldProp WHERE Id = 'icgTest15.15001.Departamente_Grup'"))
+        Finally
+            Using cnn As New SqlConnection(ISS.GetCnnStringCALLARO)
+                cnn.Open()
+                Call New SqlCommand("DELETE FROM _FieldProp WHERE ParentName = 'icgTest15'", cnn).ExecuteNonQuery()
+                Call New SqlCommand("DELETE FROM _GridProp WHERE icGridName = 'icgTest15'", cnn).ExecuteNonQuery()
+            End Using
+            For Each r In ISS.dtFieldProp.Select("ParentName = 'icgTest15'")
+                ISS.dtFieldProp.Rows.Remove(r)
+            Next
+            Utilizator()
+        End Try
+    End Sub
 End Class

@@ -1918,6 +1918,9 @@ Partial Public Class frmMain
 
         dtNoduri.Rows.Add(drNodCopy)
 
+        ' The clone shares the original's Tag list and Name: the copy gets its own.
+        nodCopy.Tag = New ArrayList(CType(nodCopy.Tag, ArrayList))
+        nodCopy.Name = drNodCopy("Id").ToString
         nodCopy.Tag(0) = drNodCopy
 
         For Each nod As TreeNode In nodCopy.Nodes
