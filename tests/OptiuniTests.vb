@@ -472,4 +472,75 @@ Public Class OptiuniTests
             Utilizator()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub OInterogareNouaSiRedenumireaIdurilorFieldProp()
+        Pornire.Porneste()
+        Implementare()
+        Dim ist As New Utile
+        Using cnn As New SqlConnection(ISS.GetCnnStringCALLARO)
+            cnn.Open()
+            For Each col In {"Departamente_Id", "Departamente_Denumire"}
+                Dim cmd As New SqlCommand("INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName) VALUES (@id, 'icgVechi15', 15001, @col)", cnn)
+                cmd.Parameters.AddWithValue("@id", "icgVechi15.15001." & col)
+                cmd.Parameters.AddWithValue("@col", col)
+                cmd.ExecuteNonQuery()
+            Next
+        End Using
+        Try
+            Using f As New torvaTia.frmSQLBuilder
+                f.Show()
+                ' A new query built in a new tab, saved under the name typed in its dialog.
+                Apasa(f, "btnNew_Click")
+                Dim editor = DirectCast(f.tabSQLBuilder.SelectedTab.Tag, torvaTia.isSQLBuilder)
+                editor.QueryBuilder1.SQL = "SELECT dbo.Departamente.Id As Departamente_Id, dbo.Departamente.Denumire As Departamente_Denumire FROM dbo.Departamente"
+                CuDialog(Of torvaTia.frmImputInterogare)(
+                    Sub() Apasa(f, "btnSalvare_Click"),
+                    Sub(d)
+                        d.iciReden.drImput("_Interogari_Denumire") = "Departamente T15"
+                        d.iciReden.UpdateImput(True)
+                        Apasa(d, "btnOK_Click")
+                    End Sub)
+                Assert.Equal("Departamente T15", f.tabSQLBuilder.SelectedTab.Text)
+                Dim nou = ist.GetDataRow("SELECT * FROM _Interogari WHERE Denumire = 'Departamente T15'")
+                Assert.Equal("Departamente T15", nou("Denumire"))
+                Assert.Contains("FROM dbo.Departamente", CStr(nou("Valoare")))
+                Assert.Equal(2, New torvaTia.isInterog(CInt(nou("Id"))).ispDataTable.Columns.Count)
+                f.tabSQLBuilder.TabPages.Remove(f.tabSQLBuilder.SelectedTab)
+                ' The field settings of query 15001 listed, the old grid's renamed in one go.
+                f.btnFiledProp.Checked = True
+                Dim lista = f.icgSQLBuilder.Grid
+                lista.CurrentCell = lista.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("_Interogari_Id").Value) = 15001).Cells("_Interogari_Denumire")
+                Dim previz = f.icgPreview.Grid
+                previz.ClearSelection()
+                For Each r As DataGridViewRow In previz.Rows
+                    r.Selected = CStr(r.Cells("_FieldProp_Id").Value).StartsWith("icgVechi15.")
+                Next
+                Assert.Equal(2, previz.SelectedRows.Count)
+                CuDialog(Of appShared.frmFindReplace)(
+                    Sub() Apasa(f, "btnReplaceID_Click"),
+                    Sub(d)
+                        DirectCast(Membru(d, "cmbFind"), ComboBox).Text = "icgVechi15."
+                        DirectCast(Membru(d, "cmbReplace"), ComboBox).Text = "icgNou15."
+                        d.DialogResult = DialogResult.OK
+                    End Sub)
+                f.Close()
+            End Using
+            Assert.Equal(2L, CLng(Scalar("SELECT COUNT(*) FROM _FieldProp WHERE Id LIKE 'icgNou15.15001.%'")))
+            Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM _FieldProp WHERE Id LIKE 'icgVechi15.%'")))
+        Finally
+            Using cnn As New SqlConnection(ISS.GetCnnStringCALLARO)
+                cnn.Open()
+                Call New SqlCommand("DELETE FROM _FieldProp WHERE ParentName = 'icgVechi15'", cnn).ExecuteNonQuery()
+            End Using
+            Using cnn As New SqlConnection(ISS.GetCnnStringCALLARO)
+                cnn.Open()
+                Call New SqlCommand("DELETE FROM _Interogari WHERE Denumire = 'Departamente T15' OR Valoare = 'x'", cnn).ExecuteNonQuery()
+            End Using
+            For Each r In ISS.dtInterogari.Select("Denumire = 'Departamente T15'")
+                ISS.dtInterogari.Rows.Remove(r)
+            Next
+            Utilizator()
+        End Try
+    End Sub
 End Class
