@@ -543,4 +543,34 @@ Public Class OptiuniTests
             Utilizator()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub SocietateaPrincipalaIsiSalveazaSemnaturile()
+        Pornire.Porneste()
+        Implementare()
+        Dim inainte = Scalar("SELECT semnaturi FROM Societati WHERE IdObiectTipuri = 20")
+        Try
+            Using f As New CALLARO.frmOpApp(Nothing)
+                f.Show()
+                f.tabListeAnexe.SelectedTab = f.pagSocietate
+                Dim grila = f.icgSocietate
+                ' Edit, the signatures typed in their box, save.
+                Apasa(grila, "btnEdit_Click")
+                Assert.False(f.txtSemnaturi.ReadOnly)
+                f.txtSemnaturi.Text = "DIRECTOR" & vbCrLf & "CONTABIL SEF"
+                Dim mesaje = Dialoguri.Raspunde(Sub() Apasa(grila, "btnUpdate_Click_1"))
+                Assert.Empty(mesaje)
+                f.Close()
+            End Using
+            Assert.Equal("DIRECTOR" & vbCrLf & "CONTABIL SEF", CStr(Scalar("SELECT semnaturi FROM Societati WHERE IdObiectTipuri = 20")))
+        Finally
+            Using cnn As New SqlConnection(ISS.GetCnnStringCALLARO)
+                cnn.Open()
+                Dim cmd As New SqlCommand("UPDATE Societati SET semnaturi = @s WHERE IdObiectTipuri = 20", cnn)
+                cmd.Parameters.AddWithValue("@s", inainte)
+                cmd.ExecuteNonQuery()
+            End Using
+            Utilizator()
+        End Try
+    End Sub
 End Class

@@ -644,8 +644,9 @@ finish:
         Dim msgCall As String = ""
         Dim msgConstr As String = ""
         For Each dgw As DataGridViewCell In arrModifCells
-            ' Cells whose row has left the grid report RowIndex -1 and are skipped.
-            If dgw.RowIndex <> -1 Then
+            ' Cells whose row has left the grid report RowIndex -1 and are skipped (under Mono such
+            ' a cell keeps its index but no longer has a grid).
+            If dgw.RowIndex <> -1 AndAlso dgw.DataGridView IsNot Nothing Then
                 Dim cc As isColumn = dgw.OwningColumn
                 If cc.ispObligatoriu AndAlso dgw.Value.ToString = "" Then
                     msgCall = msgCall & vbCrLf & "     - " & cc.ispLabelText
