@@ -33,7 +33,8 @@ INSERT INTO Societati (Id, Denumire, CIF, IdObiectTipuri, IdCAEN, DatoreazaRiscA
 INSERT INTO _Concepte (Id, Denumire, Tabel) VALUES (1, 'Documente', 'Documente');
 INSERT INTO _Stari (Id, Denumire, IdConcept, Pozitie, ico) VALUES
  (1, 'Deschis', 1, 1, 'Folder'), (5, 'Inchis', 1, 2, 'Folder');
-INSERT INTO _Icons (Id, ico, icoimage) VALUES (1, 'Folder', NULL);
+-- The states' icon: a blank placeholder (a 16x16 transparent PNG).
+INSERT INTO _Icons (Id, ico, icoimage) VALUES (1, 'Folder', decode('89504e470d0a1a0a0000000d49484452000000100000001008060000001ff3ff610000001249444154789c63601805a360148c020800000410000155375ad00000000049454e44ae426082', 'hex'));
 
 INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
  (1, '_Stari', 'SELECT dbo._Stari.Id As _Stari_Id, dbo._Stari.Denumire As _Stari_Denumire, dbo._Stari.IdConcept As _Stari_IdConcept, dbo._Stari.Pozitie As _Stari_Pozitie, dbo._Stari.ico As _Stari_ico, dbo._Icons.icoimage As _Stari_icoimage FROM dbo._Stari LEFT OUTER JOIN dbo._Icons ON dbo._Icons.ico = dbo._Stari.ico', '_Stari.Id'),

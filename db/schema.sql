@@ -21,9 +21,9 @@ CREATE TABLE _GridProp (Id int PRIMARY KEY, PropName varchar(200), icGridName va
 CREATE TABLE _Tipuri (Id int PRIMARY KEY, Obiect varchar(100), Tip varchar(100), Denumire varchar(200), Pozitie int);
 CREATE TABLE _Icons (Id int PRIMARY KEY, ico varchar(200), icoimage bytea);
 CREATE TABLE _Concepte (Id int PRIMARY KEY, Denumire varchar(200), Tabel varchar(200));
-CREATE TABLE _Stari (Id int PRIMARY KEY, Denumire varchar(200), IdConcept int, Pozitie int, ico varchar(200));
+CREATE TABLE _Stari (Id int PRIMARY KEY, Denumire varchar(200), IdConcept int, Pozitie int, ico varchar(200), icoimage bytea);
 CREATE TABLE _Procese (Id int PRIMARY KEY, Denumire varchar(200), IdConcept int, IdStareIni int, IdStareFinal int,
-    MethodName varchar(200), ico varchar(200));
+    MethodName varchar(200), ico varchar(200), icoimage bytea);
 CREATE TABLE _Noduri (Id int PRIMARY KEY, Idp int, IndexNod int, LevelNod int, Denumire varchar(200), icon varchar(200),
     icoNodSelectat varchar(200), codSQL int, ispWhere varchar(1000), Acces varchar(1000), tipFolder boolean,
     MethodName varchar(200), secondPan varchar(200), TabelPivot varchar(1000));

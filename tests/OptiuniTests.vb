@@ -573,4 +573,35 @@ Public Class OptiuniTests
             Utilizator()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub OStareNouaAConceptuluiPrimesteIconita()
+        Pornire.Porneste()
+        Try
+            Using f As New CALLARO.frmOpApp(Nothing)
+                f.Show()
+                f.tabListeAnexe.SelectedTab = f.pagConcepte
+                Dim concepte = f.icgConcepte.Grid
+                concepte.CurrentCell = concepte.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("_Concepte_Denumire").Value) = "Documente").Cells("_Concepte_Denumire")
+                ' The concept's states: add one, name it, save.
+                Dim stari = f.icgStari
+                Apasa(stari, "btnAdd_Click")
+                Assert.Equal(1, CInt(stari.drAdded("_Stari_IdConcept")))
+                stari.drAdded("_Stari_Denumire") = "In lucru"
+                stari.CellEditat(stari.Grid.CurrentRow.Cells("_Stari_Denumire"))
+                Dim mesaje = Dialoguri.Raspunde(Sub() Apasa(stari, "btnUpdate_Click_1"))
+                Assert.Empty(mesaje)
+                f.Close()
+            End Using
+            Dim stare = New Utile().GetDataRow("SELECT * FROM _Stari WHERE Denumire = 'In lucru'")
+            Assert.Equal("In lucru", stare("Denumire"))
+            Assert.Equal(1, CInt(stare("IdConcept")))
+            Assert.Equal("32 Folder.png", stare("ico"))
+        Finally
+            Using cnn As New SqlConnection(ISS.GetCnnStringCALLARO)
+                cnn.Open()
+                Call New SqlCommand("DELETE FROM _Stari WHERE Denumire = 'In lucru'", cnn).ExecuteNonQuery()
+            End Using
+        End Try
+    End Sub
 End Class
