@@ -453,13 +453,27 @@ Public Class OptiuniTests
                 Assert.True(grila.GridOnImplementare)
                 col.ispLabelText = "Departament"
                 col.ispVizibil = True
+                ' The group column is picked from the types list: its source query, then the
+                ' mapping ticked in the mapping dialog (update the group from the type's name).
+                Dim grup = DirectCast(grila.Grid.Columns("Departamente_Grup"), torvaTia.isColumn)
+                grup.ispCodImput = "15000"
+                CuDialog(Of torvaTia.frmOnImp)(
+                    Sub() grup.ispStrImput = "*",
+                    Sub(d)
+                        Dim panouri = d.Controls.OfType(Of Panel)().ToList()
+                        panouri.First(Function(p) p.Name = "Departamente_Grup").Controls.OfType(Of RadioButton)().First(Function(r) r.Text = "u").Checked = True
+                        panouri.First(Function(p) p.Name = "_Tipuri_Denumire").Controls.OfType(Of CheckBox)().First().Checked = True
+                        d.DialogResult = DialogResult.OK
+                    End Sub)
                 Apasa(grila, "btnSalvareOnImp_Click")
                 Assert.False(grila.GridOnImplementare)
             End Using
             Dim fp = ist.GetDataRow("SELECT * FROM _FieldProp WHERE Id = 'icgTest15.15001.Departamente_Denumire'")
             Assert.Equal("Departament", fp("asLabelText"))
             Assert.True(CBool(fp("asVizibil")))
-            Assert.NotNull(ist.GetDataRow("SELECT * FROM _FieldProp WHERE Id = 'icgTest15.15001.Departamente_Grup'"))
+            Dim fpGrup = ist.GetDataRow("SELECT * FROM _FieldProp WHERE Id = 'icgTest15.15001.Departamente_Grup'")
+            Assert.Equal("15000", fpGrup("cmCodImput"))
+            Assert.Equal("uDepartamente_Grup=_Tipuri_Denumire;", fpGrup("cmStrImput"))
         Finally
             Using cnn As New SqlConnection(ISS.GetCnnStringCALLARO)
                 cnn.Open()
