@@ -321,7 +321,18 @@ Public Class OptiuniTests
             ' Rename the first file (the label edited in the tree).
             frm.GetType().GetMethod("trvCALLARO_AfterLabelEdit", BindingFlags.NonPublic Or BindingFlags.Instance).
                 Invoke(frm, {trv, New NodeLabelEditEventArgs(fisier, "Departamente")})
+            fisier.Text = "Departamente" ' as the tree does when the edit ends
             Assert.Equal("Departamente", RandNod(fisier.Name)("Denumire"))
+            ' A middle click on the file opens its settings (frmNod): a filter, OK.
+            trv.SelectedNode = fisier
+            CuDialog(Of torvaTia.frmNod)(
+                Sub() frm.GetType().GetMethod("trvCALLARO_MouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).
+                    Invoke(frm, {trv, New MouseEventArgs(MouseButtons.Middle, 1, 10, 10, 0)}),
+                Sub(d)
+                    d.txtWhere.Text = "_Noduri_Id > 0"
+                    Apasa(d, "btnOK_Click")
+                End Sub)
+            Assert.Equal("_Noduri_Id > 0", RandNod(fisier.Name)("ispWhere"))
             ' Move the second file up, before the first.
             trv.SelectedNode = alDoilea
             Apasa(frm, "btnUpNod_Click")
