@@ -151,9 +151,9 @@ Public Class OptiuniTests
 
     ''' <summary>
     ''' Runs job; the first modal window of type T that opens meanwhile is handed to raspunde (as a
-    ''' user fills it in and clicks), and message boxes are answered Yes.
+    ''' user fills it in and clicks); message boxes are answered Yes and their texts returned.
     ''' </summary>
-    Private Shared Sub CuDialog(Of T As Form)(job As Action, raspunde As Action(Of T))
+    Private Shared Function CuDialog(Of T As Form)(job As Action, raspunde As Action(Of T)) As List(Of String)
         Dim facut = False
         Dim tm As New Timer With {.Interval = 200}
         AddHandler tm.Tick,
@@ -166,13 +166,15 @@ Public Class OptiuniTests
                 Next
             End Sub
         tm.Start()
+        Dim mesaje As List(Of String)
         Try
-            Dialoguri.Raspunde(job)
+            mesaje = Dialoguri.Raspunde(job)
         Finally
             tm.Dispose()
         End Try
         Assert.True(facut, GetType(T).Name & " did not open")
-    End Sub
+        Return mesaje
+    End Function
 
     Private Shared Function Membru(obj As Object, nume As String) As Object
         Dim t = obj.GetType()
@@ -518,8 +520,10 @@ Public Class OptiuniTests
                 ' A new query built in a new tab, saved under the name typed in its dialog.
                 Apasa(f, "btnNew_Click")
                 Dim editor = DirectCast(f.tabSQLBuilder.SelectedTab.Tag, torvaTia.isSQLBuilder)
+                ' The query typed into the builder (its text editor hands it to the builder); typed, it
+                ' has no key yet, which the save says.
                 editor.QueryBuilder1.SQL = "SELECT dbo.Departamente.Id As Departamente_Id, dbo.Departamente.Denumire As Departamente_Denumire FROM dbo.Departamente"
-                CuDialog(Of torvaTia.frmImputInterogare)(
+                Dim mesaje = CuDialog(Of torvaTia.frmImputInterogare)(
                     Sub() Apasa(f, "btnSalvare_Click"),
                     Sub(d)
                         d.iciReden.drImput("_Interogari_Denumire") = "Departamente T15"
@@ -527,14 +531,31 @@ Public Class OptiuniTests
                         Apasa(d, "btnOK_Click")
                     End Sub)
                 Assert.Equal("Departamente T15", f.tabSQLBuilder.SelectedTab.Text)
+                Assert.Contains(mesaje, Function(m) m.Contains("PrimaryKey"))
                 Dim nou = ist.GetDataRow("SELECT * FROM _Interogari WHERE Denumire = 'Departamente T15'")
                 Assert.Equal("Departamente T15", nou("Denumire"))
                 Assert.Contains("FROM dbo.Departamente", CStr(nou("Valoare")))
                 Assert.Equal(2, New torvaTia.isInterog(CInt(nou("Id"))).ispDataTable.Columns.Count)
                 f.tabSQLBuilder.TabPages.Remove(f.tabSQLBuilder.SelectedTab)
+                ' Its text and key set in the SQL editor (the list's edit button): one more column.
+                Dim lista = f.icgSQLBuilder.Grid
+                Dim rand = lista.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("_Interogari_Id").Value) = CInt(nou("Id")))
+                ' Selected, its preview fails for want of a key (the grid says so).
+                Dialoguri.Raspunde(Sub() lista.CurrentCell = rand.Cells("_Interogari_Denumire"))
+                lista.ClearSelection()
+                rand.Selected = True
+                CuDialog(Of torvaTia.frmSQLEdit)(
+                    Sub() Apasa(f, "btnCkInterogari_Click"),
+                    Sub(d)
+                        d.txtPK.Text = "Departamente.Id"
+                        d.txtSQL.Text = d.txtSQL.Text.Replace(" FROM ", ", dbo.Departamente.Grup As Departamente_Grup FROM ")
+                        d.DialogResult = DialogResult.OK
+                    End Sub)
+                Dim editat = New torvaTia.isInterog(CInt(nou("Id")))
+                Assert.Equal("Departamente.Id", editat.ispPKName)
+                Assert.Equal(3, editat.ispDataTable.Columns.Count)
                 ' The field settings of query 15001 listed, the old grid's renamed in one go.
                 f.btnFiledProp.Checked = True
-                Dim lista = f.icgSQLBuilder.Grid
                 lista.CurrentCell = lista.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("_Interogari_Id").Value) = 15001).Cells("_Interogari_Denumire")
                 Dim previz = f.icgPreview.Grid
                 previz.ClearSelection()
