@@ -124,7 +124,8 @@ Public Class Utile
         ZiCurentaFormatUniversal = Data
         _pDataSistem = Data
         DataToTextFrom00 = Data
-        DataToTextFrom033 = Data
+        ' The task form's filter (frmMain.CkTask): due by the date and time now, as tasks are postponed by minutes and hours.
+        DataToTextFrom033 = DataOra
         DataSiOraSQL = DataOra
     End Enum
 
@@ -762,6 +763,8 @@ Public Class Utile
         Dim baraSursa As ToolStrip = item(0).GetCurrentParent
 
         For Each stsi As ToolStripItem In item
+            ' Scos intai din bara lui, cum face Windows Forms la Add (Mono il lasa si acolo, ascuns cu ea).
+            If stsi.Owner IsNot Nothing Then stsi.Owner.Items.Remove(stsi)
             baraDestinatie.Items.Add(stsi)
             stsi.Visible = True
         Next
@@ -785,6 +788,7 @@ Public Class Utile
 
 
         For Each stsi As ToolStripItem In items
+            baraSursa.Items.Remove(stsi)
             baraDestinatie.Items.Add(stsi)
             stsi.Visible = True
         Next
@@ -1525,7 +1529,13 @@ Public Class Utile
             fs.Close()
 
             ' deschiderea fisierului cu aplicatia default a sistemului pentru tipul de fisier
-            Process.Start(filePath)
+            ' (Mono's shell execute only runs executables: elsewhere than Windows the desktop's
+            ' opener, xdg-open, gets the file)
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                Process.Start("xdg-open", """" & filePath & """")
+            Else
+                Process.Start(filePath)
+            End If
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -2117,14 +2127,14 @@ Public Class Utile
         sqlCmd.Connection = thisConnection
 
         ' Value, DOAR_CONTINUT si ColoanaValoare cer valoarea campului, Id Id-ul liniei gasite;
-        ' UltimPlusUn urmatorul Id.
+        ' UltimPlusUn ultimul Id, la care apelantul adauga unu pentru o linie noua (Id-ul unei linii cautate ramane al ei).
         Dim functie As String = scalar.ToString
         Select Case scalar
             Case _SelectScalar.Id : functie = "" : camp = "Id"
             Case _SelectScalar.Value, _SelectScalar.DOAR_CONTINUT, _SelectScalar.ColoanaValoare : functie = ""
             Case _SelectScalar.Suma : functie = "SUM"
             Case _SelectScalar.MaxValue, _SelectScalar.MaxOfColumnValue : functie = "MAX"
-            Case _SelectScalar.UltimPlusUn : functie = "1 + MAX"
+            Case _SelectScalar.UltimPlusUn : functie = "MAX"
         End Select
         If conditiaWHERE = "" Then
             sqlCmd.CommandText = "SELECT " & functie & " (" & camp & ") FROM " & tabel
