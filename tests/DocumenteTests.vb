@@ -29,9 +29,12 @@ Public Class DocumenteTests
             registru.ispIdInterogare = 649856
             Using f As New CALLARO.frmDocument(13001, registru)
                 f.Show()
-                For i = 1 To 50
+                ' The form fills its grids on its first timer tick (5 ms after Show).
+                Dim limita0 = Date.Now.AddSeconds(10)
+                While f.icgDoc.Tabel Is Nothing AndAlso Date.Now < limita0
                     Application.DoEvents()
-                Next
+                    Threading.Thread.Sleep(10)
+                End While
                 Assert.Equal(1, f.icgDoc.Tabel.Select("DocAtasate_Id = " & id).Length)
                 f.icgDoc.Grid.CurrentCell = f.icgDoc.Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("DocAtasate_Id").Value) = id).Cells("DocAtasate_FileName")
                 ImportExportTests.AlegeFisier(Sub() f.btnAddDoc.PerformClick(), fisier)

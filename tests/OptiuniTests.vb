@@ -520,9 +520,17 @@ Public Class OptiuniTests
                 ' A new query built in a new tab, saved under the name typed in its dialog.
                 Apasa(f, "btnNew_Click")
                 Dim editor = DirectCast(f.tabSQLBuilder.SelectedTab.Tag, torvaTia.isSQLBuilder)
-                ' The query typed into the builder (its text editor hands it to the builder); typed, it
-                ' has no key yet, which the save says.
-                editor.QueryBuilder1.SQL = "SELECT dbo.Departamente.Id As Departamente_Id, dbo.Departamente.Denumire As Departamente_Denumire FROM dbo.Departamente"
+                ' Built in the builder: the table's fields double-clicked in its schema tree, Id (the key)
+                ' and Denumire.
+                Dim qb = editor.QueryBuilder1
+                Dim arbore = DirectCast(Membru(qb, "schemaTree"), TreeView)
+                Dim tabel = arbore.Nodes.Cast(Of TreeNode).SelectMany(Function(d) d.Nodes.Cast(Of TreeNode)).
+                    SelectMany(Function(g) g.Nodes.Cast(Of TreeNode)).First(Function(n) n.Text = "dbo.Departamente")
+                tabel.Expand()
+                For Each camp In {"Id (PK)", "Denumire"}
+                    qb.GetType().GetMethod("SchemaTree_NodeMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+                        Invoke(qb, {arbore, New TreeNodeMouseClickEventArgs(tabel.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = camp), MouseButtons.Left, 2, 0, 0)})
+                Next
                 Dim mesaje = CuDialog(Of torvaTia.frmImputInterogare)(
                     Sub() Apasa(f, "btnSalvare_Click"),
                     Sub(d)
@@ -531,24 +539,24 @@ Public Class OptiuniTests
                         Apasa(d, "btnOK_Click")
                     End Sub)
                 Assert.Equal("Departamente T15", f.tabSQLBuilder.SelectedTab.Text)
-                Assert.Contains(mesaje, Function(m) m.Contains("PrimaryKey"))
+                Assert.Empty(mesaje)
                 Dim nou = ist.GetDataRow("SELECT * FROM _Interogari WHERE Denumire = 'Departamente T15'")
                 Assert.Equal("Departamente T15", nou("Denumire"))
-                Assert.Contains("FROM dbo.Departamente", CStr(nou("Valoare")))
+                Assert.Equal("SELECT dbo.Departamente.Id AS Departamente_Id, dbo.Departamente.Denumire AS Departamente_Denumire" & vbCrLf & "FROM dbo.Departamente", CStr(nou("Valoare")))
+                Assert.Equal("Departamente.Id", nou("PK"))
                 Assert.Equal(2, New torvaTia.isInterog(CInt(nou("Id"))).ispDataTable.Columns.Count)
                 f.tabSQLBuilder.TabPages.Remove(f.tabSQLBuilder.SelectedTab)
-                ' Its text and key set in the SQL editor (the list's edit button): one more column.
+                ' Its text edited in the SQL editor (the list's edit button): one more column.
                 Dim lista = f.icgSQLBuilder.Grid
                 Dim rand = lista.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("_Interogari_Id").Value) = CInt(nou("Id")))
-                ' Selected, its preview fails for want of a key (the grid says so).
-                Dialoguri.Raspunde(Sub() lista.CurrentCell = rand.Cells("_Interogari_Denumire"))
+                lista.CurrentCell = rand.Cells("_Interogari_Denumire")
                 lista.ClearSelection()
                 rand.Selected = True
                 CuDialog(Of torvaTia.frmSQLEdit)(
                     Sub() Apasa(f, "btnCkInterogari_Click"),
                     Sub(d)
-                        d.txtPK.Text = "Departamente.Id"
-                        d.txtSQL.Text = d.txtSQL.Text.Replace(" FROM ", ", dbo.Departamente.Grup As Departamente_Grup FROM ")
+                        Assert.Equal("Departamente.Id", d.txtPK.Text)
+                        d.txtSQL.Text = d.txtSQL.Text.Replace("AS Departamente_Denumire", "AS Departamente_Denumire, dbo.Departamente.Grup AS Departamente_Grup")
                         d.DialogResult = DialogResult.OK
                     End Sub)
                 Dim editat = New torvaTia.isInterog(CInt(nou("Id")))

@@ -3,7 +3,7 @@
 // `[srv].[db].dbo.t` and `[db].dbo.t` become `db.t` and `dbo.t` becomes `t`. Bracketed names become
 // quoted lower-case names, N'..' becomes '..', LIKE becomes ILIKE (SQL Server compares without case),
 // ISNULL becomes coalesce, nvarchar(max)/ntext become text, CAST(.. AS BIT) becomes boolean and
-// COLLATE clauses are dropped, INFORMATION_SCHEMA.TABLES lists the current database's tables only.
+// COLLATE clauses are dropped, INFORMATION_SCHEMA's views list the current database's objects (dbo).
 // String +, boolean = integer, YEAR() etc. are PostgreSQL objects made
 // by setup.sql. Every name the statement spells is remembered so that result columns get back the
 // statement's spelling (PostgreSQL folds unquoted names to lower case).
@@ -143,13 +143,13 @@ static class Translator
                         i = nx;
                         continue;
                     }
-                    if (Is(tok, "INFORMATION_SCHEMA") && next?.Text == "." && Next(t, nx) is int tb && tb >= 0 && Is(t[tb], "TABLES"))
+                    if (Is(tok, "INFORMATION_SCHEMA") && next?.Text == "." && Next(t, nx) is int tb && tb >= 0 && InfoView(t[tb].Name) is string view)
                     {
-                        // SQL Server lists the current database's tables, spelled as created.
-                        var spelled = string.Join(", ", Program.SchemaNames.Select(kv => "('" + kv.Key.Replace("'", "''") + "', '" + kv.Value.Replace("'", "''") + "')"));
-                        outp.Add(new Tok(K.Ident, "(SELECT t.table_catalog, t.table_schema, coalesce(n.s, t.table_name::text) AS table_name, t.table_type FROM information_schema.tables t"
-                            + (spelled == "" ? "" : " LEFT JOIN (VALUES " + spelled + ") AS n(l, s) ON n.l = t.table_name::text")
-                            + (spelled == "" ? " CROSS JOIN (SELECT NULL::text AS s) n" : "") + " WHERE t.table_schema = current_schema()) AS tables"));
+                        // Named after the view unless the statement names it (`... KEY_COLUMN_USAGE k`).
+                        int al = Next(t, tb);
+                        bool named = al >= 0 && IsName(t[al]) && !new[] { "WHERE", "JOIN", "INNER", "LEFT", "RIGHT", "FULL", "CROSS", "ON",
+                            "ORDER", "GROUP", "HAVING", "UNION" }.Any(k => Is(t[al], k));
+                        outp.Add(new Tok(K.Ident, view + (named ? "" : " AS " + t[tb].Name.ToLowerInvariant())));
                         i = tb;
                         break;
                     }
@@ -182,6 +182,28 @@ static class Translator
     }
 
     /// <summary>Names (lower case → spelling) of every name in a schema script.</summary>
+    // SQL Server's INFORMATION_SCHEMA views list the current database's objects, in schema dbo,
+    // with names spelled as created.
+    static string InfoView(string name)
+    {
+        var spelled = string.Join(", ", Program.SchemaNames.Select(kv => "('" + kv.Key.Replace("'", "''") + "', '" + kv.Value.Replace("'", "''") + "')"));
+        string Spell(string col) => spelled == "" ? col + "::text"
+            : "coalesce((SELECT n.s FROM (VALUES " + spelled + ") AS n(l, s) WHERE n.l = " + col + "::text), " + col + "::text)";
+        string from(string view, string a, string cols) =>
+            "(SELECT " + cols + " FROM information_schema." + view + " " + a + " WHERE " + a + ".table_schema = current_schema())";
+        return name.ToUpperInvariant() switch
+        {
+            "TABLES" => from("tables", "t", "t.table_catalog, 'dbo' AS table_schema, " + Spell("t.table_name") + " AS table_name, t.table_type"),
+            "COLUMNS" => from("columns", "c", "'dbo' AS table_schema, " + Spell("c.table_name") + " AS table_name, " + Spell("c.column_name") +
+                " AS column_name, c.ordinal_position, c.data_type"),
+            "TABLE_CONSTRAINTS" => from("table_constraints", "c", "c.constraint_name, 'dbo' AS table_schema, " + Spell("c.table_name") +
+                " AS table_name, c.constraint_type"),
+            "KEY_COLUMN_USAGE" => from("key_column_usage", "k", "k.constraint_name, 'dbo' AS table_schema, " + Spell("k.table_name") +
+                " AS table_name, " + Spell("k.column_name") + " AS column_name, k.ordinal_position"),
+            _ => null
+        };
+    }
+
     public static void CollectNames(string text, Dictionary<string, string> names)
     {
         foreach (var tok in Tokenize(text))
