@@ -1,0 +1,529 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports appShared
+Imports torvaTia
+Imports torvaTia.IST_PUB
+Imports Xunit
+
+' The main window from the start (splash, login, frmMain) and the jobs on it: task reminders,
+' printing a grid, the detail and pivot panes, the tree's refresh and methods, About and exit.
+' Needs the SQL Server stand-in (stubs/sqlserver/start) running with the shipped database.
+Public Class EcranTests
+    Private ReadOnly ist As New Utile
+    Private Const Parola As String = "parola-ecran"
+
+    Private Shared Function Camp(Of T)(obj As Object, nume As String) As T
+        Return CType(obj.GetType().GetProperty(nume, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(obj), T)
+    End Function
+
+    Private Shared Sub Apeleaza(obj As Object, metoda As String, ParamArray args() As Object)
+        obj.GetType().GetMethod(metoda, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(obj, args)
+    End Sub
+
+    ''' <summary>Answers the windows a job opens, by their type's name, once each, as a user would.</summary>
+    Private Class Raspunzator
+        Implements IDisposable
+        Public ReadOnly Raspunsuri As New Dictionary(Of String, Action(Of Form))
+        Private ReadOnly tratate As New HashSet(Of Form)
+        Private ReadOnly t As New Timer With {.Interval = 200}
+
+        Public Sub New()
+            AddHandler t.Tick, AddressOf Tick
+            t.Start()
+        End Sub
+
+        Private Sub Tick(sender As Object, e As EventArgs)
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                Dim raspuns As Action(Of Form) = Nothing
+                If f.Visible AndAlso Not tratate.Contains(f) AndAlso Raspunsuri.TryGetValue(f.GetType().Name, raspuns) Then
+                    tratate.Add(f)
+                    raspuns(f)
+                End If
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            t.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>Lets the windows' timers and messages run until cat is true or the time is up.</summary>
+    Private Shared Sub Asteapta(cat As Func(Of Boolean), Optional secunde As Integer = 20)
+        Dim pana = Date.Now.AddSeconds(secunde)
+        Do Until cat() OrElse Date.Now > pana
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Runs job on the main window as the program's start opens it: the splash (it closes itself),
+    ''' IniAppShared, the login of a user of the admin role (answered by r), the window shown. The
+    ''' window is closed at the end (the licence's closing call, the temp folder removed) and the
+    ''' shared state is put back as found.
+    ''' </summary>
+    Private Sub PeFereastraPrincipala(r As Raspunzator, job As Action(Of CALLARO.frmMain))
+        Pornire.Porneste()
+        Dim dr As DataRow = ISS.dtUsers.NewRow
+        dr("Id") = ist.GetNewId("User")
+        dr("username") = "ecran" & dr("Id").ToString
+        dr("NumePrenume") = "Test Ecran"
+        dr("idRol") = 1
+        dr("activ") = True
+        dr("pass") = New isCriptare(dr("Id")).SetData(Parola)
+        ISS.dtUsers.Rows.Add(dr)
+        ist.UpdateDataTable(ISS.dtUsers)
+        Dim idUser As Integer = dr("Id")
+        r.Raspunsuri("frmLogin") =
+            Sub(f)
+                Camp(Of ComboBox)(f, "cmbUser").SelectedValue = idUser
+                Camp(Of TextBox)(f, "txtPass").Text = Parola
+                Camp(Of Button)(f, "OK").PerformClick()
+            End Sub
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Dim folderLicenta = seldaza.valloch.Folder
+        seldaza.valloch.Folder = Pornire.FolderLicentaTeste
+        Dim stare = (ISS.idUser, ISS.UserName, ISS.idRol, ISS.RolName, ISS.userDenumire)
+        Try
+            Using frm As New CALLARO.frmMain
+                Assert.Equal(idUser, ISS.idUser)
+                frm.Show()
+                Application.DoEvents()
+                job(frm)
+                frm.Close()
+            End Using
+        Finally
+            seldaza.valloch.Folder = folderLicenta
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+            Threading.Thread.CurrentThread.CurrentUICulture = cultura
+            ISS.idUser = stare.idUser
+            ISS.UserName = stare.UserName
+            ISS.idRol = stare.idRol
+            ISS.RolName = stare.RolName
+            ISS.userDenumire = stare.userDenumire
+            ISS.AppOnImplementare = False
+            Executa("DELETE FROM Users WHERE Id = @id", ("@id", idUser))
+            Call New CALLARO.CALLARO_PUB.isComune().FillAll()
+        End Try
+    End Sub
+
+    Private Shared Sub Executa(sql As String, ParamArray valori() As (String, Object))
+        Using cnn As New SqlConnection(ISS.GetCnnStringCALLARO), cmd As New SqlCommand(sql, cnn)
+            For Each v In valori
+                cmd.Parameters.AddWithValue(v.Item1, v.Item2)
+            Next
+            cnn.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Sub SelecteazaNod(frm As CALLARO.frmMain, id As Integer)
+        Dim arbore = Camp(Of TreeView)(frm, "trvCALLARO")
+        arbore.SelectedNode = arbore.Nodes.Find(id.ToString, True)(0)
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub TaskurileScadenteSeDeschidDinCeasulFerestreiSiSeAmanaSauRezolva()
+        Pornire.Porneste()
+        Dim acum = Date.Now
+        ' Two due tasks for everyone (one without a description) and one due in two days.
+        Const Insert As String = "INSERT INTO Taskuri (Id, Task, Descriere, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (@id, @task, @desc, @scadent, 1, 1, @owner)"
+        Executa(Insert, ("@id", 8001), ("@task", "Plata furnizori"), ("@desc", "De facut: plata furnizori"), ("@scadent", acum.AddHours(-1)), ("@owner", -1))
+        Executa(Insert, ("@id", 8002), ("@task", "Raport lunar"), ("@desc", DBNull.Value), ("@scadent", acum.AddHours(-2)), ("@owner", -1))
+        Executa(Insert, ("@id", 8003), ("@task", "Inventar"), ("@desc", "De facut: inventar"), ("@scadent", acum.AddDays(2)), ("@owner", -1))
+        Dim randuri As New List(Of Integer)
+        Try
+            Using r As New Raspunzator
+                ' The reminder: the first row postponed by the first interval (5 minutes), then
+                ' the one left resolved, which closes the form.
+                r.Raspunsuri("frmTask") =
+                    Sub(f)
+                        Dim grila = Camp(Of isGrid)(f, "icgTaskuri")
+                        randuri.Add(grila.Grid.Rows.Count)
+                        Camp(Of Button)(f, "btnAmanat").PerformClick()
+                        randuri.Add(grila.Grid.Rows.Count)
+                        Camp(Of Button)(f, "btnRezolvat").PerformClick()
+                    End Sub
+                PeFereastraPrincipala(r,
+                    Sub(frm)
+                        Asteapta(Function() randuri.Count = 2 AndAlso Not Application.OpenForms.OfType(Of frmTask).Any())
+                    End Sub)
+            End Using
+            Assert.Equal({2, 1}, randuri)
+            Dim taskuri = ist.GetFilledTable("Taskuri", "Id IN (8001, 8002, 8003)")
+            Dim amanate = taskuri.Select("Deschis = True AND Scadent > #" & acum.ToString("MM/dd/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "#")
+            Dim rezolvate = taskuri.Select("Deschis = False")
+            Assert.Equal(2, amanate.Length)
+            Assert.Single(rezolvate)
+            Assert.Contains(amanate, Function(t) t("Id") = 8003)
+            ' Postponed by 5 minutes from now.
+            Dim amanat = amanate.First(Function(t) t("Id") <> 8003)
+            Assert.InRange(CDate(amanat("Scadent")), acum.AddMinutes(4), Date.Now.AddMinutes(6))
+        Finally
+            Executa("DELETE FROM Taskuri WHERE Id IN (8001, 8002, 8003)")
+            ist.FillTableInterogare(ISS.dtTaskuri)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ImprimareaGrileiArataRandurileVizibileSiSocietatea()
+        Dim tabele As New Dictionary(Of String, DataTable)
+        Dim parametri As String = ""
+        Using r As New Raspunzator
+            ' The preview window: the report's tables as its tabs show them.
+            r.Raspunsuri("Form") =
+                Sub(f)
+                    Dim preview = f.Controls.OfType(Of FastReport.Preview.PreviewControl).Single()
+                    For Each tab As TabPage In preview.Controls.OfType(Of TabControl).Single().TabPages
+                        tabele(tab.Text) = CType(tab.Controls.OfType(Of DataGridView).Single().DataSource, DataTable)
+                    Next
+                    parametri = String.Join(" ", preview.Controls.OfType(Of Label).Select(Function(l) l.Text))
+                    f.Close()
+                End Sub
+            PeFereastraPrincipala(r,
+                Sub(frm)
+                    SelecteazaNod(frm, 8000)
+                    Dim grila = Camp(Of isGrid)(frm, "icgMain")
+                    ' The admin role may update the employees, so it may print them.
+                    Assert.True(grila.btnPrint.Visible)
+                    ' A column hidden (show/hide columns) is not printed.
+                    Dim cnp = CType(grila.Grid.Columns("Salariat_CNP"), isColumn)
+                    cnp.ispVizibil = False
+                    grila.btnPrint.PerformClick()
+                    cnp.ispVizibil = True
+                End Sub)
+        End Using
+        Dim date_ = tabele("bndDate")
+        Assert.Equal({"Dumitru", "Ionescu", "Popa"}, date_.Rows.Cast(Of DataRow).Select(Function(d) d("Nume").ToString).OrderBy(Function(s) s))
+        Assert.False(date_.Columns.Contains("CNP"))
+        Assert.Equal("Exemplu Salarii SRL", tabele("Societati").Rows(0)("Denumire"))
+        Assert.Contains("Salariati si contracte", parametri)
+    End Sub
+
+    <Fact>
+    Public Sub PanoulDeDetaliiSiPivotulNoduluiCuRedenumire()
+        Pornire.Porneste()
+        Dim pivotInitial = ist.GetDataRow("_Noduri", 8000)("TabelPivot")
+        Try
+            Using r As New Raspunzator
+                r.Raspunsuri("frmImput") =
+                    Sub(f)
+                        f.Controls.OfType(Of TextBox).Last().Text = "Maria I."
+                        Camp(Of Button)(f, "btnOK").PerformClick()
+                    End Sub
+                PeFereastraPrincipala(r,
+                    Sub(frm)
+                        SelecteazaNod(frm, 8000)
+                        Dim grila = Camp(Of isGrid)(frm, "icgMain")
+                        Dim detalii = Camp(Of isGrid)(frm, "icgSecondPan")
+                        Assert.False(Camp(Of SplitContainer)(frm, "panGrids").Panel2Collapsed)
+                        ' The detail pane: the contracts of the current employee.
+                        Dim idSalariat = grila.Grid.CurrentRow.Cells("Salariat_Id").Value
+                        Assert.NotEqual(0, detalii.Grid.Rows.Count)
+                        Assert.Contains(detalii.Grid.Columns.Cast(Of DataGridViewColumn), Function(c) c.Visible AndAlso c.Name = "ContractM_Denumire")
+                        Assert.All(detalii.Grid.Rows.Cast(Of DataGridViewRow), Sub(d) Assert.Equal(idSalariat, d.Cells("ContractM_IdSalariat").Value))
+                        ' The pivot: one row per company, one column per surname, the count.
+                        Dim pivot = Camp(Of DataGridView)(frm, "dgvPivot")
+                        Assert.False(Camp(Of SplitContainer)(frm, "panTree").Panel2Collapsed)
+                        Assert.Equal({"Societate", "Dumitru", "Ionescu", "Popa"}, pivot.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
+                        Assert.Equal("1", pivot.Rows(0).Cells(2).Value.ToString)
+                        ' Rename the Ionescu column through the pane's menu.
+                        pivot.ClearSelection()
+                        pivot.Rows(0).Cells(2).Selected = True
+                        Apeleaza(frm, "FormatPivotTable", Camp(Of ToolStripMenuItem)(frm, "cmnPivRename"))
+                        Assert.Equal("Maria I.", pivot.Columns(2).HeaderText)
+                    End Sub)
+            End Using
+            Assert.Equal("Societate|Dumitru|Maria I.|Popa", ist.GetDataRow("_Noduri", 8000)("TabelPivot").ToString.Split(";")(5))
+        Finally
+            Executa("UPDATE _Noduri SET TabelPivot = @p WHERE Id = 8000", ("@p", pivotInitial))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ReimprospatareaArboreluiSiMetodaUnuiNod()
+        Try
+            Using r As New Raspunzator
+                PeFereastraPrincipala(r,
+                    Sub(frm)
+                        Dim arbore = Camp(Of TreeView)(frm, "trvCALLARO")
+                        Assert.Empty(arbore.Nodes.Find("8001", True))
+                        ' A node added meanwhile (by another user) shows after Refresh Tree.
+                        Executa("INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName) " &
+                                "VALUES (8001, 1, 8001, 1, @den, 'Folder', 'Folder', 0, '', '', false, @met)", ("@den", "Nod nou"), ("@met", "#ImportSalariatiXLS"))
+                        Apeleaza(frm, "RefreshTree")
+                        Assert.Equal("Nod nou", arbore.Nodes.Find("8001", True).Single().Text)
+                        ' Its method (a public member of the main window, named with "#") runs on select.
+                        ' (The mapping form asks whether to import its missing button pictures: No.)
+                        Dialoguri.Raspunde(Sub() SelecteazaNod(frm, 8001), DialogResult.No)
+                        Dim mapare = Application.OpenForms.OfType(Of frmMappingColumns).Single()
+                        mapare.Close()
+                        ' Refresh Data reloads the shared tables.
+                        ISS.dtTaskuri.Clear()
+                        Executa("INSERT INTO Taskuri (Id, Task, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (8004, @t, @s, 0, 1, 1)", ("@t", "Reincarcat"), ("@s", Date.Now.AddDays(3)))
+                        Apeleaza(frm, "RefreshMain")
+                        Assert.NotEmpty(ISS.dtTaskuri.Select("Taskuri_Id = 8004"))
+                    End Sub)
+            End Using
+        Finally
+            Executa("DELETE FROM _Noduri WHERE Id = 8001")
+            Executa("DELETE FROM Taskuri WHERE Id = 8004")
+            ist.FillTableInterogare(ISS.dtTaskuri)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DespreArataVersiuneaSiLicentaIarIesireaInchideLicentaSiStergeTemp()
+        Dim texte As New List(Of String)
+        Dim temp = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "temp")
+        Dim lic As String = Nothing
+        Dim scris As Date
+        Using r As New Raspunzator
+            r.Raspunsuri("AboutCALLARO") =
+                Sub(f)
+                    texte.Add(Camp(Of Label)(f, "vers").Text)
+                    texte.Add(Camp(Of Label)(f, "licență").Text)
+                    texte.Add(ISS.INFO.mesajLicenta)
+                    f.Close()
+                End Sub
+            PeFereastraPrincipala(r,
+                Sub(frm)
+                    Camp(Of ToolStripMenuItem)(frm, "DespreProgramToolStripMenuItem").PerformClick()
+                    ' A document opened from the database leaves its copy in the temp folder.
+                    IO.Directory.CreateDirectory(temp)
+                    IO.File.WriteAllText(IO.Path.Combine(temp, "document.txt"), "x")
+                    lic = IO.Path.Combine(seldaza.valloch.Folder, "lic.is")
+                    scris = IO.File.GetLastWriteTimeUtc(lic)
+                    Threading.Thread.Sleep(1100)
+                End Sub)
+        End Using
+        Dim ver = New Utile().GetAssemblyVersion("CALLARO.exe")
+        Assert.Equal("Version " & ver.ToString, texte(0))
+        Assert.Equal(texte(2), texte(1))
+        Assert.NotEmpty(texte(1))
+        ' Exit: the licence's closing call leaves the last-seen time in lic.is; the temp folder is gone.
+        Assert.True(IO.File.GetLastWriteTimeUtc(lic) > scris)
+        Assert.False(IO.Directory.Exists(temp))
+    End Sub
+
+    <Fact>
+    Public Sub DrepturileRoluluiAscundButoaneleGrilei()
+        Pornire.Porneste()
+        Dim rol = ISS.idRol
+        ISS.idRol = 2
+        Try
+            Using frm As New Form
+                Dim grila As New isGrid
+                frm.Controls.Add(grila)
+                frm.Show()
+                grila.ispIdInterogare = 2020
+                ' The operator role may only view the employees.
+                Assert.True(grila.Grid.Rows.Count > 0)
+                Assert.False(grila.btnAddVizibil)
+                Assert.False(grila.btnEditVizibil)
+                Assert.False(grila.btnDeleteVizibil)
+                Assert.False(grila.btnPrintVizibil)
+            End Using
+        Finally
+            ISS.idRol = rol
+        End Try
+    End Sub
+    <Fact>
+    Public Sub CautareaFiltreazaIarColoaneleAscunseSiLatimileSePastreaza()
+        Pornire.Porneste()
+        Const Insert As String = "INSERT INTO Taskuri (Id, Task, Descriere, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (@id, @task, @desc, @scadent, 0, @user, @user)"
+        Executa(Insert, ("@id", 8005), ("@task", "Inventar magazie"), ("@desc", "anual"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
+        Executa(Insert, ("@id", 8006), ("@task", "Revizie"), ("@desc", "inventar auto"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
+        Executa(Insert, ("@id", 8007), ("@task", "Raport"), ("@desc", "lunar"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
+        Const Coloana As String = "icgMain.503127.Taskuri_Descriere"
+        Const Latime As String = "icgMain.503127.Taskuri_Task"
+        Try
+            Using frm As New Form
+                Dim grila As New isGrid With {.Name = "icgMain"}
+                frm.Controls.Add(grila)
+                frm.Show()
+                grila.ispWhereInterogare = "Taskuri_Id IN (8005, 8006, 8007)"
+                grila.ispIdInterogare = 503127
+                ' The search box: title or description containing the text.
+                Camp(Of ToolStripTextBox)(grila, "txtFind").Text = "inventar"
+                Assert.Equal({8005, 8006}, grila.dvGrid.Cast(Of DataRowView).Select(Function(d) CInt(d("Taskuri_Id"))).OrderBy(Function(i) i))
+                Camp(Of ToolStripButton)(grila, "btnCancelFind").PerformClick()
+                Assert.Equal(3, grila.dvGrid.Count)
+                ' Show/hide columns: the description unticked, then the list closed saves the layout.
+                grila.btnShowColumns.PerformClick()
+                Dim bifa = Camp(Of Panel)(grila, "panShowColumn").Controls.OfType(Of CheckBox).Single(Function(c) c.Name = "Taskuri_Descriere")
+                bifa.Checked = False
+                grila.btnShowColumns.PerformClick()
+                Assert.False(grila.Grid.Columns("Taskuri_Descriere").Visible)
+                ' A column widened is saved at once.
+                grila.Grid.Columns("Taskuri_Task").Width = 137
+            End Using
+            Assert.False(CBool(ist.GetFilledTable("_FieldProp", "Id = '" & Coloana & "'").Rows(0)("asVizibil")))
+            Assert.Equal(137, CInt(ist.GetFilledTable("_FieldProp", "Id = '" & Latime & "'").Rows(0)("asWidth")))
+        Finally
+            Executa("DELETE FROM Taskuri WHERE Id IN (8005, 8006, 8007)")
+            Executa("UPDATE _FieldProp SET asVizibil = @v WHERE Id = @id", ("@v", True), ("@id", Coloana))
+            Executa("UPDATE _FieldProp SET asWidth = 100 WHERE Id = @id", ("@id", Latime))
+            ISS.dtFieldProp.Rows.Find(Coloana)("asVizibil") = True
+            ISS.dtFieldProp.Rows.Find(Latime)("asWidth") = 100
+            ISS.dtFieldProp.AcceptChanges()
+        End Try
+    End Sub
+    <Fact>
+    Public Sub CautaSiInlocuiesteInCeluleleSelectateScrieInBaza()
+        Pornire.Porneste()
+        Const Insert As String = "INSERT INTO Taskuri (Id, Task, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (@id, @task, @scadent, 0, @user, @user)"
+        Executa(Insert, ("@id", 8008), ("@task", "Raport lunar vanzari"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
+        Executa(Insert, ("@id", 8009), ("@task", "Raport lunar stocuri"), ("@scadent", Date.Now.AddDays(9)), ("@user", ISS.idUser))
+        Try
+            Using r As New Raspunzator, frm As New Form
+                r.Raspunsuri("frmFindReplace") =
+                    Sub(f)
+                        Camp(Of ComboBox)(f, "cmbFind").Text = "lunar"
+                        Camp(Of ComboBox)(f, "cmbReplace").Text = "trimestrial"
+                        Camp(Of Button)(f, "btnOK").PerformClick()
+                    End Sub
+                Dim grila As New isGrid With {.Name = "icgMain"}
+                frm.Controls.Add(grila)
+                frm.Show()
+                grila.ispWhereInterogare = "Taskuri_idUserOwner =" & ISS.idUser
+                grila.ispIdInterogare = 503127
+                ' The title cell of the first task only.
+                grila.Grid.ClearSelection()
+                For Each rand As DataGridViewRow In grila.Grid.Rows
+                    If rand.Cells("Taskuri_Id").Value = 8008 Then rand.Cells("Taskuri_Task").Selected = True
+                Next
+                Camp(Of ToolStripMenuItem)(grila, "cmnFindReplace").PerformClick()
+            End Using
+            Assert.Equal("Raport trimestrial vanzari", ist.GetDataRow("Taskuri", 8008)("Task"))
+            Assert.Equal("Raport lunar stocuri", ist.GetDataRow("Taskuri", 8009)("Task"))
+        Finally
+            Executa("DELETE FROM Taskuri WHERE Id IN (8008, 8009)")
+        End Try
+    End Sub
+    <Fact>
+    Public Sub StarileDocumentuluiCuDrepturiSiColoaneObligatorii()
+        Pornire.Porneste()
+        Const Insert As String = "INSERT INTO Documente (Id, Denumire, idStare, Scadent, DataDoc) VALUES (@id, @den, 1, @scadent, @data)"
+        Executa(Insert, ("@id", 8010), ("@den", "Contract fara scadenta"), ("@scadent", DBNull.Value), ("@data", Today))
+        Executa(Insert, ("@id", 8011), ("@den", "Factura 8011"), ("@scadent", Today.AddDays(30)), ("@data", Today))
+        Dim rol = ISS.idRol
+        Try
+            Using frm As New Form
+                Dim grila As New isGrid With {.Name = "icgMain"}
+                frm.Controls.Add(grila)
+                frm.Show()
+                grila.ispWhereInterogare = "Documente_Id >= 8010"
+                grila.ispIdInterogare = 649856
+                Dim stari = Camp(Of ToolStripSplitButton)(grila, "btnProcese")
+                Dim proces = Function(id As Integer, denumire As String) As String()
+                                 For Each rand As DataGridViewRow In grila.Grid.Rows
+                                     If rand.Cells("Documente_Id").Value = id Then grila.Grid.CurrentCell = rand.Cells("Documente_Denumire")
+                                 Next
+                                 Application.DoEvents()
+                                 Dim item = stari.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = denumire)
+                                 Return Dialoguri.Raspunde(Sub() item.PerformClick(), DialogResult.OK).ToArray
+                             End Function
+                Dim stare = Function(id As Integer) CInt(ist.GetDataRow("Documente", id)("idStare"))
+                ' Closing needs the due date.
+                Assert.Contains("Scadent", String.Join(" ", proces(8010, "Inchidere")))
+                Assert.Equal(1, stare(8010))
+                Assert.Empty(proces(8011, "Inchidere"))
+                Assert.Equal(5, stare(8011))
+                Assert.Equal("2.Inchis", stari.Text)
+                ' Reopening is the admin role's: the operator is refused.
+                ISS.idRol = 2
+                Assert.Contains("nu poate fi apelat", String.Join(" ", proces(8011, "Redeschidere")))
+                Assert.Equal(5, stare(8011))
+                ISS.idRol = rol
+                Assert.Empty(proces(8011, "Redeschidere"))
+                Assert.Equal(1, stare(8011))
+            End Using
+        Finally
+            ISS.idRol = rol
+            Executa("DELETE FROM Documente WHERE Id IN (8010, 8011)")
+        End Try
+    End Sub
+    <Fact>
+    Public Sub DocumenteleNoiDinRegistraturaPrimescNumereleSeriei()
+        Pornire.Porneste()
+        Dim simboluri As New List(Of String)
+        Dim iduri As New List(Of Integer)
+        Try
+            Using frm As New Form
+                Dim grila As New isGrid With {.Name = "icgMain"}
+                frm.Controls.Add(grila)
+                frm.Show()
+                ' The invoices' list of the register: new rows are of type FACT.
+                grila.ispWhereInterogare = "Registratura_obTip = 'FACT'"
+                grila.ispIdInterogare = 8000
+                For Each denumire In {"Factura client A", "Factura client B"}
+                    grila.InsertGrid()
+                    grila.drAdded("Registratura_Denumire") = denumire
+                    iduri.Add(grila.drAdded("Registratura_Id"))
+                    simboluri.Add(grila.drAdded("Registratura_obSimb"))
+                    grila.UpdateGrid(False)
+                Next
+            End Using
+            ' The counter holds the next number: the two given are the two before it.
+            Dim urmator = CInt(ist.GetDataRow("SELECT * FROM SeriiSiruri WHERE Id = 8000")("Valoare"))
+            Assert.Equal({"F" & (urmator - 2).ToString("0000"), "F" & (urmator - 1).ToString("0000")}, simboluri)
+            Assert.Equal(simboluri(1), ist.GetDataRow("Registratura", iduri(1))("obSimb"))
+        Finally
+            For Each id In iduri
+                Executa("DELETE FROM Registratura WHERE Id = @id", ("@id", id))
+            Next
+            Executa("UPDATE SeriiSiruri SET Valoare = Valoare - @n WHERE Id = 8000", ("@n", iduri.Count))
+        End Try
+    End Sub
+    <Fact>
+    Public Sub EditoareleColoanelorScriuValorileAlese()
+        Pornire.Porneste()
+        ' A task for everyone (owner -1), open.
+        Executa("INSERT INTO Taskuri (Id, Task, Descriere, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (8012, @t, @d, @s, 1, @u, -1)",
+                ("@t", "Editoare"), ("@d", "veche"), ("@s", Today.AddDays(3)), ("@u", ISS.idUser))
+        Dim admin As Integer = ISS.dtUsers.Select("username='admin'")(0)("Id")
+        Dim scadent = Today.AddDays(5).AddHours(14)
+        Try
+            Using r As New Raspunzator, frm As New Form
+                ' The users' list: the admin's row picked.
+                r.Raspunsuri("frmAddFromList") =
+                    Sub(f)
+                        Dim lista = Camp(Of isGrid)(f, "icgLista")
+                        Dim rand = lista.Grid.Rows.Cast(Of DataGridViewRow).Single(Function(d) d.Cells("Users_Id").Value = admin)
+                        lista.Grid.CurrentCell = rand.Cells("Users_NumePrenume")
+                        Camp(Of Button)(f, "btnOK").PerformClick()
+                    End Sub
+                Dim grila As New isGrid With {.Name = "icgMain"}
+                frm.Controls.Add(grila)
+                frm.Show()
+                grila.ispWhereInterogare = "Taskuri_Id = 8012"
+                grila.ispIdInterogare = 503127
+                grila.btnEdit.PerformClick()
+                Dim rand0 = grila.Grid.Rows(0)
+                Dim editeaza = Sub(coloana As String)
+                                   grila.Grid.CurrentCell = rand0.Cells(coloana)
+                                   Application.DoEvents()
+                                   grila.SetImput()
+                               End Sub
+                editeaza("Taskuri_Deschis")
+                editeaza("Taskuri_Descriere")
+                Camp(Of RichTextBox)(grila, "txtMemoText").Text = "noua descriere"
+                editeaza("Users1_NumePrenume")
+                editeaza("Taskuri_Scadent")
+                Dim data = grila.Controls.OfType(Of isImputDataOra).Single()
+                data.Value = scadent
+                Apeleaza(data, "calendar_KeyDown", data, New KeyEventArgs(Keys.Enter))
+                grila.UpdateGrid(False)
+            End Using
+            Dim task = ist.GetDataRow("Taskuri", 8012)
+            Assert.False(CBool(task("Deschis")))
+            Assert.Equal("noua descriere", task("Descriere"))
+            Assert.Equal(admin, CInt(task("idUserOwner")))
+            Assert.Equal(scadent, CDate(task("Scadent")))
+        Finally
+            Executa("DELETE FROM Taskuri WHERE Id = 8012")
+        End Try
+    End Sub
+End Class
