@@ -29,9 +29,12 @@ Public Class DocumenteTests
             registru.ispIdInterogare = 649856
             Using f As New CALLARO.frmDocument(13001, registru)
                 f.Show()
-                For i = 1 To 50
+                ' The attachments tab is set up by the form's timer once it is shown.
+                Dim limita = Date.Now.AddSeconds(10)
+                While f.icgDoc.ispIdInterogare <> 649984 AndAlso Date.Now < limita
                     Application.DoEvents()
-                Next
+                    Threading.Thread.Sleep(20)
+                End While
                 Assert.Equal(1, f.icgDoc.Tabel.Select("DocAtasate_Id = " & id).Length)
                 f.icgDoc.Grid.CurrentCell = f.icgDoc.Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("DocAtasate_Id").Value) = id).Cells("DocAtasate_FileName")
                 ImportExportTests.AlegeFisier(Sub() f.btnAddDoc.PerformClick(), fisier)
@@ -45,7 +48,7 @@ Public Class DocumenteTests
                 Try
                     Dim mesaje = Dialoguri.Raspunde(Sub() f.icgDoc.Grid.GetType().GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.icgDoc.Grid, {EventArgs.Empty}))
                     Assert.Empty(mesaje)
-                    Dim limita = Date.Now.AddSeconds(10)
+                    limita = Date.Now.AddSeconds(10)
                     While New FileInfo(jurnal).Length = 0 AndAlso Date.Now < limita
                         Threading.Thread.Sleep(100)
                     End While
