@@ -29,11 +29,11 @@ Public Class DocumenteTests
             registru.ispIdInterogare = 649856
             Using f As New CALLARO.frmDocument(13001, registru)
                 f.Show()
-                ' The form fills its grids on its first timer tick (5 ms after Show).
-                Dim limita0 = Date.Now.AddSeconds(10)
-                While f.icgDoc.Tabel Is Nothing AndAlso Date.Now < limita0
+                ' The attachments tab is set up by the form's timer once it is shown.
+                Dim limita = Date.Now.AddSeconds(10)
+                While f.icgDoc.ispIdInterogare <> 649984 AndAlso Date.Now < limita
                     Application.DoEvents()
-                    Threading.Thread.Sleep(10)
+                    Threading.Thread.Sleep(20)
                 End While
                 Assert.Equal(1, f.icgDoc.Tabel.Select("DocAtasate_Id = " & id).Length)
                 f.icgDoc.Grid.CurrentCell = f.icgDoc.Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("DocAtasate_Id").Value) = id).Cells("DocAtasate_FileName")
@@ -48,7 +48,7 @@ Public Class DocumenteTests
                 Try
                     Dim mesaje = Dialoguri.Raspunde(Sub() f.icgDoc.Grid.GetType().GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.icgDoc.Grid, {EventArgs.Empty}))
                     Assert.Empty(mesaje)
-                    Dim limita = Date.Now.AddSeconds(10)
+                    limita = Date.Now.AddSeconds(10)
                     While New FileInfo(jurnal).Length = 0 AndAlso Date.Now < limita
                         Threading.Thread.Sleep(100)
                     End While
