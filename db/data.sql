@@ -157,9 +157,10 @@ INSERT INTO Salariat (Id, IdSocietate, Nume, Prenume, Denumire, CNP, DataNasteri
  (1, 1, 'Ionescu', 'Maria', 'Ionescu Maria', '2850312400014', '1985-03-12', 'Str. Lalelelor 3, Bucuresti', 'RO49AAAA1B31007593840000', true, NULL, NULL, 1, true),
  (2, 1, 'Popa', 'Andrei', 'Popa Andrei', '1900725400024', '1990-07-25', 'Str. Teilor 8, Bucuresti', 'RO49AAAA1B31007593840001', true, NULL, NULL, 1, false),
  (3, 1, 'Dumitru', 'Elena', 'Dumitru Elena', '2920101400033', '1992-01-01', 'Bd. Unirii 10, Bucuresti', '', false, NULL, NULL, 1, false);
+-- ContractM.Avans: the advance, in percent of the tariff salary; PlatesteIPV: exempt from income tax.
 INSERT INTO ContractM (Id, IdSalariat, Denumire, DataIni, DataFinal, SalTarifar, IdTipClauzaCM, IdFunctie, idDepartament, IdFormaCM, idConditiiMunca, IdTipAsigurat, NormaOre, Handicap, Pensionar, Pilon2, PlatesteIPV, Regie, ScutireOUG0417, SporOreSupZL, SporOreSupZN, TicheteNr, TicheteVal, ZileCO, Avans, FunctiaDeBaza) VALUES
- (1, 1, 'CIM 1/2020', '2020-02-01', NULL, 6500, 61, 1, 1, 1, 1, 1, 8, false, false, true, true, false, false, 75, 100, 0, 0, 21, 0, true),
- (2, 2, 'CIM 2/2021', '2021-05-01', NULL, 4500, 61, 2, 2, 1, 1, 1, 8, false, false, true, true, false, false, 75, 100, 20, 40, 21, 1000, true),
+ (1, 1, 'CIM 1/2020', '2020-02-01', NULL, 6500, 61, 1, 1, 1, 1, 1, 8, false, false, true, false, false, false, 75, 100, 0, 0, 21, 50, true),
+ (2, 2, 'CIM 2/2021', '2021-05-01', NULL, 4500, 61, 2, 2, 1, 1, 1, 8, false, false, true, false, false, false, 75, 100, 20, 40, 21, 40, true),
  (3, 3, 'CIM 3/2023', '2023-09-01', NULL, 4050, 61, 2, 2, 1, 1, 1, 4, false, false, false, true, false, false, 75, 100, 0, 0, 21, 0, true);
 
 INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName) VALUES

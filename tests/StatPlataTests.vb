@@ -33,15 +33,19 @@ Public Class StatPlataTests
         Return icg
     End Function
 
-    <Fact>
-    Public Sub StatulLunii_PontajNormatSiLichidare()
+    ''' <summary>
+    ''' A statement of March 2025 opened in frmFisaStatPlata, its timesheet generated and filled with the
+    ''' norm; then job on the form. Message boxes are answered Yes and returned; the statement with its
+    ''' rows goes afterwards, so the database stays as loaded.
+    ''' </summary>
+    Private Shared Function CuStatulLunii(job As Action(Of CALLARO.frmFisaStatPlata, Integer)) As List(Of String)
         Pornire.Porneste()
         ' A company that does not take its employees from SIGRID.
         Dim sigrid = ISS.opAppSigrid
         ISS.opAppSigrid = False
         Dim id As Integer
         Try
-            Dim mesaje = Dialoguri.Raspunde(
+            Return Dialoguri.Raspunde(
                 Sub()
                     Dim icg = StatNou(New Date(2025, 3, 1), id)
                     Dim frm As New CALLARO.frmFisaStatPlata(id, icg)
@@ -53,28 +57,73 @@ Public Class StatPlataTests
                         ' The three employees of the shipped database (data.sql).
                         Assert.Equal(3, frm.icgPontaj.dtGrid.Rows.Count)
                         frm.btnSetOreNormat.PerformClick()
-                        frm.tab.SelectedTab = frm.pagLichidare
-                        frm.btnGenerareStatLich.PerformClick()
+                        job(frm, id)
                     Finally
                         frm.Close()
                         icg.FindForm().Close()
                     End Try
                 End Sub)
-            Assert.Contains(mesaje, Function(m) m.Contains("Generat cu succes"))
-            Assert.Contains(mesaje, Function(m) m.Contains("Statul de plată generat cu succes"))
-            ' Popa Andrei, 4500 lei for a full month (2025 rates): CAS 25% = 1125, CASS 10% = 450, CAM 2.25% = 101.25.
-            Dim popa = New isInterog(3917, "CalculStatPlata_IdStatPlata=" & id & " AND CalculStatPlata_IdSalariat=2").ispDataTable.Rows(0)
-            Assert.Equal(1125D, CDec(popa("CalculStatPlata_aCAS")))
-            Assert.Equal(450D, CDec(popa("CalculStatPlata_aCASS")))
-            Assert.Equal(101.25D, CDec(popa("CalculStatPlata_sCAM")))
         Finally
             ISS.opAppSigrid = sigrid
-            ' The statement with its timesheet and payroll rows goes, so the database stays as loaded.
             Dim ist As New IST_PUB.Utile
+            Dim idAvans = ist.GetDataRow("StatePlata", id)("IdAvans")
             For Each t In {"CalculStatPlata", "MatrixPontaj", "IPV"}
                 ist.ExecuteNQ("DELETE FROM " & t & " WHERE IdStatPlata = " & id)
             Next
+            ist.ExecuteNQ("DELETE FROM CalculStatPlata WHERE IdStatPlata = " & CInt(idAvans))
             ist.ExecuteNQ("DELETE FROM StatePlata WHERE Id = " & id)
         End Try
+    End Function
+
+    Private Shared Function Linie(idStat As Integer, idSalariat As Integer) As DataRow
+        Return New isInterog(3917, "CalculStatPlata_IdStatPlata=" & idStat & " AND CalculStatPlata_IdSalariat=" & idSalariat).ispDataTable.Rows(0)
+    End Function
+
+    <Fact>
+    Public Sub StatulLunii_PontajNormatSiLichidare()
+        Dim id As Integer
+        Dim mesaje = CuStatulLunii(
+            Sub(frm, idStat)
+                id = idStat
+                frm.tab.SelectedTab = frm.pagLichidare
+                frm.btnGenerareStatLich.PerformClick()
+                ' Popa Andrei, 4500 lei for a full month, no dependants, no vouchers, by hand from the
+                ' 2025 rates: CAS 25% = 1125, CASS 10% = 450; personal deduction (Cod fiscal art. 77,
+                ' gross 4451-4500 is 9 tranches of 50 lei above the minimum wage 4050): 20% - 9 x 0.5% =
+                ' 15.5% of 4050 = 627.75, 628; tax 10% x (4500 - 1125 - 450 - 628) = 229.7, 230;
+                ' net 4500 - 1125 - 450 - 230 = 2695; CAM 2.25% x 4500 = 101.25.
+                Dim popa = Linie(id, 2)
+                Assert.Equal(1125D, CDec(popa("CalculStatPlata_aCAS")))
+                Assert.Equal(450D, CDec(popa("CalculStatPlata_aCASS")))
+                Assert.Equal(628D, CDec(popa("CalculStatPlata_Deduceri")))
+                Assert.Equal(230D, CDec(popa("CalculStatPlata_IPV")))
+                Assert.Equal(2695D, CDec(popa("CalculStatPlata_SalariuNet")))
+                Assert.Equal(101.25D, CDec(popa("CalculStatPlata_sCAM")))
+                ' Dumitru Elena's contract is exempt from income tax (PlatesteIPV).
+                Assert.Equal(0D, CDec(Linie(id, 3)("CalculStatPlata_IPV")))
+            End Sub)
+        Assert.Contains(mesaje, Function(m) m.Contains("Generat cu succes"))
+        Assert.Contains(mesaje, Function(m) m.Contains("Statul de plată generat cu succes"))
+    End Sub
+
+    <Fact>
+    Public Sub AvansulChenzinal_ScazutLaLichidare()
+        CuStatulLunii(
+            Sub(frm, id)
+                frm.tab.SelectedTab = frm.pagAvans
+                frm.btnGenStatAvans.PerformClick()
+                ' The advance is the contract's percent of the tariff salary, in whole hundreds:
+                ' Popa 40% x 4500 = 1800, Ionescu 50% x 6500 = 3250, paid 3300; Dumitru has none.
+                Dim idAvans As Integer = New IST_PUB.Utile().GetDataRow("StatePlata", id)("IdAvans")
+                Assert.Equal(1800D, CDec(Linie(idAvans, 2)("CalculStatPlata_RestPlata")))
+                Assert.Equal(3300D, CDec(Linie(idAvans, 1)("CalculStatPlata_RestPlata")))
+                Assert.Equal(0D, CDec(Linie(idAvans, 3)("CalculStatPlata_RestPlata")))
+                ' The final pay takes the advance off the net: 2695 - 1800.
+                frm.tab.SelectedTab = frm.pagLichidare
+                frm.btnGenerareStatLich.PerformClick()
+                Dim popa = Linie(id, 2)
+                Assert.Equal(1800D, CDec(popa("CalculStatPlata_Avans")))
+                Assert.Equal(895D, CDec(popa("CalculStatPlata_RestPlata")))
+            End Sub)
     End Sub
 End Class
