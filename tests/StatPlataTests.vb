@@ -126,4 +126,99 @@ Public Class StatPlataTests
                 Assert.Equal(895D, CDec(popa("CalculStatPlata_RestPlata")))
             End Sub)
     End Sub
+
+    ''' <summary>Runs job; each modal window of type T that opens meanwhile gets raspuns, once.</summary>
+    Private Shared Sub CuFereastra(Of T As Form)(raspuns As Action(Of T), job As Action)
+        Dim vazute As New List(Of T)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                For Each f In Application.OpenForms.OfType(Of T)().ToList()
+                    If f.Modal AndAlso Not vazute.Contains(f) Then
+                        vazute.Add(f)
+                        raspuns(f)
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        Try
+            job()
+        Finally
+            timer.Dispose()
+        End Try
+    End Sub
+
+    Private Shared Function RandPontaj(frm As CALLARO.frmFisaStatPlata, idSalariat As Integer) As DataGridViewRow
+        Return frm.icgPontaj.Grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells("MatrixPontaj_IdSalariat").Value) = idSalariat)
+    End Function
+
+    <Fact>
+    Public Sub ConcediuIntrodusInPontaj()
+        Dim ist As New IST_PUB.Utile
+        Try
+            CuStatulLunii(
+                Sub(frm, id)
+                    ' "Ediare Concedii", days 3 to 5 of Dumitru Elena's row, "Add Concedii" > CO.
+                    frm.btnEditCo.PerformClick()
+                    Dim rand = RandPontaj(frm, 3)
+                    frm.icgPontaj.Grid.ClearSelection()
+                    For Each zi In {"z03", "z04", "z05"}
+                        rand.Cells("MatrixPontaj_" & zi).Selected = True
+                    Next
+                    GetType(ToolStripItem).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                        Invoke(frm.btnAddCo, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                    frm.btnAddCo.DropDownItems("1").PerformClick()
+                    frm.btnEditCo.PerformClick()
+                    Dim co = ist.GetFilledTable("SalCO", "IdSalariat = 3 AND DataIni = '2025-03-03'")
+                    Assert.Equal(1, co.Rows.Count)
+                    Assert.Equal(New Date(2025, 3, 5), CDate(co.Rows(0)("DataFinal")))
+                    Assert.Equal(3, CInt(co.Rows(0)("nrZileLucr")))
+                    Assert.Equal(1, CInt(co.Rows(0)("idObiectTipuri")))
+                    ' The totals put the leave on the timesheet: 3 days at Dumitru's 4-hour norm.
+                    rand = RandPontaj(frm, 3)
+                    Assert.Equal("CO", rand.Cells("MatrixPontaj_z04").Value.ToString)
+                    Assert.Equal(12, CInt(rand.Cells("MatrixPontaj_OreCO").Value))
+                End Sub)
+        Finally
+            ist.ExecuteNQ("DELETE FROM SalCO WHERE IdSalariat = 3 AND DataIni = '2025-03-03'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TicheteManualSiAutomat()
+        Dim ist As New IST_PUB.Utile
+        Try
+            CuStatulLunii(
+                Sub(frm, id)
+                    Dim grila = frm.icgPontaj.Grid
+                    ' Manual, for Ionescu Maria: 10 vouchers of 40 lei, not in proportion to days
+                    ' present, the dialog's defaults left as they were.
+                    grila.ClearSelection()
+                    RandPontaj(frm, 1).Selected = True
+                    CuFereastra(Of CALLARO.frmAddTichete)(
+                        Sub(f)
+                            f.ckbPredefinit.Checked = False
+                            f.ckbProportional.Checked = False
+                            f.txtNrTichete.Text = "10"
+                            f.txtValTichet.Text = "40"
+                            f.btnOK.PerformClick()
+                        End Sub,
+                        Sub() CuFereastra(Of msgException)(Sub(f) f.DialogResult = DialogResult.OK,
+                                                           Sub() frm.btnAddTichete.PerformClick()))
+                    ' Automatic, for Popa Andrei: his contract's 20 vouchers of 40 lei, in proportion
+                    ' to the 21 days present of 21 working days.
+                    grila.ClearSelection()
+                    RandPontaj(frm, 2).Selected = True
+                    CuFereastra(Of msgException)(Sub(f) f.DialogResult = DialogResult.OK,
+                                                 Sub() frm.btnAddTichAuto.PerformClick())
+                    Dim tichete = ist.GetFilledTable("SalTichete", "Luna = '2025-03-01' AND IdTip = 115")
+                    Assert.Equal(400D, CDec(tichete.Select("IdSalariat = 1")(0)("Valoare")))
+                    Assert.Equal(800D, CDec(tichete.Select("IdSalariat = 2")(0)("Valoare")))
+                    ' The timesheet shows them.
+                    Assert.Equal(800D, CDec(RandPontaj(frm, 2).Cells("MatrixPontaj_Tichete").Value))
+                End Sub)
+        Finally
+            ist.ExecuteNQ("DELETE FROM SalTichete WHERE Luna = '2025-03-01'")
+        End Try
+    End Sub
 End Class

@@ -251,14 +251,15 @@ Partial Public Class frmFisaStatPlata
             Dim ZiCurenta As Integer = 0
             Dim UltimaZi As Integer = 0
 
-            ' Cells are walked in column order, and the header text must be the day number.
+            ' Cells are walked in column order; the day number is that of the column zNN (its
+            ' header reads "zNN", or "NN" and the weekday once FormatIcgPontaj has run).
             ' Consecutive selected days form one period. For example, days 3, 4, 5 and 8 give
             ' periods 3–5 and 8–8.
             For Each cellSel As DataGridViewCell In Row.Cells
 
                 If cellSel.Selected Then
 
-                    Dim ZiDataView As Integer = cellSel.OwningColumn.HeaderText
+                    Dim ZiDataView As Integer = CInt(cellSel.OwningColumn.Name.Replace("MatrixPontaj_z", ""))
 
                     ' Day numbers start at 1, so 0 means no period has been started yet.
                     If PrimaZi = 0 Then
