@@ -221,4 +221,68 @@ Public Class StatPlataTests
             ist.ExecuteNQ("DELETE FROM SalTichete WHERE Luna = '2025-03-01'")
         End Try
     End Sub
+
+    ''' <summary>The transfer list in the window of the Excel stand-in: name and amount of each of its rows.</summary>
+    Private Shared Function ListaExcel() As Dictionary(Of String, String)
+        Dim f = Application.OpenForms.Cast(Of Form)().Last(Function(x) x.Text.EndsWith(" - Excel"))
+        Dim grila = f.Controls.OfType(Of DataGridView)().First()
+        Dim lista As New Dictionary(Of String, String)
+        ' Row 2 holds the payer's account, row 3 the headers, the transfers follow.
+        lista("Cont platitor") = grila.Rows(1).Cells(1).Value
+        For r = 3 To grila.Rows.Count - 1
+            lista(grila.Rows(r).Cells(0).Value) = grila.Rows(r).Cells(2).Value
+        Next
+        f.Close()
+        Return lista
+    End Function
+
+    Private Shared Sub IntroduValoare(f As frmImput, valoare As String)
+        f.Controls.OfType(Of TextBox)().First().Text = valoare
+        f.btnOK.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub OrdinDePlataLaBanca()
+        Const Iban = "RO49AAAA1B31007593849999"
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "callaro-op-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Dim mesaje = CuStatulLunii(
+            Sub(frm, id)
+                ' The advance, then its list ("CSV Bancă" on the advance tab), with the payer's IBAN.
+                frm.tab.SelectedTab = frm.pagAvans
+                frm.btnGenStatAvans.PerformClick()
+                CuFereastra(Of frmImput)(Sub(f) IntroduValoare(f, Iban), Sub() frm.btnCSVAvans.PerformClick())
+                Dim avans = ListaExcel()
+                Assert.Equal(Iban, avans("Cont platitor"))
+                Assert.Equal("1800", avans("Popa Andrei"))
+                Assert.Equal("3300", avans("Ionescu Maria"))
+                ' Dumitru Elena is paid in cash.
+                Assert.False(avans.ContainsKey("Dumitru Elena"))
+                ' The final pay and its list: Popa's net less his advance.
+                frm.tab.SelectedTab = frm.pagLichidare
+                frm.btnGenerareStatLich.PerformClick()
+                CuFereastra(Of frmImput)(Sub(f) IntroduValoare(f, Iban), Sub() frm.btnExportCSVLich.PerformClick())
+                Assert.Equal("895", ListaExcel()("Popa Andrei"))
+                ' cyvaLin's bank file, from the same rows: execution date, IBAN, the folder.
+                Dim valori As New Queue(Of String)({"2025-03-31", Iban})
+                CuFereastra(Of frmImput)(Sub(f) IntroduValoare(f, valori.Dequeue()),
+                    Sub() CuFereastra(Of Form)(
+                        Sub(f)
+                            If TypeOf f Is frmImput Then Return
+                            ' The folder dialog (Mono's): the folder picked, then OK.
+                            Dim dialog = CType(f.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), FolderBrowserDialog)
+                            dialog.SelectedPath = folder
+                            f.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                        End Sub,
+                        Sub() Call New isClient.Salarii(5716737).GetOPViramentSalarii(True, frm.icgLichidare.dtGrid, New isDateTime(New Date(2025, 3, 1), New Date(2025, 3, 31)))))
+            End Sub)
+        ' The file is named in the message; one line per transfer, then the count and the total.
+        Dim fisier = IO.Directory.GetFiles(folder, "*.csv").Single()
+        Assert.Contains(mesaje, Function(m) m.Contains(IO.Path.GetFileName(fisier)))
+        Dim linii = IO.File.ReadAllLines(fisier)
+        IO.Directory.Delete(folder, True)
+        Assert.StartsWith("ContPlatitor;ContBeneficiar;", linii(0))
+        Assert.Contains(linii, Function(l) l.StartsWith(Iban & ";RO49AAAA1B31007593840001;Popa Andrei;895") AndAlso l.Contains(";RON;20250331;") AndAlso l.Contains(";salarii - lichidare ") AndAlso l.Contains("1900725400024"))
+        Assert.StartsWith("Nr. Linii  =;2;SumaTotala=;", linii.Last())
+    End Sub
 End Class

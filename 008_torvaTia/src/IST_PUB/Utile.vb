@@ -625,7 +625,8 @@ Public Class Utile
         Dim encodedText As Byte() = New System.Text.UTF8Encoding(True).GetBytes(text)
         filestream.Write(encodedText, 0, encodedText.Length)
         filestream.Close()
-        If openFolder Then
+        ' explorer.exe is Windows' own; elsewhere the message names the file.
+        If openFolder AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then
             Process.Start("explorer.exe", Flder.SelectedPath)
         Else
             MsgBox("Fișierul a fost salvat in:" & vbCrLf & path)

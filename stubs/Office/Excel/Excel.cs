@@ -1,14 +1,18 @@
 // Stand-in for Microsoft.Office.Interop.Excel (Excel driven through COM, which is not here). Written from
 // the program's callers (torvaTia Utile.ExportToExcel/ImportFromExcel, the client parts' Salarii transfer
 // lists): an application holds workbooks of sheets of cells in memory; SaveAs writes them to a file and
-// Workbooks.Open reads one, both through NPOI (.xls by that extension, .xlsx otherwise).
+// Workbooks.Open reads one, both through NPOI (.xls by that extension, .xlsx otherwise). A visible application
+// shows each workbook in a window of its own (ExcelWindow): its cells as they are written, and a button that
+// saves it where the user chooses.
 // CreateObject("Excel.Application") finds Application by its ProgId.
 using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.Globalization;
 using System.IO;
+using System.Linq;
 using System.Runtime.InteropServices;
+using System.Windows.Forms;
 using NPOI.SS.UserModel;
 
 namespace Microsoft.Office.Interop.Excel
@@ -23,12 +27,22 @@ namespace Microsoft.Office.Interop.Excel
     [ProgId("Excel.Application")]
     public class Application
     {
-        public Application() { Workbooks = new Workbooks(); }
+        public Application() { Workbooks = new Workbooks(this); }
 
         public Workbooks Workbooks { get; }
 
-        /// <summary>Kept only: there is no window to show.</summary>
-        public bool Visible { get; set; }
+        private bool visible;
+
+        /// <summary>True shows every workbook of the application, and each one added later, in its window.</summary>
+        public bool Visible
+        {
+            get { return visible; }
+            set
+            {
+                visible = value;
+                if (value) foreach (Workbook wb in Workbooks) wb.Show();
+            }
+        }
 
         public void Quit() { Workbooks.Clear(); }
     }
@@ -36,20 +50,25 @@ namespace Microsoft.Office.Interop.Excel
     public class Workbooks : IEnumerable
     {
         private readonly List<Workbook> books = new List<Workbook>();
+        private readonly Application app;
+        private int added;
 
-        /// <summary>A new workbook with one empty sheet.</summary>
+        internal Workbooks(Application app) { this.app = app; }
+
+        /// <summary>A new workbook ("Book1", "Book2"...) with one empty sheet.</summary>
         public Workbook Add(object Template = null)
         {
-            var wb = new Workbook();
+            var wb = new Workbook { Name = "Book" + ++added };
             wb.AddSheet("Sheet1");
             books.Add(wb);
+            if (app.Visible) wb.Show();
             return wb;
         }
 
         /// <summary>Reads a workbook file: every sheet with the values of its cells.</summary>
         public Workbook Open(string Filename)
         {
-            var wb = new Workbook();
+            var wb = new Workbook { Name = Path.GetFileName(Filename) };
             using (var fs = new FileStream(Filename, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
             {
                 NPOI.SS.UserModel.IWorkbook book = WorkbookFactory.Create(fs);
@@ -63,6 +82,7 @@ namespace Microsoft.Office.Interop.Excel
                 }
             }
             books.Add(wb);
+            if (app.Visible) wb.Show();
             return wb;
         }
 
@@ -89,6 +109,17 @@ namespace Microsoft.Office.Interop.Excel
     public class Workbook
     {
         private readonly List<Worksheet> sheets = new List<Worksheet>();
+        private ExcelWindow window;
+
+        internal string Name { get; set; }
+
+        /// <summary>The workbook's window, shown once.</summary>
+        internal void Show()
+        {
+            if (window != null && !window.IsDisposed) return;
+            window = new ExcelWindow(this);
+            window.Show();
+        }
 
         internal Worksheet AddSheet(string name)
         {
@@ -180,7 +211,20 @@ namespace Microsoft.Office.Interop.Excel
             return c;
         }
 
-        internal void SetValue(int row, int column, object value) { Get(row, column, true).Value = value; }
+        internal void SetValue(int row, int column, object value) { Get(row, column, true).Value = value; Changed?.Invoke(); }
+
+        /// <summary>Raised when values change (the window shows them again).</summary>
+        internal event Action Changed;
+
+        internal void RaiseChanged() { Changed?.Invoke(); }
+
+        /// <summary>The cells that hold a value: row, column (one-based), value.</summary>
+        internal IEnumerable<Tuple<int, int, object>> Values()
+        {
+            foreach (KeyValuePair<long, CellData> kv in cells)
+                if (kv.Value.Value != null && !(kv.Value.Value is DBNull))
+                    yield return Tuple.Create((int)(kv.Key >> 20), (int)(kv.Key & 0xFFFFF), kv.Value.Value);
+        }
 
         internal void WriteTo(ISheet sheet, NPOI.SS.UserModel.IWorkbook book, Dictionary<string, ICellStyle> styles)
         {
@@ -255,7 +299,7 @@ namespace Microsoft.Office.Interop.Excel
         public object Value
         {
             get { return sheet.Get(row1, col1, false)?.Value; }
-            set { ForEachCell(d => d.Value = value); }
+            set { ForEachCell(d => d.Value = value); sheet.RaiseChanged(); }
         }
 
         public object NumberFormat
@@ -276,6 +320,74 @@ namespace Microsoft.Office.Interop.Excel
             for (int r = row1; r <= row2; r++)
                 for (int c = col1; c <= col2; c++)
                     action(sheet.Get(r, c, true));
+        }
+    }
+
+    /// <summary>
+    /// Excel's window for one workbook: the cells of its first sheet in a grid (columns A, B, ...; rows
+    /// 1, 2, ...), shown again whenever a value changes, and "Salvare ca..." that writes the workbook to the
+    /// file the user picks (SaveAs).
+    /// </summary>
+    internal sealed class ExcelWindow : Form
+    {
+        private readonly Workbook workbook;
+        private readonly Worksheet sheet;
+        private readonly DataGridView grid = new DataGridView
+        {
+            Dock = DockStyle.Fill, ReadOnly = true, AllowUserToAddRows = false, AllowUserToDeleteRows = false,
+            RowHeadersWidth = 60,
+        };
+
+        internal ExcelWindow(Workbook workbook)
+        {
+            this.workbook = workbook;
+            sheet = (Worksheet)workbook.ActiveSheet;
+            Text = workbook.Name + " - Excel";
+            Width = 900;
+            Height = 500;
+            var bar = new ToolStrip();
+            bar.Items.Add("Salvare ca...", null, (s, e) => SaveAs());
+            Controls.Add(grid);
+            Controls.Add(bar);
+            if (sheet != null)
+            {
+                sheet.Changed += ShowValues;
+                FormClosed += (s, e) => sheet.Changed -= ShowValues;
+                ShowValues();
+            }
+        }
+
+        private static string ColumnName(int column)
+        {
+            string name = "";
+            for (; column > 0; column = (column - 1) / 26) name = (char)('A' + (column - 1) % 26) + name;
+            return name;
+        }
+
+        private void ShowValues()
+        {
+            List<Tuple<int, int, object>> values = sheet.Values().ToList();
+            int rows = values.Count == 0 ? 0 : values.Max(v => v.Item1);
+            int columns = values.Count == 0 ? 0 : values.Max(v => v.Item2);
+            while (grid.Columns.Count < columns)
+                grid.Columns.Add(ColumnName(grid.Columns.Count + 1), ColumnName(grid.Columns.Count + 1));
+            if (grid.Columns.Count == 0) return;
+            while (grid.Rows.Count < rows)
+                grid.Rows[grid.Rows.Add()].HeaderCell.Value = grid.Rows.Count.ToString(CultureInfo.InvariantCulture);
+            foreach (Tuple<int, int, object> v in values)
+                grid.Rows[v.Item1 - 1].Cells[v.Item2 - 1].Value = Convert.ToString(v.Item3, CultureInfo.CurrentCulture);
+        }
+
+        private void SaveAs()
+        {
+            using (var dialog = new SaveFileDialog
+            {
+                Filter = "Excel (*.xlsx)|*.xlsx|Excel 97-2003 (*.xls)|*.xls",
+                FileName = workbook.Name,
+            })
+            {
+                if (dialog.ShowDialog(this) == DialogResult.OK) workbook.SaveAs(dialog.FileName);
+            }
         }
     }
 }
