@@ -44,3 +44,36 @@ INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
 -- The timesheet grid shows every column of MatrixPontaj: query 132925 (the employee file's
 -- timesheet history, db/09-salariat.sql) gets all of them, its own among them.
 UPDATE _Interogari SET Valoare = 'SELECT dbo.MatrixPontaj.Id As MatrixPontaj_Id, dbo.MatrixPontaj.IdSalariat As MatrixPontaj_IdSalariat, dbo.MatrixPontaj.IdStatPlata As MatrixPontaj_IdStatPlata, dbo.MatrixPontaj.Data As MatrixPontaj_Data, dbo.MatrixPontaj.Nume As MatrixPontaj_Nume, dbo.MatrixPontaj.Departament As MatrixPontaj_Departament, dbo.MatrixPontaj.NormaOre As MatrixPontaj_NormaOre, dbo.MatrixPontaj.OreNorm As MatrixPontaj_OreNorm, dbo.MatrixPontaj.OrePont As MatrixPontaj_OrePont, dbo.MatrixPontaj.OrePont1 As MatrixPontaj_OrePont1, dbo.MatrixPontaj.OrePont2 As MatrixPontaj_OrePont2, dbo.MatrixPontaj.OrePont3 As MatrixPontaj_OrePont3, dbo.MatrixPontaj.OrePont4 As MatrixPontaj_OrePont4, dbo.MatrixPontaj.OrePont5 As MatrixPontaj_OrePont5, dbo.MatrixPontaj.OreCO As MatrixPontaj_OreCO, dbo.MatrixPontaj.OreCM As MatrixPontaj_OreCM, dbo.MatrixPontaj.OreCFS As MatrixPontaj_OreCFS, dbo.MatrixPontaj.OreCCC As MatrixPontaj_OreCCC, dbo.MatrixPontaj.OreNM As MatrixPontaj_OreNM, dbo.MatrixPontaj.OreDet As MatrixPontaj_OreDet, dbo.MatrixPontaj.OreT As MatrixPontaj_OreT, dbo.MatrixPontaj.OreSupZL As MatrixPontaj_OreSupZL, dbo.MatrixPontaj.OreSupZN As MatrixPontaj_OreSupZN, dbo.MatrixPontaj.OreSupRecuperate As MatrixPontaj_OreSupRecuperate, dbo.MatrixPontaj.OrePrNormal As MatrixPontaj_OrePrNormal, dbo.MatrixPontaj.Tichete As MatrixPontaj_Tichete, dbo.MatrixPontaj.ZilePrezent As MatrixPontaj_ZilePrezent, dbo.MatrixPontaj.ZileDrepturiCO As MatrixPontaj_ZileDrepturiCO, dbo.MatrixPontaj.NormaCO As MatrixPontaj_NormaCO, dbo.MatrixPontaj.Verificat As MatrixPontaj_Verificat, dbo.MatrixPontaj.z01 As MatrixPontaj_z01, dbo.MatrixPontaj.z02 As MatrixPontaj_z02, dbo.MatrixPontaj.z03 As MatrixPontaj_z03, dbo.MatrixPontaj.z04 As MatrixPontaj_z04, dbo.MatrixPontaj.z05 As MatrixPontaj_z05, dbo.MatrixPontaj.z06 As MatrixPontaj_z06, dbo.MatrixPontaj.z07 As MatrixPontaj_z07, dbo.MatrixPontaj.z08 As MatrixPontaj_z08, dbo.MatrixPontaj.z09 As MatrixPontaj_z09, dbo.MatrixPontaj.z10 As MatrixPontaj_z10, dbo.MatrixPontaj.z11 As MatrixPontaj_z11, dbo.MatrixPontaj.z12 As MatrixPontaj_z12, dbo.MatrixPontaj.z13 As MatrixPontaj_z13, dbo.MatrixPontaj.z14 As MatrixPontaj_z14, dbo.MatrixPontaj.z15 As MatrixPontaj_z15, dbo.MatrixPontaj.z16 As MatrixPontaj_z16, dbo.MatrixPontaj.z17 As MatrixPontaj_z17, dbo.MatrixPontaj.z18 As MatrixPontaj_z18, dbo.MatrixPontaj.z19 As MatrixPontaj_z19, dbo.MatrixPontaj.z20 As MatrixPontaj_z20, dbo.MatrixPontaj.z21 As MatrixPontaj_z21, dbo.MatrixPontaj.z22 As MatrixPontaj_z22, dbo.MatrixPontaj.z23 As MatrixPontaj_z23, dbo.MatrixPontaj.z24 As MatrixPontaj_z24, dbo.MatrixPontaj.z25 As MatrixPontaj_z25, dbo.MatrixPontaj.z26 As MatrixPontaj_z26, dbo.MatrixPontaj.z27 As MatrixPontaj_z27, dbo.MatrixPontaj.z28 As MatrixPontaj_z28, dbo.MatrixPontaj.z29 As MatrixPontaj_z29, dbo.MatrixPontaj.z30 As MatrixPontaj_z30, dbo.MatrixPontaj.z31 As MatrixPontaj_z31, dbo.Salariat.CNP As Salariati_CNP FROM dbo.MatrixPontaj LEFT OUTER JOIN dbo.Salariat ON dbo.Salariat.Id = dbo.MatrixPontaj.IdSalariat' WHERE Id = 132925;
+
+-- The statement's rows as its reports read them (frmFastReport: pay slips, cash and bank payments), one per
+-- employee and statement (the final pay's Id or the advance's IdAvans), with department and group.
+CREATE VIEW StatPlata AS SELECT c.Id, c.IdStatPlata, c.IdSalariat, c.Denumire, s.CNP, s.ContBancar,
+    CASE WHEN s.PlataVirament THEN 1 ELSE 0 END AS PlataVirament, c.Functia, d.Denumire AS Departament, d.Grup,
+    c.SalariuIncadrare, c.OreRealizate, c.ZileCO, c.VenitCO, c.ZileCP, c.VenitCP, c.ZileCM, c.IndCM, c.NrZileSTC,
+    c.VenitSTC, c.Sporuri, c.Tichete, c.VenitTotal, c.aCAS, c.aCASS, c.Deduceri, c.VenitBazaCalcul, c.IPV,
+    c.SalariuNet, c.Avans, c.Retineri, c.RestPlata
+  FROM CalculStatPlata c LEFT JOIN Salariat s ON s.Id = c.IdSalariat LEFT JOIN ContractM m ON m.Id = c.IdCMunca
+  LEFT JOIN Departamente d ON d.Id = m.idDepartament;
+-- Those paid by bank transfer (the bank payments list).
+CREATE VIEW StatPlataBanca AS SELECT * FROM StatPlata WHERE PlataVirament = 1;
+-- The advance's cash list reads its rows under this name (the rows of the advance's IdAvans).
+CREATE VIEW StatPlataAv AS SELECT * FROM StatPlata;
+
+-- The columns of the statement's grids and of its record editor (main window's list of statements, the
+-- statement's general tab, its timesheet, final pay and advance), shown in query order.
+-- Id = <control>.<query>.<column>, as the program looks it up.
+INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
+    asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
+    cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
+    asWidth)
+SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], split_part(c.m[1], '_', 2), 0,
+    CASE WHEN g.grid = 'iciFisa' THEN 130 ELSE 50 END, '', 0, 'Verdana; 8pt', -16777216, -1,
+    c.m[1] NOT LIKE '%\_Id' ESCAPE '\' AND c.m[1] NOT LIKE '%\_IdStatPlata' ESCAPE '\',
+    CASE WHEN g.grid = 'iciFisa' THEN ((c.n - 1) / 18 * 360) || ' ' || ((c.n - 1) % 18 * 26)
+         ELSE (c.n - 1)::text END, false, false, false,
+    false, 0, 0, 0, 0, ' -1', '', '', CASE WHEN g.grid = 'iciFisa' THEN 200 ELSE 100 END
+FROM (VALUES ('icgMain', 3869), ('iciFisa', 3869), ('icgPontaj', 132925), ('icgLichidare', 3917),
+             ('icgAvans', 3918)) AS g(grid, qid)
+JOIN _Interogari q ON q.Id = g.qid
+CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
+ON CONFLICT (Id) DO NOTHING;

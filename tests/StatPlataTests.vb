@@ -25,11 +25,13 @@ Public Class StatPlataTests
         dr("StatePlata_PondereConstructiiAnAnt") = 0
         Call New isInterog().UpdateDataRowInterogare(dr)
         Dim frm As New Form With {.Width = 1200, .Height = 700}
-        Dim icg As New isGrid With {.Dock = DockStyle.Fill}
+        Dim icg As New isGrid With {.Dock = DockStyle.Fill, .Name = "icgMain"}
         frm.Controls.Add(icg)
         frm.Show()
         icg.ispWhereInterogare = "StatePlata_Id=" & id
         icg.ispIdInterogare = 3869
+        ' The row the user double-clicked is the grid's current row.
+        icg.Grid.CurrentCell = icg.Grid.Rows(0).Cells.Cast(Of DataGridViewCell)().First(Function(c) c.OwningColumn.Visible)
         Return icg
     End Function
 
@@ -284,5 +286,98 @@ Public Class StatPlataTests
         Assert.StartsWith("ContPlatitor;ContBeneficiar;", linii(0))
         Assert.Contains(linii, Function(l) l.StartsWith(Iban & ";RO49AAAA1B31007593840001;Popa Andrei;895") AndAlso l.Contains(";RON;20250331;") AndAlso l.Contains(";salarii - lichidare ") AndAlso l.Contains("1900725400024"))
         Assert.StartsWith("Nr. Linii  =;2;SumaTotala=;", linii.Last())
+    End Sub
+
+    ''' <summary>The rows the report stand-in shows on a tab of frmFastReport (its first grid: the data band's).</summary>
+    Private Shared Function DateRaport(tab As TabPage) As DataTable
+        Dim grile As New Queue(Of Control)({tab})
+        Do While grile.Count > 0
+            Dim c = grile.Dequeue()
+            If TypeOf c Is DataGridView Then Return CType(CType(c, DataGridView).DataSource, DataTable)
+            For Each copil As Control In c.Controls
+                grile.Enqueue(copil)
+            Next
+        Loop
+        Return Nothing
+    End Function
+
+    <Fact>
+    Public Sub RapoarteleStatului()
+        CuStatulLunii(
+            Sub(frm, id)
+                frm.tab.SelectedTab = frm.pagAvans
+                frm.btnGenStatAvans.PerformClick()
+                frm.tab.SelectedTab = frm.pagLichidare
+                frm.btnGenerareStatLich.PerformClick()
+                ' "Rapoarte" on the final pay tab opens the reports of the statement row.
+                frm.btnPrintLich.PerformClick()
+                Dim rap = Application.OpenForms.OfType(Of CALLARO.frmFastReport)().Single()
+                Try
+                    Dim arata = Function(nod As String) As List(Of DataTable)
+                                    Dim inainte = rap.tabMain.TabPages.Count
+                                    rap.trvMain.SelectedNode = rap.trvMain.Nodes.Find(nod, True)(0)
+                                    Return rap.tabMain.TabPages.Cast(Of TabPage)().Skip(inainte).Select(Function(t) DateRaport(t)).ToList()
+                                End Function
+                    ' Pay slips, one tab per department group: TESA (Ionescu), Direct (Popa, Dumitru).
+                    Dim fluturi = arata("rspFluturi2")
+                    Assert.Equal(2, fluturi.Count)
+                    Dim popa = fluturi.SelectMany(Function(t) t.Rows.Cast(Of DataRow)()).Single(Function(r) r("Nume").ToString = "Popa Andrei")
+                    Assert.StartsWith("2695", popa("Salariu net").ToString)
+                    Assert.StartsWith("230", popa("Impozit").ToString)
+                    Assert.StartsWith("895", popa("Rest de plata").ToString)
+                    Assert.Equal(2, arata("rspFluturi_CP").Count)
+                    ' Cash payments of the final pay: only Dumitru Elena is paid in cash.
+                    Dim casa = arata("rspPlatiCasaLich")
+                    Assert.Equal({"Dumitru Elena"}, casa.Single().Rows.Cast(Of DataRow)().Select(Function(r) r("Nume").ToString).ToArray())
+                    ' Bank payments of the advance.
+                    Dim banca = arata("rspPlatiBancaAv").Single()
+                    Assert.Equal(2, banca.Rows.Count)
+                    Assert.StartsWith("1800", banca.Select("Nume = 'Popa Andrei'")(0)("Suma").ToString)
+                Finally
+                    rap.Close()
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ComparareCuOCopieABazei()
+        Dim ist As New IST_PUB.Utile
+        Dim bak = IO.Path.Combine(IO.Path.GetTempPath(), "callaro-i10-" & Guid.NewGuid().ToString("N") & ".bak")
+        Try
+            CuStatulLunii(
+                Sub(frm, id)
+                    frm.tab.SelectedTab = frm.pagLichidare
+                    frm.btnGenerareStatLich.PerformClick()
+                    ' The copy: a backup of the database restored under another name.
+                    Using cnn As New SqlClient.SqlConnection(ISS.GetCnnStringMaster(ISS.ServerName))
+                        Assert.True(ist.ExecuteNQ("BACKUP DATABASE [CALLARO] TO DISK = N'" & bak & "' WITH INIT", cnn))
+                    End Using
+                    Assert.Equal("ok", ist.RestoreBkUpDB("CALLARO_I10", bak, ISS.ServerName))
+                    ' Here Popa Andrei's salary goes to 5000 and the statement is computed again.
+                    ist.ExecuteNQ("UPDATE ContractM SET SalTarifar = 5000 WHERE Id = 2")
+                    frm.btnGenerareStatLich.PerformClick()
+                    ' "Stat Comparare": the copy's name, the statement, the net column, only the rows
+                    ' that differ.
+                    Using cmp As New CALLARO.frmSTatComparativ
+                        cmp.Show()
+                        cmp.txtDBază.Text = "CALLARO_I10"
+                        cmp.cmbState.Text = ist.GetDataRow("StatePlata", id)("Denumire")
+                        For Each nume In {"SalariuIncadrare", "RestPlata"}
+                            cmp.panColoane.Controls.OfType(Of CheckBox)().Single(Function(c) c.Text = nume).Checked = True
+                        Next
+                        cmp.ckbWhere.PerformClick()
+                        ' By hand (2025): 5000 gross, CAS 1250, CASS 500, deduction 20% - 19 x 0.5% = 10.5% of
+                        ' 4050 = 425.25, 426; tax 10% x (5000 - 1750 - 426) = 282.4, 282; net 2968; 2968 - 2695 = 273.
+                        Dim dt = CType(cmp.dgvCompara.DataSource, DataTable)
+                        Dim popa = dt.Rows.Cast(Of DataRow)().Single()
+                        Assert.Equal("Popa Andrei", popa("Nume"))
+                        Assert.Equal(500D, CDec(popa("SalariuIncadrare")))
+                        Assert.Equal(273D, CDec(popa("RestPlata")))
+                    End Using
+                End Sub)
+        Finally
+            ist.ExecuteNQ("UPDATE ContractM SET SalTarifar = 4500 WHERE Id = 2")
+            IO.File.Delete(bak)
+        End Try
     End Sub
 End Class

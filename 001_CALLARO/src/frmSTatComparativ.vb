@@ -36,7 +36,7 @@ Public Class frmSTatComparativ
             dgvCompara.DataSource = dt
 
             For Each c As DataGridViewColumn In dgvCompara.Columns
-                If {"Int32", "Double"}.Contains(dt.Columns(c.Name).DataType.Name) Then
+                If {"Int32", "Double", "Decimal"}.Contains(dt.Columns(c.Name).DataType.Name) Then
                     c.DefaultCellStyle.Alignment = DataGridViewContentAlignment.BottomRight
                     c.DefaultCellStyle.Format = "N2"
                 End If
@@ -77,7 +77,8 @@ Public Class frmSTatComparativ
             Dim cmp As String = ""
 
 
-            If rd.Tag = "Int32" Or rd.Tag = "Double" Then
+            ' Amounts stored as numeric(18,2) come as Decimal.
+            If rd.Tag = "Int32" Or rd.Tag = "Double" Or rd.Tag = "Decimal" Then
                 ' Numeric columns show local minus other, for example 1500 here and 1450 there
                 ' gives 50.
                 cmp = "S1." & rd.Text & " - S2." & rd.Text
