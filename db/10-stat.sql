@@ -71,7 +71,10 @@ SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], split_part(
     c.m[1] NOT LIKE '%\_Id' ESCAPE '\' AND c.m[1] NOT LIKE '%\_IdStatPlata' ESCAPE '\',
     CASE WHEN g.grid = 'iciFisa' THEN ((c.n - 1) / 18 * 360) || ' ' || ((c.n - 1) % 18 * 26)
          ELSE (c.n - 1)::text END, false, false, false,
-    false, 0, 0, 0, 0, ' -1', '', '', CASE WHEN g.grid = 'iciFisa' THEN 200 ELSE 100 END
+    false, 0, 0, 0, 0, ' -1', '',
+    -- a statement added in the main window is open for editing
+    CASE WHEN g.grid = 'icgMain' AND c.m[1] = 'StatePlata_Editabil' THEN 'True' ELSE '' END,
+    CASE WHEN g.grid = 'iciFisa' THEN 200 ELSE 100 END
 FROM (VALUES ('icgMain', 3869), ('iciFisa', 3869), ('icgPontaj', 132925), ('icgLichidare', 3917),
              ('icgAvans', 3918)) AS g(grid, qid)
 JOIN _Interogari q ON q.Id = g.qid

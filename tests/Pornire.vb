@@ -15,6 +15,8 @@ Imports Xunit
 ''' </summary>
 Public Module Pornire
     Private pornit As Boolean
+    ''' <summary>The folder of the test run's licence file (a demo, written by the first check).</summary>
+    Public FolderLicentaTeste As String
 
     Public Sub Porneste()
         If pornit Then Return
@@ -29,7 +31,8 @@ Public Module Pornire
             k.DeleteValue("EventID", False)
         End Using
         Dim folderLicenta = seldaza.valloch.Folder
-        seldaza.valloch.Folder = Path.Combine(Path.GetTempPath(), "callaro-teste-" & Guid.NewGuid().ToString("N"))
+        FolderLicentaTeste = Path.Combine(Path.GetTempPath(), "callaro-teste-" & Guid.NewGuid().ToString("N"))
+        seldaza.valloch.Folder = FolderLicentaTeste
         Directory.CreateDirectory(seldaza.valloch.Folder)
         Try
             Dim lic As New seldaza.valloch(IntPtr.Zero, Nothing, rc, info)

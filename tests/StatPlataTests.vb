@@ -380,4 +380,79 @@ Public Class StatPlataTests
             IO.File.Delete(bak)
         End Try
     End Sub
+
+    Private Shared Function Camp(Of T)(f As Object, nume As String) As T
+        Return CType(f.GetType().GetProperty(nume, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), T)
+    End Function
+
+    ''' <summary>The login as a user types it: admin, the shipped password (on a first login, typed twice).</summary>
+    Private Shared Sub IntraCaAdmin(f As frmLogin)
+        Camp(Of ComboBox)(f, "cmbUser").SelectedValue = CInt(ISS.dtUsers.Select("username='admin'")(0)("Id"))
+        Camp(Of TextBox)(f, "txtPass").Text = "default"
+        Camp(Of TextBox)(f, "txtPass2").Text = "default"
+        Camp(Of Button)(f, "OK").PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub StatNouDinFereastraPrincipala()
+        Pornire.Porneste()
+        Dim ist As New IST_PUB.Utile
+        Dim inainte = ist.GetFilledTable("StatePlata", "")
+        Dim editabile = inainte.Rows.Cast(Of DataRow)().Where(Function(r) CBool(r("Editabil"))).Select(Function(r) CInt(r("Id"))).ToList()
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Dim culturaUI = Threading.Thread.CurrentThread.CurrentUICulture
+        Dim folderLicenta = seldaza.valloch.Folder
+        Dim fereastra As CALLARO.frmMain = Nothing
+        Dim noi As New List(Of Integer)
+        Try
+            ' The program's start: splash (the licence file of the test run), login, main window.
+            seldaza.valloch.Folder = Pornire.FolderLicentaTeste
+            Dim mesaje = Dialoguri.Raspunde(
+                Sub()
+                    CuFereastra(Of frmLogin)(AddressOf IntraCaAdmin, Sub() fereastra = New CALLARO.frmMain())
+                    fereastra.Show()
+                    Application.DoEvents()
+                    ' The statements' node (query 3869), then twice Add and Save: the press on Add asks
+                    ' whether to close the older editable statements (Yes), the click adds the next month's.
+                    fereastra.trvCALLARO.SelectedNode = fereastra.trvCALLARO.Nodes.Find("6", True)(0)
+                    For i = 1 To 2
+                        GetType(ToolStripItem).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                            Invoke(fereastra.btnAddGrid, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                        fereastra.btnAddGrid.PerformClick()
+                        noi.Add(fereastra.icgMain.drAdded("StatePlata_Id"))
+                        fereastra.icgMain.btnUpdate.PerformClick()
+                    Next
+                End Sub)
+            Assert.Contains(mesaje, Function(m) m.Contains("închideți state de plată anterioare"))
+            ' The months after the last statement, with their working days and advance ids; the
+            ' first closed when the second was added.
+            Dim luna = inainte.Rows.Cast(Of DataRow)().Max(Function(r) CDate(r("DataStat")))
+            For Each idNou In noi
+                luna = luna.AddMonths(1)
+                Dim nou = ist.GetDataRow("StatePlata", idNou)
+                Assert.Equal(luna, CDate(nou("DataStat")))
+                Assert.Equal(New isDateTime(luna, luna.AddMonths(1).AddDays(-1)).NrZileLucratoare, CInt(nou("ZileLuna")))
+                Assert.False(IsDBNull(nou("IdAvans")))
+                Assert.NotEqual("", nou("Denumire").ToString)
+                Assert.Equal(idNou = noi.Last, CBool(nou("Editabil")))
+            Next
+            For Each idVechi In editabile
+                Assert.False(CBool(ist.GetDataRow("StatePlata", idVechi)("Editabil")))
+            Next
+        Finally
+            seldaza.valloch.Folder = folderLicenta
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+            Threading.Thread.CurrentThread.CurrentUICulture = culturaUI
+            If fereastra IsNot Nothing Then
+                fereastra.Hide()
+                fereastra.Dispose()
+            End If
+            For Each idNou In noi
+                ist.ExecuteNQ("DELETE FROM StatePlata WHERE Id = " & idNou)
+            Next
+            For Each idVechi In editabile
+                ist.UpdateSQLTable("StatePlata", New String() {"Id", "Editabil"}, New Object() {idVechi, True})
+            Next
+        End Try
+    End Sub
 End Class
