@@ -59,15 +59,17 @@ Partial Public Class frmFisaStatPlata
                 FillPontaj()
                 barPontaje.Enabled = StatEditabil
 
-                ' A ToolStripItem belongs to one ToolStrip at a time, so adding it to
-                ' icgPontaj.bara removes it from barPontaje. Items(0) is therefore always the next
-                ' item, and the count is fixed when the loop starts.
-                For i As Integer = 0 To barPontaje.Items.Count - 1
-                    arrToolItems.Add(barPontaje.Items(0))
-                    icgPontaj.bara.Items.Add(barPontaje.Items(0))
+                ' A ToolStripItem belongs to one ToolStrip at a time. Mono does not take an item
+                ' added to icgPontaj.bara out of barPontaje, so each is taken out first.
+                For Each item As ToolStripItem In barPontaje.Items.Cast(Of ToolStripItem)().ToList()
+                    arrToolItems.Add(item)
+                    barPontaje.Items.Remove(item)
+                    icgPontaj.bara.Items.Add(item)
                 Next
                 GridPontaj.ContextMenuStrip = cmnGridPontaj
                 barPontaje.Visible = False
+                ' The grid's bar carries them (see SetStatPlata).
+                icgPontaj.BaraSusVizibil = True
                 ShowHideColPontaj()
         End Select
 
@@ -123,6 +125,9 @@ Partial Public Class frmFisaStatPlata
 
 
         icgStat.isGridEditabil = StatEditabil
+        ' The grid's bar carries the tab's buttons; the grid read it as hidden while the tab was not
+        ' shown yet (Mono shows the tab after its Selected event).
+        icgStat.BaraSusVizibil = True
         GridStat = icgStat.Grid
         dtCalculStat = icgStat.dtGrid
 

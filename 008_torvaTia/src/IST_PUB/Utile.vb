@@ -786,6 +786,8 @@ Public Class Utile
 
 
         For Each stsi As ToolStripItem In items
+            ' Mono does not take an item added to another bar out of its own.
+            baraSursa.Items.Remove(stsi)
             baraDestinatie.Items.Add(stsi)
             stsi.Visible = True
         Next
