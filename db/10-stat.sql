@@ -80,3 +80,18 @@ FROM (VALUES ('icgMain', 3869), ('iciFisa', 3869), ('icgPontaj', 132925), ('icgL
 JOIN _Interogari q ON q.Id = g.qid
 CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
 ON CONFLICT (Id) DO NOTHING;
+
+-- The statement's grids as the program keeps them (its _GridProp rows, written the first time a grid is
+-- shown): bars and buttons shown; lines come from the generation, so no Add. Without these rows the
+-- program records them from a tab not shown yet, that is hidden.
+INSERT INTO _GridProp (Id, PropName, icGridName, ParentName, ispIdInterogare, Valoare)
+SELECT 10100 + (g.n - 1) * 16 + p.n - 1, p.prop, g.grid, 'frmFisaStatPlata', g.qid,
+    CASE WHEN p.prop = 'DenumireTabel' THEN g.titlu ELSE p.val END
+FROM (VALUES ('icgPontaj', 132925, 'Pontaj', 1), ('icgLichidare', 3917, 'Lichidare', 2), ('icgAvans', 3918, 'Avans', 3))
+    AS g(grid, qid, titlu, n)
+CROSS JOIN (VALUES ('ispSqlTop', '100', 1), ('DenumireTabel', '', 2), ('isGridEditabil', 'True', 3),
+    ('BaraSusVizibil', 'True', 4), ('btnAddVizibil', 'False', 5), ('btnEditVizibil', 'True', 6),
+    ('btnDeleteVizibil', 'True', 7), ('btnPrintVizibil', 'True', 8), ('txtFindVizibil', 'True', 9),
+    ('btnShowColumnsVizibil', 'True', 10), ('BaraJosVizibil', 'True', 11), ('BaraJosCountVizibil', 'True', 12),
+    ('BaraJosSortVizibil', 'True', 13), ('LabelButoaneVizibil', 'True', 14), ('RowHeight', '25', 15),
+    ('BtnFiltruShow', 'True', 16)) AS p(prop, val, n);

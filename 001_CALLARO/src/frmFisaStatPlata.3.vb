@@ -68,8 +68,6 @@ Partial Public Class frmFisaStatPlata
                 Next
                 GridPontaj.ContextMenuStrip = cmnGridPontaj
                 barPontaje.Visible = False
-                ' The grid's bar carries them (see SetStatPlata).
-                icgPontaj.BaraSusVizibil = True
                 ShowHideColPontaj()
         End Select
 
@@ -125,9 +123,6 @@ Partial Public Class frmFisaStatPlata
 
 
         icgStat.isGridEditabil = StatEditabil
-        ' The grid's bar carries the tab's buttons; the grid read it as hidden while the tab was not
-        ' shown yet (Mono shows the tab after its Selected event).
-        icgStat.BaraSusVizibil = True
         GridStat = icgStat.Grid
         dtCalculStat = icgStat.dtGrid
 
