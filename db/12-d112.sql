@@ -58,6 +58,14 @@ INSERT INTO StatePlata (Id, Denumire, DataStat, LunaStatPlata, ZileLuna, Editabi
  (12008, 'Stat 2024-02', '2024-02-01', '2024-02', 31, false, 0, false, 14564, 14564, 3640, 1456, 857, 328, 14564, 3, 0, '14564 0 0 0', '1 0 0 0 0 0 0 0', '2 0 0 0 0 0 0 0', '3 0 0 0 0 0 0 0', '343 0 0 0 0 0 0 0', '514 0 0 0 0 0 0 0'),
  (12009, 'Stat 2024-05', '2024-05-01', '2024-05', 31, false, 0, false, 14564, 14564, 3640, 1456, 857, 328, 14564, 3, 0, '14564 0 0 0', '1 0 0 0 0 0 0 0', '2 0 0 0 0 0 0 0', '3 0 0 0 0 0 0 0', '343 0 0 0 0 0 0 0', '514 0 0 0 0 0 0 0'),
  (12010, 'Stat 2025-02', '2025-02-01', '2025-02', 31, false, 0, false, 14564, 14564, 3640, 1456, 857, 328, 14564, 3, 0, '14564 0 0 0', '1 0 0 0 0 0 0 0', '2 0 0 0 0 0 0 0', '3 0 0 0 0 0 0 0', '343 0 0 0 0 0 0 0', '514 0 0 0 0 0 0 0');
+-- The month before each of the older periods: their classes read the previous statement's header
+-- (STC amounts) and count on it being there.
+INSERT INTO StatePlata (Id, Denumire, DataStat, LunaStatPlata, ZileLuna, Editabil, IdAvans, Constructii, VenitTotal, VenitTotalRealizat, aCAS, aCASS, IPV, sCAM, BazaCAM, NrSalariati, NrPensionari) VALUES
+ (12011, 'Stat 2020-02', '2020-02-01', '2020-02', 29, false, 0, false, 0, 0, 0, 0, 0, 0, 0, 0, 0),
+ (12012, 'Stat 2020-10', '2020-10-01', '2020-10', 31, false, 0, false, 0, 0, 0, 0, 0, 0, 0, 0, 0),
+ (12013, 'Stat 2021-02', '2021-02-01', '2021-02', 28, false, 0, false, 0, 0, 0, 0, 0, 0, 0, 0, 0),
+ (12014, 'Stat 2022-06', '2022-06-01', '2022-06', 30, false, 0, false, 0, 0, 0, 0, 0, 0, 0, 0, 0),
+ (12015, 'Stat 2022-09', '2022-09-01', '2022-09', 30, false, 0, false, 0, 0, 0, 0, 0, 0, 0, 0, 0);
 INSERT INTO CalculStatPlata (Id, IdStatPlata, IdSalariat, IdCMunca, Denumire, Functia, FunctiaDeBaza, PlataIPV, NormaOre, OreRealizate, OreSupZL, OreSupZN, SalariuIncadrare, SalariuRealizat, VenitBrut, VenitTotal, VenitTotalRealizat, VenitBazaCalcul, VenitBazaCalculScutit, VenitTotalRealizatScutit, aCAS, aCASS, aSOMAJ, IPV, SalariuNet, Deduceri, DeducereSuplimentara, PersoaneIntretinere, CopiiEleviIntretinere, Tichete, ZileCM, NrZileS, IndF, IndS, BazaCAScm, NrZileF, NrZileCCC, NrZileCFS, NrZileLSC, NrZileSTC, ZileDetasareD1, ZileDetasareD2, ZileCO, VenitFaraTaxe, ZileCMunca, sCAM, codTipAsigurat, Pensionar, Pilon2, ScutireOUG0417, VarstaSub26, AsigScutConstr) VALUES
  (12001, 12001, 12001, 12001, 'Vasilescu Ion', 'Operator', true, 0, 8, 168, 0, 0, 6000, 6000, 6000, 6000, 6000, 6000, 0, 0, 1500, 600, 0, 360, 3540, 300, 0, 1, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 21, 135, 'AB 1', false, false, false, false, false),
  (12002, 12001, 12002, 12002, 'Georgescu Ana', 'Operator', false, 0, 8, 128, 0, 0, 4800, 3657, 4514, 4514, 4514, 4514, 0, 0, 1128, 451, 0, 264, 2671, 300, 0, 0, 1, 0, 5, 5, 514, 343, 4514, 0, 0, 0, 0, 0, 0, 0, 0, 0, 16, 102, 'AB 1', false, false, false, false, false),
@@ -138,3 +146,43 @@ INSERT INTO ConcediiMedicale (Id, IdSalariat, Serie, Numar, DataEmitere, DataSta
  (12071, 12002, 'CCMAI', '1007', '2024-02-05', '2024-02-05', '2024-02-09', 5, 1, 1, 1, NULL, true, '2', 514, 343, 2, 3, 28800, 228.57, 126, 1, '2024-02-05'),
  (12081, 12002, 'CCMAI', '1008', '2024-05-05', '2024-05-05', '2024-05-09', 5, 1, 1, 1, NULL, true, '2', 514, 343, 2, 3, 28800, 228.57, 126, 1, '2024-05-05'),
  (12091, 12002, 'CCMAI', '1009', '2025-02-05', '2025-02-05', '2025-02-09', 5, 1, 1, 1, NULL, true, '2', 514, 343, 2, 3, 28800, 228.57, 126, 1, '2025-02-05');
+-- The third employee was posted abroad (D1) on 6-10 May 2024: the D112 of May asks for the CUI of
+-- the employer he was posted to.
+UPDATE CalculStatPlata SET ZileDetasareD1 = 5 WHERE Id = 12027;
+UPDATE MatrixPontaj SET OreDet = 20, z06 = 'D1', z07 = 'D1', z08 = 'D1', z09 = 'D1', z10 = 'D1' WHERE Id = 12027;
+-- The D112 comparison's sections (one grid each, in Id order; the viewer takes Ids from 193 on):
+-- the insured person's tables, which it filters by the employee chosen on its left.
+INSERT INTO xD112Format (Id, IdX, denumire, tabel) VALUES
+ (12193, '<asigurat>', 'Asigurat', 1),
+ (12194, '<coAsigurati>', 'Coasigurați', 1),
+ (12195, '<asiguratA>', 'Secțiunea A: asigurat cu contract de muncă, fără concedii', 1),
+ (12196, '<asiguratB1>', 'Secțiunea B1: venituri și timp lucrat', 1),
+ (12197, '<asiguratB2>', 'Secțiunea B2: șomaj', 1),
+ (12198, '<asiguratB3>', 'Secțiunea B3: concedii și indemnizații', 1),
+ (12199, '<asiguratB4>', 'Secțiunea B4: contribuții de asigurări sociale', 1),
+ (12200, '<asiguratC>', 'Secțiunea C: venituri din alte activități', 1),
+ (12201, '<asiguratD>', 'Secțiunea D: certificate de concediu medical', 1),
+ (12202, '<asiguratE1>', 'Secțiunea E1: impozit pe venit', 1),
+ (12203, '<asiguratE2>', 'Secțiunea E2', 1),
+ (12204, '<asiguratE3>', 'Secțiunea E3: impozit pe venit (detaliu)', 1),
+ (12205, '<asiguratA>A_1', 'Tip asigurat', 0),
+ (12206, '<asigurat>numeAsig', 'Nume', 0),
+ (12207, '<asigurat>prenAsig', 'Prenume', 0);
+-- The comparison's employee list (icViewer_D112.icgAsigurat, query 2020) shows the name and the CNP.
+INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
+    asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
+    cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
+    asWidth) VALUES
+ ('icgAsigurat.2020.Salariat_Denumire', 'icgAsigurat', 2020, 'Salariat_Denumire', 'Salariat', 0, 50, '', 0, 'Verdana; 8pt', -16777216, -1, true, '0', false, false, false, false, 0, 0, 0, 0, ' -1', '', '', 160),
+ ('icgAsigurat.2020.Salariat_CNP', 'icgAsigurat', 2020, 'Salariat_CNP', 'CNP', 0, 50, '', 0, 'Verdana; 8pt', -16777216, -1, true, '1', false, false, false, false, 0, 0, 0, 0, ' -1', '', '', 110)
+    ON CONFLICT (Id) DO NOTHING;
+-- Dividends paid last year (D205 is for the year before the current one, so the rows are dated
+-- in it): one shareholder paid twice, another paid dividends and one other income.
+INSERT INTO Dividende (Id, Data, cifR, den1, tipvenit1, baza1, imp1) VALUES
+ (12001, make_date(extract(year FROM now())::int - 1, 5, 20), '1800101400041', 'Vasilescu Ion', '08', 10000, 800),
+ (12002, make_date(extract(year FROM now())::int - 1, 11, 20), '1800101400041', 'Vasilescu Ion', '08', 5000, 400),
+ (12003, make_date(extract(year FROM now())::int - 1, 5, 20), '2870505400052', 'Georgescu Ana', '08', 4000, 320),
+ (12004, make_date(extract(year FROM now())::int - 1, 6, 30), '2870505400052', 'Georgescu Ana', '01', 1000, 100);
+-- The D205 in the tree (the main window calls the node's method).
+INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName, secondPan) VALUES
+ (12001, 1, 12001, 1, 'Declaratia 205 (dividende)', 'Folder', 'Folder', 0, '', '', false, '#GenerareD205', NULL);

@@ -15,7 +15,8 @@ Imports Xunit
 ''' </summary>
 Public Module Pornire
     Private pornit As Boolean
-    ''' <summary>The folder of the test run's licence file (a demo, written by the first check).</summary>
+
+    ''' <summary>The licence folder of the run (its lic.is holds the first run's demo).</summary>
     Public FolderLicentaTeste As String
 
     Public Sub Porneste()
@@ -31,9 +32,9 @@ Public Module Pornire
             k.DeleteValue("EventID", False)
         End Using
         Dim folderLicenta = seldaza.valloch.Folder
-        FolderLicentaTeste = Path.Combine(Path.GetTempPath(), "callaro-teste-" & Guid.NewGuid().ToString("N"))
-        seldaza.valloch.Folder = FolderLicentaTeste
+        seldaza.valloch.Folder = Path.Combine(Path.GetTempPath(), "callaro-teste-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(seldaza.valloch.Folder)
+        FolderLicentaTeste = seldaza.valloch.Folder
         Try
             Dim lic As New seldaza.valloch(IntPtr.Zero, Nothing, rc, info)
         Finally

@@ -1274,7 +1274,7 @@ Public Class D112_2020_04
                 End If
                 ' Any other long certificate without the notice makes mesaj non-empty, which
                 ' blocks the file.
-                mesaj &= vbNewLine & MsgBox(NumePrenume & vbNewLine & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS")
+                mesaj &= vbNewLine & NumePrenume & vbNewLine & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS"
 
             End If
 
@@ -2063,7 +2063,7 @@ noerr:
                 unicD112 = DataStat.Year & "." & pad & DataStat.Month
             End If
 
-            Dim path As String = appShared.ISS.FolderGarneTo_Date & " \XML\D112"
+            Dim path As String = appShared.ISS.FolderGarneTo_Date & "\XML\D112"
 
             ist.VerificareCreareFolderSetDrepturi(path)
 
@@ -2073,7 +2073,7 @@ noerr:
 
 
             Dim dsSchxml As String = dsD112.GetXmlSchema
-            Dim dsXml As String = dsD112.GetXml
+            Dim dsXml As String = dsD112.GetXml.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
             Dim returnXml As String
             Dim returnXmlRow As String
             Dim lines As New List(Of String)

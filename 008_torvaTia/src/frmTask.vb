@@ -56,18 +56,29 @@ Public Class frmTask
             .ispDenInterogare = "Taskuri"
         End With
 
-        ' With no rows left the form is disposed, which closes it.
-        If icgTaskuri.dtGrid.Rows.Count = 0 Then MyBase.Dispose()
+        ' With no rows left the form is closed (a Dispose inside ShowDialog leaves the main window
+        ' disabled under Mono; frmMain.CkTask disposes it).
+        If icgTaskuri.dtGrid.Rows.Count = 0 Then Me.Close() Else PrimaLinieCurenta()
     End Sub
 
+    ' Mono binds the rows without making one current: the first row becomes current (and selected),
+    ' as on Windows, so that the buttons act on it.
+    Private Sub PrimaLinieCurenta()
+        If icgTaskuri.Grid.CurrentRow Is Nothing AndAlso icgTaskuri.Grid.Rows.Count > 0 Then
+            icgTaskuri.Grid.CurrentCell = icgTaskuri.Grid.Rows(0).Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+        End If
+    End Sub
+
+    ' A task without a description (or title) shows an empty box: "&" takes a null cell as "".
     Private Sub icgTaskuri_CurrentRowChanged(ByRef dgvRow As System.Windows.Forms.DataGridViewRow) Handles icgTaskuri._CurrentRowChanged
-        txtDetalii.Text = dgvRow.Cells("Taskuri_Descriere").Value
-        TextBox1.Text = dgvRow.Cells("Taskuri_Task").Value
+        txtDetalii.Text = dgvRow.Cells("Taskuri_Descriere").Value & ""
+        TextBox1.Text = dgvRow.Cells("Taskuri_Task").Value & ""
     End Sub
 
     Private Sub frmTask_Shown(sender As Object, e As EventArgs) Handles Me.Shown
-        txtDetalii.Text = icgTaskuri.Grid.CurrentRow.Cells("Taskuri_Descriere").Value
-        TextBox1.Text = icgTaskuri.Grid.CurrentRow.Cells("Taskuri_Task").Value
+        PrimaLinieCurenta()
+        txtDetalii.Text = icgTaskuri.Grid.CurrentRow.Cells("Taskuri_Descriere").Value & ""
+        TextBox1.Text = icgTaskuri.Grid.CurrentRow.Cells("Taskuri_Task").Value & ""
         Me.Text = "Taskuri scadente"
     End Sub
 End Class
