@@ -42,6 +42,12 @@ Public Class StatPlataTests
     ''' </summary>
     Private Shared Function CuStatulLunii(job As Action(Of CALLARO.frmFisaStatPlata, Integer)) As List(Of String)
         Pornire.Porneste()
+        ' The three employees as shipped: no dependants or medical leave (the employee file's tests
+        ' leave theirs behind).
+        Dim ist0 As New IST_PUB.Utile
+        For Each t In {"SalariatPersoaneIntretinere", "ConcediiMedicale"}
+            ist0.ExecuteNQ("DELETE FROM " & t & " WHERE IdSalariat IN (1, 2, 3)")
+        Next
         ' A company that does not take its employees from SIGRID.
         Dim sigrid = ISS.opAppSigrid
         ISS.opAppSigrid = False
