@@ -59,12 +59,12 @@ Partial Public Class frmFisaStatPlata
                 FillPontaj()
                 barPontaje.Enabled = StatEditabil
 
-                ' A ToolStripItem belongs to one ToolStrip at a time, so adding it to
-                ' icgPontaj.bara removes it from barPontaje. Items(0) is therefore always the next
-                ' item, and the count is fixed when the loop starts.
-                For i As Integer = 0 To barPontaje.Items.Count - 1
-                    arrToolItems.Add(barPontaje.Items(0))
-                    icgPontaj.bara.Items.Add(barPontaje.Items(0))
+                ' A ToolStripItem belongs to one ToolStrip at a time. Mono does not take an item
+                ' added to icgPontaj.bara out of barPontaje, so each is taken out first.
+                For Each item As ToolStripItem In barPontaje.Items.Cast(Of ToolStripItem)().ToList()
+                    arrToolItems.Add(item)
+                    barPontaje.Items.Remove(item)
+                    icgPontaj.bara.Items.Add(item)
                 Next
                 GridPontaj.ContextMenuStrip = cmnGridPontaj
                 barPontaje.Visible = False
