@@ -36,22 +36,3 @@ INSERT INTO _NoduriBTN (Id, IdNod, Pozitie, tipItem, ico, MethodName, ToolTip, A
  (11000, 11000, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 1),
  (11001, 11001, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 1),
  (11002, 11002, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 1);
-
--- The statement's timesheet grid (frmFisaStatPlata, Pontaje tab): its top bar, which receives the
--- tab's buttons ("Preluare Pontaje" among them), and its columns are shown.
-INSERT INTO _GridProp (Id, PropName, icGridName, ParentName, ispIdInterogare, Valoare) VALUES
- (11001, 'BaraSusVizibil', 'icgPontaj', 'frmFisaStatPlata', 132925, 'True')
-ON CONFLICT (Id) DO NOTHING;
-INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
-    asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
-    cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
-    asWidth)
-SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], split_part(ltrim(c.m[1], '_'), '_', 2), 0,
-    CASE WHEN g.grid = 'iciFisa' THEN 130 ELSE 50 END, '', 0, 'Verdana; 8pt', -16777216, -1, true,
-    CASE WHEN g.grid = 'iciFisa' THEN ((c.n - 1) / 18 * 360) || ' ' || ((c.n - 1) % 18 * 26)
-         ELSE (c.n - 1)::text END, false, false, false,
-    false, 0, 0, 0, 0, ' -1', '', '', CASE WHEN g.grid = 'iciFisa' THEN 200 ELSE 120 END
-FROM (VALUES ('icgPontaj', 132925)) AS g(grid, qid)
-JOIN _Interogari q ON q.Id = g.qid
-CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
-ON CONFLICT (Id) DO NOTHING;
