@@ -111,7 +111,7 @@ Public Class isComune
     Public Function VerificareIsClient(ByVal cif As String) As Boolean
         Dim cl As New isClient.Salarii(CLng(ISS.CIF))
 
-        If cl.CIF <> 33322231 Then
+        If cl.CIF <> "33322231" Then
             If cl.CIF.IndexOf(cif) < 0 Then
                 ISS.MesajEroare = "Fișierul isClient.dll nu este compatibil cu CALLARO.exe > " & cl.CIF & " <> " & cif
             End If
