@@ -94,4 +94,6 @@ CROSS JOIN (VALUES ('ispSqlTop', '100', 1), ('DenumireTabel', '', 2), ('isGridEd
     ('btnDeleteVizibil', 'True', 7), ('btnPrintVizibil', 'True', 8), ('txtFindVizibil', 'True', 9),
     ('btnShowColumnsVizibil', 'True', 10), ('BaraJosVizibil', 'True', 11), ('BaraJosCountVizibil', 'True', 12),
     ('BaraJosSortVizibil', 'True', 13), ('LabelButoaneVizibil', 'True', 14), ('RowHeight', '25', 15),
-    ('BtnFiltruShow', 'True', 16)) AS p(prop, val, n);
+    ('BtnFiltruShow', 'True', 16)) AS p(prop, val, n)
+-- one row per property: the timesheet grid's top bar is shipped by db/11-sigrid.sql
+WHERE NOT (g.grid = 'icgPontaj' AND p.prop = 'BaraSusVizibil');
