@@ -36,3 +36,9 @@ INSERT INTO _NoduriBTN (Id, IdNod, Pozitie, tipItem, ico, MethodName, ToolTip, A
  (11000, 11000, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 1),
  (11001, 11001, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 1),
  (11002, 11002, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 1);
+
+-- The statement's timesheet grid (frmFisaStatPlata, Pontaje tab): its top bar, which receives the
+-- tab's buttons ("Preluare Pontaje" among them), is shown (db/10-stat.sql ships its other settings).
+INSERT INTO _GridProp (Id, PropName, icGridName, ParentName, ispIdInterogare, Valoare) VALUES
+ (11001, 'BaraSusVizibil', 'icgPontaj', 'frmFisaStatPlata', 132925, 'True')
+ON CONFLICT (Id) DO NOTHING;
