@@ -43,14 +43,14 @@ INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLa
 -- whose counter is a row of SeriiSiruri (Valoare = the next number to give, Data = the last date
 -- given, Gap = the numbers kept free on each day skipped).
 CREATE TABLE Registratura (Id int PRIMARY KEY, Denumire varchar(200), obData timestamp(3), obSimb varchar(50),
-    obIcon varchar(200), obTip varchar(20));
+    obIcon varchar(200), obTip varchar(20), Fisier varchar(500), Culoare int);
 CREATE TABLE Serii (Id varchar(20) PRIMARY KEY, IdSir int, Lungime int, SimbolFirst boolean, Simbol varchar(20),
     icon varchar(200));
 CREATE TABLE SeriiSiruri (Id int PRIMARY KEY, Valoare int, Data timestamp(3), Gap int);
 INSERT INTO SeriiSiruri (Id, Valoare, Data, Gap) VALUES (8000, 1, '2025-01-01', 0);
 INSERT INTO Serii (Id, IdSir, Lungime, SimbolFirst, Simbol, icon) VALUES ('FACT', 8000, 4, true, 'F', 'Folder');
 INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
- (8000, 'Registratura', 'SELECT dbo.Registratura.Id As Registratura_Id, dbo.Registratura.Denumire As Registratura_Denumire, dbo.Registratura.obData As Registratura_obData, dbo.Registratura.obSimb As Registratura_obSimb, dbo.Registratura.obIcon As Registratura_obIcon, dbo.Registratura.obTip As Registratura_obTip FROM dbo.Registratura', 'Registratura.Id');
+ (8000, 'Registratura', 'SELECT dbo.Registratura.Id As Registratura_Id, dbo.Registratura.Denumire As Registratura_Denumire, dbo.Registratura.obData As Registratura_obData, dbo.Registratura.obSimb As Registratura_obSimb, dbo.Registratura.obIcon As Registratura_obIcon, dbo.Registratura.obTip As Registratura_obTip, dbo.Registratura.Fisier As Registratura_Fisier, dbo.Registratura.Culoare As Registratura_Culoare FROM dbo.Registratura', 'Registratura.Id');
 -- The register's folder with the invoices' list (its filter gives new rows their type).
 INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName) VALUES
  (8002, 1, 8002, 1, 'Registratura', 'Folder', 'Folder', 0, '', '', true, ''),
@@ -92,3 +92,9 @@ UPDATE _FieldProp SET cmModImput = 3, cmCodImput = '8001',
 -- The task grid opens sorted by due time, then by title.
 UPDATE _FieldProp SET asSort = true, cmStrImput = '0 1' WHERE Id = 'icgMain.503127.Taskuri_Scadent';
 UPDATE _FieldProp SET asSort = true, cmStrImput = '0 2' WHERE Id = 'icgMain.503127.Taskuri_Task';
+-- The register's editors: the attached file (picked, then copied into the Documente folder beside the
+-- program under the document's Id) and the document's colour (picked, kept as its ARGB number). Its
+-- name column has the column filter, which shows the grid's Filtru button.
+UPDATE _FieldProp SET cmModImput = 11, cmStrImput = 'Registratura_Id' WHERE Id = 'icgMain.8000.Registratura_Fisier';
+UPDATE _FieldProp SET cmModImput = 15 WHERE Id = 'icgMain.8000.Registratura_Culoare';
+UPDATE _FieldProp SET cmFiltru = true WHERE Id = 'icgMain.8000.Registratura_Denumire';

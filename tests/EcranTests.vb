@@ -20,6 +20,20 @@ Public Class EcranTests
         obj.GetType().GetMethod(metoda, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(obj, args)
     End Sub
 
+    ''' <summary>Mono's file, colour and font dialogs show a DialogForm; its owner is the dialog.</summary>
+    Private Shared Function Dialogul(f As Form) As CommonDialog
+        Return CType(f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), CommonDialog)
+    End Function
+
+    ''' <summary>A control of one of Mono's dialogs, by its field's name.</summary>
+    Private Shared Function Privat(Of T)(obj As Object, nume As String) As T
+        Dim tip = obj.GetType()
+        Do While tip.GetField(nume, BindingFlags.NonPublic Or BindingFlags.Instance) Is Nothing
+            tip = tip.BaseType
+        Loop
+        Return CType(tip.GetField(nume, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(obj), T)
+    End Function
+
     ''' <summary>Answers the windows a job opens, by their type's name, once each, as a user would.</summary>
     Private Class Raspunzator
         Implements IDisposable
@@ -202,15 +216,27 @@ Public Class EcranTests
     End Sub
 
     <Fact>
-    Public Sub PanoulDeDetaliiSiPivotulNoduluiCuRedenumire()
+    Public Sub PanoulDeDetaliiSiPivotulNoduluiCuRedenumireSiFont()
         Pornire.Porneste()
         Dim pivotInitial = ist.GetDataRow("_Noduri", 8000)("TabelPivot")
+        Dim familie As String = ""
         Try
             Using r As New Raspunzator
                 r.Raspunsuri("frmImput") =
                     Sub(f)
                         f.Controls.OfType(Of TextBox).Last().Text = "Maria I."
                         Camp(Of Button)(f, "btnOK").PerformClick()
+                    End Sub
+                r.Raspunsuri("DialogForm") =
+                    Sub(f)
+                        Dim dialog = Dialogul(f)
+                        Dim fonturi = Privat(Of ListBox)(dialog, "fontListBox")
+                        Dim marimi = Privat(Of ListBox)(dialog, "fontsizeListBox")
+                        Dim actual = CType(dialog, FontDialog).Font.Name
+                        fonturi.SelectedIndex = Enumerable.Range(0, fonturi.Items.Count).First(Function(i) fonturi.Items(i).ToString <> actual)
+                        familie = fonturi.SelectedItem.ToString
+                        marimi.SelectedIndex = marimi.FindStringExact("12")
+                        Privat(Of Button)(dialog, "okButton").PerformClick()
                     End Sub
                 PeFereastraPrincipala(r,
                     Sub(frm)
@@ -233,9 +259,17 @@ Public Class EcranTests
                         pivot.Rows(0).Cells(2).Selected = True
                         Apeleaza(frm, "FormatPivotTable", Camp(Of ToolStripMenuItem)(frm, "cmnPivRename"))
                         Assert.Equal("Maria I.", pivot.Columns(2).HeaderText)
+                        ' The Popa column's font: another family, size 12, through the font dialog.
+                        pivot.ClearSelection()
+                        pivot.Rows(0).Cells(3).Selected = True
+                        Apeleaza(frm, "FormatPivotTable", Camp(Of ToolStripMenuItem)(frm, "cmnFont"))
+                        Assert.Equal(12, pivot.Columns(3).DefaultCellStyle.Font.Size)
                     End Sub)
             End Using
-            Assert.Equal("Societate|Dumitru|Maria I.|Popa", ist.GetDataRow("_Noduri", 8000)("TabelPivot").ToString.Split(";")(5))
+            Assert.NotEqual("", familie)
+            Dim pivotSalvat = ist.GetDataRow("_Noduri", 8000)("TabelPivot").ToString.Split(";")
+            Assert.Equal("Societate|Dumitru|Maria I.|Popa", pivotSalvat(5))
+            Assert.Equal(familie & "/12/0", pivotSalvat(6).Split("|")(3))
         Finally
             Executa("UPDATE _Noduri SET TabelPivot = @p WHERE Id = 8000", ("@p", pivotInitial))
         End Try
@@ -533,15 +567,16 @@ Public Class EcranTests
     Public Sub FereastraIsiPastreazaMarimeaIntreDeschideri()
         Pornire.Porneste()
         Dim deschide = Function() New CALLARO.frmDocument(13001, Nothing)
+        Dim sterge = Sub()
+                         Executa("DELETE FROM _FormProp WHERE Id = 'frmDocument'")
+                         Dim dr = ISS.dtFormProp.Rows.Find("frmDocument")
+                         If dr IsNot Nothing Then ISS.dtFormProp.Rows.Remove(dr)
+                         ISS.dtFormProp.AcceptChanges()
+                     End Sub
+        sterge()
         Try
-            ' The first opening records the window's place and size; a later one keeps what the
-            ' user left.
-            Using f = deschide()
-                f.Show()
-                ' (frmDocument fills its pages from a timer of its own, just after it is shown.)
-                Asteapta(Function() False, 1)
-                f.Close()
-            End Using
+            ' The very first opening records the window's place and size, and its closing keeps the
+            ' size the user left; the next opening has it.
             Dim marime As Size
             Using f = deschide()
                 f.Show()
@@ -561,10 +596,94 @@ Public Class EcranTests
                 Assert.Equal(marime, f.Size)
             End Using
         Finally
-            Executa("DELETE FROM _FormProp WHERE Id = 'frmDocument'")
-            Dim dr = ISS.dtFormProp.Rows.Find("frmDocument")
-            If dr IsNot Nothing Then ISS.dtFormProp.Rows.Remove(dr)
-            ISS.dtFormProp.AcceptChanges()
+            sterge()
+        End Try
+    End Sub
+    <Fact>
+    Public Sub EditoareleFisieruluiSiCuloriiScriuCopiaSiCuloarea()
+        Pornire.Porneste()
+        Executa("INSERT INTO Registratura (Id, Denumire, obTip) VALUES (8020, @d, 'FACT')", ("@d", "Contract cu anexa"))
+        Dim sursa = IO.Path.Combine(IO.Path.GetTempPath(), "anexa-8020.txt")
+        IO.File.WriteAllText(sursa, "anexa")
+        Dim copie = Application.StartupPath & "\Documente\8020_anexa-8020.txt"
+        Try
+            Using r As New Raspunzator, frm As New Form
+                r.Raspunsuri("DialogForm") =
+                    Sub(f)
+                        Dim dialog = Dialogul(f)
+                        If TypeOf dialog Is ColorDialog Then
+                            CType(dialog, ColorDialog).Color = Color.FromArgb(10, 20, 30)
+                            Privat(Of Button)(dialog, "okButton").PerformClick()
+                        Else
+                            ' (Mono's file dialog first lists its folder in the background: the
+                            ' name is typed once that is done.)
+                            Dim t As New Timer With {.Interval = 2500}
+                            AddHandler t.Tick,
+                                Sub()
+                                    t.Dispose()
+                                    Privat(Of ComboBox)(dialog, "fileNameComboBox").Text = sursa
+                                    f.BeginInvoke(New Action(Sub() Privat(Of Button)(dialog, "openSaveButton").PerformClick()))
+                                End Sub
+                            t.Start()
+                        End If
+                    End Sub
+                Dim grila As New isGrid With {.Name = "icgMain"}
+                frm.Controls.Add(grila)
+                frm.Show()
+                grila.ispWhereInterogare = "Registratura_Id = 8020"
+                grila.ispIdInterogare = 8000
+                grila.btnEdit.PerformClick()
+                ' The file is copied beside the program under the document's Id; the colour is kept.
+                For Each coloana In {"Registratura_Fisier", "Registratura_Culoare"}
+                    grila.Grid.CurrentCell = grila.Grid.Rows(0).Cells(coloana)
+                    Application.DoEvents()
+                    grila.SetImput()
+                Next
+                grila.UpdateGrid(False)
+            End Using
+            Dim document = ist.GetDataRow("Registratura", 8020)
+            Assert.Equal(copie, document("Fisier"))
+            Assert.Equal("anexa", IO.File.ReadAllText(document("Fisier")))
+            Assert.Equal(Color.FromArgb(10, 20, 30).ToArgb, CInt(document("Culoare")))
+        Finally
+            Executa("DELETE FROM Registratura WHERE Id = 8020")
+            IO.File.Delete(sursa)
+            IO.File.Delete(copie)
+        End Try
+    End Sub
+    <Fact>
+    Public Sub FiltrulColoaneiLasaInGrilaDoarValorileBifate()
+        Pornire.Porneste()
+        For Each d In {(8021, "Contract"), (8022, "Factura"), (8023, "Contract")}
+            Executa("INSERT INTO Registratura (Id, Denumire, obTip) VALUES (@id, @d, 'FACT')", ("@id", d.Item1), ("@d", d.Item2))
+        Next
+        Try
+            Using frm As New Form With {.Size = New Size(1000, 600)}
+                Dim grila As New isGrid With {.Name = "icgMain", .Dock = DockStyle.Fill}
+                frm.Controls.Add(grila)
+                frm.Show()
+                grila.ispWhereInterogare = "Registratura_Id IN (8021, 8022, 8023)"
+                grila.ispIdInterogare = 8000
+                ' The name column has the column filter, so the grid shows its Filtru button; pressed,
+                ' it puts a button over the column, which opens the list of the column's values.
+                Assert.True(grila.btnFiltru.Visible)
+                Dim coloana = CType(grila.Grid.Columns("Registratura_Denumire"), isColumn)
+                ' (The buttons go over the columns shown: the grid is drawn once first.)
+                Application.DoEvents()
+                grila.btnFiltru.PerformClick()
+                Assert.True(grila.btnFiltru.Checked)
+                Assert.NotNull(coloana.FilterButton)
+                coloana.FilterButton.btnFiltru.PerformClick()
+                Dim lista = coloana.FilterBox
+                Assert.True(lista.Visible)
+                Assert.Equal({"Contract", "Factura"}, lista.cklLista.Items.Cast(Of DataRowView).Select(Function(d) d(0).ToString))
+                lista.cklLista.SetItemChecked(1, True)
+                Assert.Equal({8022}, grila.dvGrid.Cast(Of DataRowView).Select(Function(d) CInt(d("Registratura_Id"))))
+                lista.cklLista.SetItemChecked(0, True)
+                Assert.Equal(3, grila.dvGrid.Count)
+            End Using
+        Finally
+            Executa("DELETE FROM Registratura WHERE Id IN (8021, 8022, 8023)")
         End Try
     End Sub
 End Class

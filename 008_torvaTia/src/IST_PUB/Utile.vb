@@ -2965,7 +2965,7 @@ Public Class Utile
     ''' <param name="meForm">Form-ul de setat</param>
     ''' <param name="drFormProp">DataRow-ul de referinta pentru setarile Form-ului</param>
     ''' <remarks></remarks>
-    Public Sub SetDimForm(ByVal meForm As Form, ByVal drFormProp As DataRow)
+    Public Sub SetDimForm(ByVal meForm As Form, ByRef drFormProp As DataRow)
 
         'daca exista deja setari pt forma asta 
         If Not IsNothing(drFormProp) Then
