@@ -40,14 +40,15 @@ Public Class StatPlataTests
     ''' norm; then job on the form. Message boxes are answered Yes and returned; the statement with its
     ''' rows goes afterwards, so the database stays as loaded.
     ''' </summary>
-    Private Shared Function CuStatulLunii(job As Action(Of CALLARO.frmFisaStatPlata, Integer)) As List(Of String)
+    Private Shared Function CuStatulLunii(job As Action(Of CALLARO.frmFisaStatPlata, Integer), Optional inainte As Action = Nothing) As List(Of String)
         Pornire.Porneste()
         ' The three employees as shipped: no dependants or medical leave (the employee file's tests
-        ' leave theirs behind).
+        ' leave theirs behind); then what the test puts in before the timesheet is made.
         Dim ist0 As New IST_PUB.Utile
         For Each t In {"SalariatPersoaneIntretinere", "ConcediiMedicale"}
             ist0.ExecuteNQ("DELETE FROM " & t & " WHERE IdSalariat IN (1, 2, 3)")
         Next
+        If inainte IsNot Nothing Then inainte()
         ' A company that does not take its employees from SIGRID.
         Dim sigrid = ISS.opAppSigrid
         ISS.opAppSigrid = False
@@ -87,29 +88,78 @@ Public Class StatPlataTests
         Return New isInterog(3917, "CalculStatPlata_IdStatPlata=" & idStat & " AND CalculStatPlata_IdSalariat=" & idSalariat).ispDataTable.Rows(0)
     End Function
 
+    ''' <summary>
+    ''' Ionescu Maria's medical certificate of 10-14 March 2025 (type 01, 75%), computed in her file
+    ''' as its "Calcul" does, from six months of 5400 lei over 18 days each (300 a day).
+    ''' </summary>
+    Private Shared Sub CertificatMedical()
+        Dim ist As New IST_PUB.Utile
+        ist.ExecuteNQ("DELETE FROM SalVenituriIstoric WHERE IdSalariat = 1")
+        For i = 1 To 6
+            ist.InsertSQL("SalVenituriIstoric", {"Id", "IdSalariat", "Denumire", "Data", "NrZile", "SalTarifar", "MedTarifar", "VenitTotal", "MediVenit", "VenitExtern"},
+                          {(9100 + i).ToString, "1", "Luna " & i, ist.GetDateForSQL(New Date(2025, 3, 1).AddMonths(-i), IST_PUB.Utile._ReturnDateTime.DataHandPunct), "18", "5400", "300", "5400", "300", "0"})
+        Next
+        ist.InsertSQL("ConcediiMedicale", {"Id", "IdSalariat", "Serie", "Numar", "DataEmitere", "DataStart", "DataStop", "NumarZile", "IdTipConcediuMedical", "IdBoala", "IdCertificatInitial", "Initial", "CasaAsigurari", "Valid"},
+                      {"9101", "1", "CCMAM", "100", "2025.03.10", "2025.03.10", "2025.03.14", "5", "1", "1", "0", "True", "CASMB", "0"})
+        Dim icgMain As New isGrid With {.Name = "icgMain"}
+        Dim gazda As New Form
+        gazda.Controls.Add(icgMain)
+        gazda.Show()
+        icgMain.ispIdInterogare = 2020
+        icgMain.Grid.CurrentCell = icgMain.Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("Salariat_Id").Value = 1).Cells("Salariat_Denumire")
+        Using fisa As New CALLARO.frmFisaSalariat(1, icgMain)
+            fisa.Show()
+            Application.DoEvents()
+            fisa.tab.SelectedTab = fisa.pagCMedicale
+            Dim rand = fisa.IcgCMedicale.Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("ConcediiMedicale_Id").Value = 9101)
+            Assert.True(fisa.VerificareCMedicale(rand))
+            fisa.CalculCM(rand, New Date(2025, 3, 10))
+            fisa.UpdateGridConcedii(rand)
+            fisa.Close()
+        End Using
+        gazda.Dispose()
+    End Sub
+
     <Fact>
     Public Sub StatulLunii_PontajNormatSiLichidare()
         Dim id As Integer
-        Dim mesaje = CuStatulLunii(
-            Sub(frm, idStat)
-                id = idStat
-                frm.tab.SelectedTab = frm.pagLichidare
-                frm.btnGenerareStatLich.PerformClick()
-                ' Popa Andrei, 4500 lei for a full month, no dependants, no vouchers, by hand from the
-                ' 2025 rates: CAS 25% = 1125, CASS 10% = 450; personal deduction (Cod fiscal art. 77,
-                ' gross 4451-4500 is 9 tranches of 50 lei above the minimum wage 4050): 20% - 9 x 0.5% =
-                ' 15.5% of 4050 = 627.75, 628; tax 10% x (4500 - 1125 - 450 - 628) = 229.7, 230;
-                ' net 4500 - 1125 - 450 - 230 = 2695; CAM 2.25% x 4500 = 101.25.
-                Dim popa = Linie(id, 2)
-                Assert.Equal(1125D, CDec(popa("CalculStatPlata_aCAS")))
-                Assert.Equal(450D, CDec(popa("CalculStatPlata_aCASS")))
-                Assert.Equal(628D, CDec(popa("CalculStatPlata_Deduceri")))
-                Assert.Equal(230D, CDec(popa("CalculStatPlata_IPV")))
-                Assert.Equal(2695D, CDec(popa("CalculStatPlata_SalariuNet")))
-                Assert.Equal(101.25D, CDec(popa("CalculStatPlata_sCAM")))
-                ' Dumitru Elena's contract is exempt from income tax (PlatesteIPV).
-                Assert.Equal(0D, CDec(Linie(id, 3)("CalculStatPlata_IPV")))
-            End Sub)
+        Dim mesaje As List(Of String)
+        Try
+            mesaje = CuStatulLunii(
+                Sub(frm, idStat)
+                    id = idStat
+                    frm.tab.SelectedTab = frm.pagLichidare
+                    frm.btnGenerareStatLich.PerformClick()
+                    ' Popa Andrei, 4500 lei for a full month, no dependants, no vouchers, by hand from the
+                    ' 2025 rates: CAS 25% = 1125, CASS 10% = 450; personal deduction (Cod fiscal art. 77,
+                    ' gross 4451-4500 is 9 tranches of 50 lei above the minimum wage 4050): 20% - 9 x 0.5% =
+                    ' 15.5% of 4050 = 627.75, 628; tax 10% x (4500 - 1125 - 450 - 628) = 229.7, 230;
+                    ' net 4500 - 1125 - 450 - 230 = 2695; CAM 2.25% x 4500 = 101.25.
+                    Dim popa = Linie(id, 2)
+                    Assert.Equal(1125D, CDec(popa("CalculStatPlata_aCAS")))
+                    Assert.Equal(450D, CDec(popa("CalculStatPlata_aCASS")))
+                    Assert.Equal(628D, CDec(popa("CalculStatPlata_Deduceri")))
+                    Assert.Equal(230D, CDec(popa("CalculStatPlata_IPV")))
+                    Assert.Equal(2695D, CDec(popa("CalculStatPlata_SalariuNet")))
+                    Assert.Equal(101.25D, CDec(popa("CalculStatPlata_sCAM")))
+                    ' Dumitru Elena's contract is exempt from income tax (PlatesteIPV).
+                    Assert.Equal(0D, CDec(Linie(id, 3)("CalculStatPlata_IPV")))
+                    ' Ionescu's certificate: 5 days, 300 x 75% x 5 = 1125 paid by the employer (the first
+                    ' 5 days), nothing by the health fund; on the timesheet 5 days at her 8-hour norm.
+                    Dim ionescu = Linie(id, 1)
+                    Assert.Equal(5, CInt(ionescu("CalculStatPlata_ZileCM")))
+                    Assert.Equal(1125D, CDec(ionescu("CalculStatPlata_IndS")))
+                    Assert.Equal(0D, CDec(ionescu("CalculStatPlata_IndF")))
+                    Assert.Equal(40, CInt(RandPontaj(frm, 1).Cells("MatrixPontaj_OreCM").Value))
+                    Dim stat = New IST_PUB.Utile().GetDataRow("StatePlata", id)
+                    Assert.Equal(1125D, CDec(stat("IndS")))
+                    Assert.Equal(0D, CDec(stat("IndF")))
+                End Sub, AddressOf CertificatMedical)
+        Finally
+            Dim ist As New IST_PUB.Utile
+            ist.ExecuteNQ("DELETE FROM ConcediiMedicale WHERE Id = 9101")
+            ist.ExecuteNQ("DELETE FROM SalVenituriIstoric WHERE Id BETWEEN 9101 AND 9106")
+        End Try
         Assert.Contains(mesaje, Function(m) m.Contains("Generat cu succes"))
         Assert.Contains(mesaje, Function(m) m.Contains("Statul de plată generat cu succes"))
     End Sub
