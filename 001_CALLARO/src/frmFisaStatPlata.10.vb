@@ -64,7 +64,7 @@ Partial Public Class frmFisaStatPlata
                 End If
 
                 Dim nZileLucr As Short = drv.Cells("MatrixPontaj_NormaOre").Value
-                Dim OrePrNormal As Short = drv.Cells("MatrixPontaj_OrePrNormal").Value
+                Dim OrePrNormal As Short = ist.getIntegerValue(drv.Cells("MatrixPontaj_OrePrNormal").Value)
 
                 ' Days present are hours present divided by the column NormaOre. For example, 160
                 ' hours at an 8-hour norm gives 20.

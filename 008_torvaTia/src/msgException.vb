@@ -42,7 +42,8 @@ Public Class msgException
 
     <DebuggerStepThrough()> _
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
-        Me.Dispose()
+        ' Close ends ShowDialog everywhere; Dispose inside it left Mono's other windows disabled.
+        Me.Close()
     End Sub
 
 
