@@ -11,18 +11,6 @@ INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat
 INSERT INTO UserRolKey (Id, IdRol, IdScop, UserView, UserAdd, UserUp, UserDel) VALUES
  (8000, 1, 2020, 1, 1, 1, 1),
  (8001, 2, 2020, 1, 0, 0, 0);
--- The detail pane's columns for the contracts (Id = <grid>.<query>.<column>), shown in query order.
-INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
-    asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
-    cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
-    asWidth)
-SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], regexp_replace(c.m[1], '^_?[^_]+_', ''), 0, 50, '', 0,
-    'Verdana; 8pt', -16777216, -1, c.m[1] NOT LIKE '%\_Id' ESCAPE '\', (c.n - 1)::text, false, false, false, false,
-    0, 0, 0, 0, ' -1', '', '', 100
-FROM (VALUES ('icgSecondPan', 2005)) AS g(grid, qid)
-JOIN _Interogari q ON q.Id = g.qid
-CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
-ON CONFLICT (Id) DO NOTHING;
 -- The task grid's search box looks in the task's title and description.
 UPDATE _FieldProp SET cmFind = true WHERE Id IN ('icgMain.503127.Taskuri_Task', 'icgMain.503127.Taskuri_Descriere');
 -- The documents' states (concept 1): closing an open document, and reopening it, which only the
@@ -55,6 +43,8 @@ INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
 INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName) VALUES
  (8002, 1, 8002, 1, 'Registratura', 'Folder', 'Folder', 0, '', '', true, ''),
  (8003, 8002, 1, 2, 'Facturi', 'Folder', 'Folder', 8000, 'Registratura_obTip = ''FACT''', '', false, '');
+-- The register's columns and the detail pane's columns for the contracts (Id = <grid>.<query>.<column>),
+-- shown in query order.
 INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
     asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
     cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
@@ -62,7 +52,7 @@ INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLa
 SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], regexp_replace(c.m[1], '^_?[^_]+_', ''), 0, 50, '', 0,
     'Verdana; 8pt', -16777216, -1, c.m[1] NOT LIKE '%\_Id' ESCAPE '\', (c.n - 1)::text, false, false, false, false,
     0, 0, 0, 0, ' -1', '', '', 100
-FROM (VALUES ('icgMain', 8000)) AS g(grid, qid)
+FROM (VALUES ('icgMain', 8000), ('icgSecondPan', 2005)) AS g(grid, qid)
 JOIN _Interogari q ON q.Id = g.qid
 CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
 ON CONFLICT (Id) DO NOTHING;

@@ -196,20 +196,10 @@ Public Class DeclaratiiTests
         Dim mesaje As List(Of String) = Nothing
         Dim fisiere = {D112DinStat(12006, "", DialogResult.No, mesaje), D112DinStat(12009, "", DialogResult.No, mesaje)}
         Dim frm As New frmComparD112
-        Dim alege As New Timer With {.Interval = 100}
-        AddHandler alege.Tick,
-            Sub()
-                For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso TypeOf x.AcceptButton Is Button).ToList()
-                    Dim nume = Controale(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                    nume.Text = String.Join(" ", fisiere.Select(Function(x) """" & Path.GetFullPath(x) & """"))
-                    CType(f.AcceptButton, Button).PerformClick()
-                Next
-            End Sub
-        alege.Start()
         Try
             frm.Show()
-            frm.icViewer.btnFillListaFiles.PerformClick()
-            alege.Stop()
+            ImportExportTests.AlegeFisier(Sub() frm.icViewer.btnFillListaFiles.PerformClick(),
+                                          String.Join(" ", fisiere.Select(Function(x) """" & Path.GetFullPath(x) & """")))
             Dim lista = frm.icViewer.DataGridView1
             Assert.Equal({"2023-03", "2024-05"}, lista.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("data").Value)).OrderBy(Function(x) x).ToArray())
             For Each r As DataGridViewRow In lista.Rows
@@ -231,7 +221,6 @@ Public Class DeclaratiiTests
             Assert.Equal(2, grid("asigurat").Rows.Count)
             Assert.Equal("Nume", grid("asigurat").Columns("numeAsig").HeaderText)
         Finally
-            alege.Dispose()
             frm.Close()
         End Try
     End Sub
@@ -266,13 +255,4 @@ Public Class DeclaratiiTests
         Dim alta = d.SelectSingleNode("d:benef[@cifR='2870505400052' and @tip_venit1='01']", ns)
         Assert.Equal("100", alta.Attributes("imp1").Value)
     End Sub
-
-    Private Shared Iterator Function Controale(c As Control) As IEnumerable(Of Control)
-        For Each x As Control In c.Controls
-            Yield x
-            For Each y In Controale(x)
-                Yield y
-            Next
-        Next
-    End Function
 End Class

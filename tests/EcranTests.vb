@@ -12,7 +12,7 @@ Public Class EcranTests
     Private ReadOnly ist As New Utile
     Private Const Parola As String = "parola-ecran"
 
-    Private Shared Function Camp(Of T)(obj As Object, nume As String) As T
+    Friend Shared Function Camp(Of T)(obj As Object, nume As String) As T
         Return CType(obj.GetType().GetProperty(nume, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(obj), T)
     End Function
 

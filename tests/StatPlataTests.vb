@@ -437,16 +437,12 @@ Public Class StatPlataTests
         End Try
     End Sub
 
-    Private Shared Function Camp(Of T)(f As Object, nume As String) As T
-        Return CType(f.GetType().GetProperty(nume, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), T)
-    End Function
-
     ''' <summary>The login as a user types it: admin, the shipped password (on a first login, typed twice).</summary>
     Private Shared Sub IntraCaAdmin(f As frmLogin)
-        Camp(Of ComboBox)(f, "cmbUser").SelectedValue = CInt(ISS.dtUsers.Select("username='admin'")(0)("Id"))
-        Camp(Of TextBox)(f, "txtPass").Text = "default"
-        Camp(Of TextBox)(f, "txtPass2").Text = "default"
-        Camp(Of Button)(f, "OK").PerformClick()
+        EcranTests.Camp(Of ComboBox)(f, "cmbUser").SelectedValue = CInt(ISS.dtUsers.Select("username='admin'")(0)("Id"))
+        EcranTests.Camp(Of TextBox)(f, "txtPass").Text = "default"
+        EcranTests.Camp(Of TextBox)(f, "txtPass2").Text = "default"
+        EcranTests.Camp(Of Button)(f, "OK").PerformClick()
     End Sub
 
     <Fact>
