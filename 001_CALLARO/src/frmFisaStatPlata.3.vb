@@ -122,8 +122,6 @@ Partial Public Class frmFisaStatPlata
         End If
 
 
-        ' The page's buttons now stand in the grid's top bar, which the designer leaves hidden.
-        icgStat.BaraSusVizibil = True
         icgStat.isGridEditabil = StatEditabil
         GridStat = icgStat.Grid
         dtCalculStat = icgStat.dtGrid
