@@ -120,4 +120,21 @@ Public Class LicentaTests
         Assert.False(info.LicCorelatReg)
         Assert.False(Permis(info))
     End Sub
+    <Fact>
+    Public Sub OCopieInPlusFataDeLicentaEsteRefuzata()
+        ' lic.is allows one copy; two copies of the program run under Mono when the check counts them.
+        ScrieDemo(Environment.MachineName, DateTime.Now.AddDays(-1), DateTime.Now.AddDays(29), DateTime.Now.AddDays(-1))
+        Dim copii = Enumerable.Range(0, 2).Select(Function(i) Process.Start(New ProcessStartInfo("mono", "CALLARO.exe") With {
+            .UseShellExecute = False, .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory})).ToList()
+        Try
+            Dim info = Porneste(New seldaza.RagnarChild)
+            Assert.False(info.LicCapacitate)
+            Assert.False(Permis(info))
+        Finally
+            For Each c In copii
+                c.Kill()
+                c.WaitForExit()
+            Next
+        End Try
+    End Sub
 End Class

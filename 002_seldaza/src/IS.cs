@@ -76,7 +76,7 @@ namespace seldaza
                         return false;
                     }
 
-                    int kill = Process.GetProcessesByName("CALLARO").Count();
+                    int kill = Environment.OSVersion.Platform == PlatformID.Unix ? CopiiSubMono("CALLARO") : Process.GetProcessesByName("CALLARO").Count();
 
                     string desc = Decrypt(citeste, pass, IV);
                     string[] xdes = txt.Split('|');
@@ -313,6 +313,29 @@ namespace seldaza
                 return false;
             }
         }
+        // Under Mono every other copy is named after the runtime ("mono-sgen"): a copy is a mono
+        // process whose program (its first argument that is no option) is <name>.exe.
+        private static int CopiiSubMono(string name)
+        {
+            int n = 0;
+            foreach (Process p in Process.GetProcesses())
+            {
+                try
+                {
+                    string[] args = File.ReadAllText("/proc/" + p.Id + "/cmdline").Split('\0');
+                    string program = args.Skip(1).FirstOrDefault(a => !a.StartsWith("-"));
+                    if (Path.GetFileName(args[0]).StartsWith("mono") && program != null
+                        && string.Equals(Path.GetFileName(program), name + ".exe", StringComparison.OrdinalIgnoreCase))
+                        n++;
+                }
+                catch (IOException)
+                {
+                    // the process ended meanwhile
+                }
+            }
+            return n;
+        }
+
         private long getSeconds(DateTime d)
         {
             DateTime _pointStart = new DateTime(2012, 12, 12);
