@@ -102,3 +102,10 @@ INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLa
 SELECT 'icgEchipaj.14013.' || s.Id, 'icgEchipaj', 14013, s.Id::text, s.Simbol, 0, 50, 'N0', 0, 'Verdana; 8pt',
     -16777216, -1, true, (10 + s.NrOrd)::text, false, false, false, false, 0, 0, 0, 0, ' -1', '', '', 60
 FROM navCatNavStari s;
+-- The vessel file's crew grid (Echipaj page) shows its top bar with its add/edit/delete buttons (a grid
+-- met first on a page not shown yet would store them hidden).
+INSERT INTO _GridProp (Id, PropName, icGridName, ParentName, ispIdInterogare, Valoare) VALUES
+ (14000, 'BaraSusVizibil', 'GridEchipaj', 'FrmNave', 647277, 'True'),
+ (14001, 'btnAddVizibil', 'GridEchipaj', 'FrmNave', 647277, 'True'),
+ (14002, 'btnEditVizibil', 'GridEchipaj', 'FrmNave', 647277, 'True'),
+ (14003, 'btnDeleteVizibil', 'GridEchipaj', 'FrmNave', 647277, 'True');

@@ -38,19 +38,31 @@ INSERT INTO _Icons (Id, ico, icoimage) VALUES
  (15008, 'add.ico', decode('89504e470d0a1a0a0000000d49484452000000100000001008060000001ff3ff610000001249444154789c63601805a360148c020800000410000155375ad00000000049454e44ae426082', 'hex')),
  (15009, 'emptyBTN.ico', decode('89504e470d0a1a0a0000000d49484452000000100000001008060000001ff3ff610000001249444154789c63601805a360148c020800000410000155375ad00000000049454e44ae426082', 'hex'));
 
--- The columns of the options window's grids and the query builder's lists, shown in query order (a column the program meets
--- first is hidden until someone shows it); keys and the password stay hidden.
+-- The columns of the options window's grids, the query builder's lists and the node editor's pickers
+-- (icgLista), shown in query order (a column the program meets first is hidden until someone shows it);
+-- keys and the password stay hidden. The query builder's name dialog (iciReden) places its fields one
+-- under another.
 INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
     asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
     cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
     asWidth)
-SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], regexp_replace(c.m[1], '^_?[^_]+_', ''), 0, 50, '', 0,
-    'Verdana; 8pt', -16777216, -1, (c.m[1] NOT LIKE '%\_Id' ESCAPE '\' OR g.grid LIKE 'icg%Builder' OR g.grid = 'icgPreview') AND c.m[1] <> 'Users_pass', (c.n - 1)::text,
-    false, false, false, false, 0, 0, 0, 0, ' -1', '', '', 100
+SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], regexp_replace(c.m[1], '^_?[^_]+_', ''), 0,
+    CASE WHEN g.grid = 'iciReden' THEN 100 ELSE 50 END, '', 0,
+    'Verdana; 8pt', -16777216, -1, (c.m[1] NOT LIKE '%\_Id' ESCAPE '\' OR g.grid LIKE 'icg%Builder' OR g.grid = 'icgPreview') AND c.m[1] <> 'Users_pass',
+    CASE WHEN g.grid = 'iciReden' THEN '0 ' || ((c.n - 1) * 26) ELSE (c.n - 1)::text END,
+    false, false, false, false, 0, 0, 0, 0, ' -1', '', '', CASE WHEN g.grid = 'iciReden' THEN 350 ELSE 100 END
 FROM (VALUES ('icgUsers', 148549), ('icgRol', 150381), ('IcgRolKey', 150382), ('icgConcepte', 500529),
     ('icgStari', 500530), ('icgProcese', 500531), ('icgRolKeyProces', 3), ('icgOpApp', 150746),
     ('icgListeAnexe', 4), ('icgListaAnexa', 15000), ('icgListaAnexa', 15001), ('icgImagini', 6),
-    ('icgSocietate', 4194), ('icgSQLBuilder', 4), ('icgPreview', 5)) AS g(grid, qid)
+    ('icgSocietate', 4194), ('icgSQLBuilder', 4), ('icgPreview', 5), ('icgLista', 4), ('icgLista', 501250),
+    ('icgLista', 501251), ('iciReden', 4)) AS g(grid, qid)
 JOIN _Interogari q ON q.Id = g.qid
 CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
 ON CONFLICT (Id) DO NOTHING;
+-- The rights grid of the Rol page shows its top bar, which holds the button that gives the selected role
+-- its keys, with its add/edit/delete buttons (a grid met first on a page not shown yet would store them hidden).
+INSERT INTO _GridProp (Id, PropName, icGridName, ParentName, ispIdInterogare, Valoare) VALUES
+ (15000, 'BaraSusVizibil', 'IcgRolKey', 'frmOpApp', 150382, 'True'),
+ (15001, 'btnAddVizibil', 'IcgRolKey', 'frmOpApp', 150382, 'True'),
+ (15002, 'btnEditVizibil', 'IcgRolKey', 'frmOpApp', 150382, 'True'),
+ (15003, 'btnDeleteVizibil', 'IcgRolKey', 'frmOpApp', 150382, 'True');

@@ -308,6 +308,21 @@ Public Class EcranTests
     End Sub
 
     <Fact>
+    Public Sub ListeleSigridArataColoanele()
+        Using r As New Raspunzator
+            PeFereastraPrincipala(r,
+                Sub(frm)
+                    ' Lucrari, Parteneri and Facturi SIGRID: each list shows its columns (keys hidden).
+                    Dim grila = Camp(Of isGrid)(frm, "icgMain")
+                    For Each nod In {11000, 11001, 11002}
+                        SelecteazaNod(frm, nod)
+                        Assert.Contains(grila.Grid.Columns.Cast(Of DataGridViewColumn), Function(c) c.Visible)
+                    Next
+                End Sub)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DespreArataVersiuneaSiLicentaIarIesireaInchideLicentaSiStergeTemp()
         Dim texte As New List(Of String)
         Dim temp = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "temp")

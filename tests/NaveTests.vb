@@ -85,7 +85,7 @@ Public Class NaveTests
     End Sub
 
     ''' <summary>FrmNave, opened from the vessels grid as the main window does: the vessel's fields,
-    ''' and its crew on the Echipaj tab.</summary>
+    ''' and its crew on the Echipaj tab; a vessel added afterwards gets its crew added there.</summary>
     <Fact>
     Public Sub FisaNaveiArataEchipajul()
         Pornire.Porneste()
@@ -107,6 +107,28 @@ Public Class NaveTests
                 Assert.Equal({1, 3}, echipaj.Select(Function(r) CInt(r("navLinkNaveAngajati_IdSalariat"))).ToArray())
                 frm.Close()
             End Using
+            icgMain.btnAdd.PerformClick()
+            icgMain.CurrentDataRow("navNave_Denumire") = "Delta 9"
+            icgMain.btnUpdate.PerformClick()
+            Dim idNou = icgMain.IdLinie
+            Try
+                Using frm As New FrmNave(idNou, icgMain)
+                    frm.Show()
+                    frm.tabMain.SelectedTab = frm.pagEchipaj
+                    Application.DoEvents()
+                    Assert.True(frm.GridEchipaj.btnAdd.Visible)
+                    frm.GridEchipaj.btnAdd.PerformClick()
+                    Assert.Equal(1, frm.GridEchipaj.dtGrid.Rows.Count)
+                    Dialoguri.Raspunde(Sub() frm.GridEchipaj.btnCancelEdit.PerformClick())
+                    frm.Close()
+                End Using
+            Finally
+                Using cnn As New SqlClient.SqlConnection(appShared.ISS.GetCnnStringCALLARO), cmd As New SqlClient.SqlCommand("DELETE FROM navNave WHERE Id = @id", cnn)
+                    cmd.Parameters.AddWithValue("@id", idNou)
+                    cnn.Open()
+                    cmd.ExecuteNonQuery()
+                End Using
+            End Try
         End Using
     End Sub
 End Class

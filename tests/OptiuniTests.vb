@@ -211,14 +211,18 @@ Public Class OptiuniTests
         Try
             Using f As New CALLARO.frmOpApp(Nothing)
                 f.Show()
-                ' Rights: with the role selected, the refresh button of the rights grid gives it one
-                ' key per query, all rights on; pressed again it adds none.
+                ' Rights: on the Rol page, with the role selected, the refresh button on the rights
+                ' grid's toolbar gives it one key per query, all rights on; pressed again it adds none.
+                f.tabListeAnexe.SelectedTab = f.pagRol
+                Application.DoEvents()
                 f.icgRol.Grid.Rows(0).Selected = True
                 Dim idRol = CInt(f.icgRol.Grid.Rows(0).Cells("UserRol_Id").Value)
-                Apasa(f, "btnGetRolKeys_Click")
+                Dim btnChei = DirectCast(Membru(f, "btnGetRolKeys"), ToolStripButton)
+                Assert.True(btnChei.Visible)
+                btnChei.PerformClick()
                 Dim chei = CLng(Scalar("SELECT COUNT(*) FROM UserRolKey WHERE IdRol = " & idRol & " AND UserView = 1 AND UserDel = 1"))
                 Assert.Equal(CLng(ISS.dtInterogari.Rows.Count), chei)
-                Apasa(f, "btnGetRolKeys_Click")
+                btnChei.PerformClick()
                 Assert.Equal(chei, CLng(Scalar("SELECT COUNT(*) FROM UserRolKey WHERE IdRol = " & idRol)))
                 Assert.True(f.IcgRolKey.Tabel.Rows.Count > 0)
                 ' A double click on the user resets the password to "default".
@@ -448,6 +452,39 @@ Public Class OptiuniTests
     End Sub
 
     <Fact>
+    Public Sub AlegerileNoduluiArataInterogarileSiRolurile()
+        Pornire.Porneste()
+        Implementare()
+        Dim ist As New Utile
+        Dim dtNoduri As New DataTable("_Noduri")
+        Dim dtBTN As New DataTable("_NoduriBTN")
+        ist.FillTable(dtNoduri, "", True)
+        ist.FillTable(dtBTN, "", True)
+        Dim nod As New TreeNode("Facturi") With {.Tag = New ArrayList From {dtNoduri.Rows.Find(8003)}}
+        Try
+            Using f As New torvaTia.frmNod(nod, dtBTN)
+                f.Show()
+                ' The query picker and the role picker list the names: the row clicked is the one taken.
+                CuDialog(Of torvaTia.frmAddFromList)(Sub() f.btnInterogare.PerformClick(), Sub(d) Alege(d, "_Interogari_Denumire", "Departamente"))
+                Assert.Equal("Departamente", f.txtSQLDenInterogare.Text)
+                CuDialog(Of torvaTia.frmAddFromList)(Sub() f.btnAcces.PerformClick(), Sub(d) Alege(d, "UserRol_Denumire", "Admin"))
+                Assert.Equal("Admin", f.txtAcces.Text)
+            End Using
+        Finally
+            Utilizator()
+        End Try
+    End Sub
+
+    Private Shared Sub Alege(d As torvaTia.frmAddFromList, coloana As String, valoare As String)
+        Dim grila = d.icgLista.Grid
+        Dim rand = grila.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(coloana).Value) = valoare)
+        grila.CurrentCell = rand.Cells(coloana)
+        grila.ClearSelection()
+        rand.Selected = True
+        d.btnOK.PerformClick()
+    End Sub
+
+    <Fact>
     Public Sub ColoaneleGrileiSeProiecteazaInFieldProp()
         Pornire.Porneste()
         Implementare()
@@ -534,9 +571,12 @@ Public Class OptiuniTests
                 Dim mesaje = CuDialog(Of torvaTia.frmImputInterogare)(
                     Sub() Apasa(f, "btnSalvare_Click"),
                     Sub(d)
-                        d.iciReden.drImput("_Interogari_Denumire") = "Departamente T15"
-                        d.iciReden.UpdateImput(True)
-                        Apasa(d, "btnOK_Click")
+                        ' The name typed in its field (Modificare first), then OK.
+                        Dim nume = d.iciReden.Controls.OfType(Of torvaTia.isTextPanel).Single(Function(p) p.Name = "_Interogari_Denumire")
+                        Assert.True(nume.Visible)
+                        d.iciReden.btnEdit.PerformClick()
+                        nume.txt.Text = "Departamente T15"
+                        d.btnOK.PerformClick()
                     End Sub)
                 Assert.Equal("Departamente T15", f.tabSQLBuilder.SelectedTab.Text)
                 Assert.Empty(mesaje)
