@@ -184,6 +184,9 @@ Partial Public Class isGrid
             btnUpdate.Enabled = OnEditare
             cmnFindReplace.Visible = OnEditare
             If OnEditare Then
+                ' Windows Forms clears the selection when SelectionMode changes; Mono keeps the
+                ' whole row selected, and each selected cell would get the edited value.
+                Grid.ClearSelection()
                 Grid.SelectionMode = DataGridViewSelectionMode.CellSelect
                 Grid.ContextMenuStrip = cmnGrid
             Else
