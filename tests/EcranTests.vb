@@ -722,6 +722,25 @@ Public Class EcranTests
             Call New CALLARO.CALLARO_PUB.isComune().FillAll()
         End Try
     End Sub
+    <Fact>
+    Public Sub FiltrulPeFacturiDupaOCautareAnulataPeTaskuri()
+        Using r As New Raspunzator
+            PeFereastraPrincipala(r,
+                Sub(frm)
+                    ' A search on Taskuri, cancelled; then Registratura > Facturi and its Filtru button.
+                    SelecteazaNod(frm, 2)
+                    Dim grila = Camp(Of isGrid)(frm, "icgMain")
+                    Camp(Of ToolStripTextBox)(grila, "txtFind").Text = "raport"
+                    Camp(Of ToolStripButton)(grila, "btnCancelFind").PerformClick()
+                    SelecteazaNod(frm, 8003)
+                    ' Filtru pressed shows the columns' filter buttons; pressed again, it hides them.
+                    grila.btnFiltru.PerformClick()
+                    grila.btnFiltru.PerformClick()
+                    Assert.False(grila.btnFiltru.Checked)
+                    Assert.Equal("", grila.dvGrid.RowFilter)
+                End Sub)
+        End Using
+    End Sub
 End Class
 
     ''' <summary>Lets the windows' timers and messages run until cat is true or the time is up.</summary>
@@ -1384,6 +1403,25 @@ End Class
             If denumire IsNot Nothing Then Executa("UPDATE Societati SET Denumire = @d WHERE Id = 1", ("@d", denumire))
             Call New CALLARO.CALLARO_PUB.isComune().FillAll()
         End Try
+    End Sub
+    <Fact>
+    Public Sub FiltrulPeFacturiDupaOCautareAnulataPeTaskuri()
+        Using r As New Raspunzator
+            PeFereastraPrincipala(r,
+                Sub(frm)
+                    ' A search on Taskuri, cancelled; then Registratura > Facturi and its Filtru button.
+                    SelecteazaNod(frm, 2)
+                    Dim grila = Camp(Of isGrid)(frm, "icgMain")
+                    Camp(Of ToolStripTextBox)(grila, "txtFind").Text = "raport"
+                    Camp(Of ToolStripButton)(grila, "btnCancelFind").PerformClick()
+                    SelecteazaNod(frm, 8003)
+                    ' Filtru pressed shows the columns' filter buttons; pressed again, it hides them.
+                    grila.btnFiltru.PerformClick()
+                    grila.btnFiltru.PerformClick()
+                    Assert.False(grila.btnFiltru.Checked)
+                    Assert.Equal("", grila.dvGrid.RowFilter)
+                End Sub)
+        End Using
     End Sub
     <Fact>
     Public Sub RezolvatRamaneInFereastraTaskurilorTinutaInMarimeaEi()

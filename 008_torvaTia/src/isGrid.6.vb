@@ -277,9 +277,9 @@ Partial Public Class isGrid
     End Sub
 
     Private Sub btnCancelFind_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCancelFind.Click
-        filtruSearch = ""
         txtFind.Text = ""
-        BuildFiltruSearch()
+        filtruSearch = ""
+        SetFiltruGrid()
 
     End Sub
 
