@@ -437,6 +437,18 @@ Public Class StatPlataTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub NumeleBazeiDeComparatAreLocInBaraFerestrei()
+        Pornire.Porneste()
+        ' "Stat Comparare": the box of the copy's name, where the user clicks to type it.
+        Using cmp As New CALLARO.frmSTatComparativ
+            cmp.Show()
+            Application.DoEvents()
+            Assert.InRange(cmp.txtDBază.TextBox.Width, 100, 300)
+            Assert.True(cmp.ckbWhere.Bounds.Left >= cmp.txtDBază.Bounds.Right)
+        End Using
+    End Sub
+
     ''' <summary>The login as a user types it: admin, the shipped password (on a first login, typed twice).</summary>
     Private Shared Sub IntraCaAdmin(f As frmLogin)
         EcranTests.Camp(Of ComboBox)(f, "cmbUser").SelectedValue = CInt(ISS.dtUsers.Select("username='admin'")(0)("Id"))

@@ -99,6 +99,7 @@ Partial Class frmSTatComparativ
         'txtDBază
         '
         Me.txtDBază.Name = "txtDBază"
+        Me.txtDBază.TextBox.MinimumSize = New System.Drawing.Size(148, 0)
         Me.txtDBază.Size = New System.Drawing.Size(148, 33)
         '
         'ckbWhere

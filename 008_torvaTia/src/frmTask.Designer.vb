@@ -55,6 +55,7 @@ Partial Class frmTask
         '
         'btnRezolvat
         '
+        Me.btnRezolvat.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnRezolvat.Location = New System.Drawing.Point(517, 372)
         Me.btnRezolvat.Name = "btnRezolvat"
         Me.btnRezolvat.Size = New System.Drawing.Size(75, 21)
