@@ -137,6 +137,15 @@ Public Class EcranTests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>A click of the left button in the middle of a cell, as the grid takes it from the mouse.</summary>
+    Private Shared Sub Clic(grila As DataGridView, celula As DataGridViewCell)
+        Dim zona = grila.GetCellDisplayRectangle(celula.ColumnIndex, celula.RowIndex, False)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, zona.X + zona.Width \ 2, zona.Y + zona.Height \ 2, 0)
+        Apeleaza(grila, "OnMouseDown", e)
+        Apeleaza(grila, "OnMouseUp", e)
+        Application.DoEvents()
+    End Sub
+
     <Fact>
     Public Sub TaskurileScadenteSeDeschidDinCeasulFerestreiSiSeAmanaSauRezolva()
         Pornire.Porneste()
@@ -699,6 +708,80 @@ Public Class EcranTests
             End Using
         Finally
             Executa("DELETE FROM Registratura WHERE Id IN (8021, 8022, 8023)")
+        End Try
+    End Sub
+    <Fact>
+    Public Sub ModificareaUnuiRandSalvatScrieTextulDoarInCelulaEditata()
+        Dim denumire As String = Nothing
+        Try
+            Using r As New Raspunzator
+                PeFereastraPrincipala(r,
+                    Sub(frm)
+                        ' Societati: a click on the company's name, Modificare, the new name typed, Salvare.
+                        SelecteazaNod(frm, 3)
+                        Dim grila = Camp(Of isGrid)(frm, "icgMain")
+                        Dim rand = grila.Grid.Rows.Cast(Of DataGridViewRow).Single(Function(d) d.Cells("Societati_Id").Value = 1)
+                        denumire = rand.Cells("Societati_Denumire").Value
+                        Clic(grila.Grid, rand.Cells("Societati_Denumire"))
+                        grila.btnEdit.PerformClick()
+                        ' The name typed: the keystroke opens the cell's editor, Return closes it.
+                        grila.Grid.BeginEdit(True)
+                        grila.Grid.EditingControl.Text = "Alta Denumire SRL"
+                        grila.Grid.EndEdit()
+                        grila.btnUpdate.PerformClick()
+                    End Sub)
+            End Using
+            Assert.Equal("Alta Denumire SRL", ist.GetDataRow("Societati", 1)("Denumire"))
+        Finally
+            If denumire IsNot Nothing Then Executa("UPDATE Societati SET Denumire = @d WHERE Id = 1", ("@d", denumire))
+            Call New CALLARO.CALLARO_PUB.isComune().FillAll()
+        End Try
+    End Sub
+    <Fact>
+    Public Sub FiltrulPeFacturiDupaOCautareAnulataPeTaskuri()
+        Using r As New Raspunzator
+            PeFereastraPrincipala(r,
+                Sub(frm)
+                    ' A search on Taskuri, cancelled; then Registratura > Facturi and its Filtru button.
+                    SelecteazaNod(frm, 2)
+                    Dim grila = Camp(Of isGrid)(frm, "icgMain")
+                    Camp(Of ToolStripTextBox)(grila, "txtFind").Text = "raport"
+                    Camp(Of ToolStripButton)(grila, "btnCancelFind").PerformClick()
+                    SelecteazaNod(frm, 8003)
+                    ' Filtru pressed shows the columns' filter buttons; pressed again, it hides them.
+                    grila.btnFiltru.PerformClick()
+                    grila.btnFiltru.PerformClick()
+                    Assert.False(grila.btnFiltru.Checked)
+                    Assert.Equal("", grila.dvGrid.RowFilter)
+                End Sub)
+        End Using
+    End Sub
+    <Fact>
+    Public Sub RezolvatRamaneInFereastraTaskurilorTinutaInMarimeaEi()
+        Pornire.Porneste()
+        Executa("INSERT INTO Taskuri (Id, Task, Scadent, Deschis, idUserCreator, idUserOwner) VALUES (8013, @t, @s, 1, 1, -1)",
+                ("@t", "Plata chirie"), ("@s", Date.Now.AddHours(-1)))
+        Dim inFereastra As Boolean
+        Try
+            Using r As New Raspunzator
+                r.Raspunsuri("frmTask") =
+                    Sub(f)
+                        ' A window manager holds the window within its size limits (620 x 440).
+                        f.Size = f.MaximumSize
+                        Application.DoEvents()
+                        Dim buton = Camp(Of Button)(f, "btnRezolvat")
+                        inFereastra = f.ClientRectangle.Contains(buton.Bounds)
+                        buton.PerformClick()
+                    End Sub
+                ' The reminder as the main window opens it for an open task that is due.
+                Using f As New frmTask("Taskuri_Id = 8013 AND Taskuri_Deschis=1")
+                    f.ShowDialog()
+                End Using
+            End Using
+            Assert.True(inFereastra)
+            Assert.False(CBool(ist.GetDataRow("Taskuri", 8013)("Deschis")))
+        Finally
+            Executa("DELETE FROM Taskuri WHERE Id = 8013")
         End Try
     End Sub
 End Class
