@@ -276,6 +276,36 @@ Public Class EcranTests
     End Sub
 
     <Fact>
+    Public Sub FisaNaveiDeschisaDinGrilaEsteANaveiAlese()
+        Pornire.Porneste()
+        Executa("INSERT INTO navNave (Id, Denumire, IdCatNav) VALUES (2, 'Delta 2', 1)")
+        Dim nave As New List(Of Object)
+        Try
+            Using r As New Raspunzator
+                PeFereastraPrincipala(r,
+                    Sub(frm)
+                        SelecteazaNod(frm, 14001)
+                        Dim grila = Camp(Of isGrid)(frm, "icgMain")
+                        ' Delta 2's file opened and closed, then a click on Delta 1's first cell
+                        ' and a double click on it.
+                        For Each id In {2, 1}
+                            Dim rand = grila.Grid.Rows.Cast(Of DataGridViewRow).First(Function(d) CInt(d.Cells("navNave_Id").Value) = id)
+                            grila.Grid.CurrentCell = rand.Cells(grila.Grid.FirstDisplayedScrollingColumnIndex)
+                            grila.Grid.GetType().GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grila.Grid, {EventArgs.Empty})
+                            Dim fisa = Application.OpenForms.OfType(Of CALLARO.FrmNave).Single()
+                            Application.DoEvents()
+                            nave.Add(fisa.iciFisa.drImput("navNave_Denumire"))
+                            fisa.Close()
+                        Next
+                    End Sub)
+            End Using
+            Assert.Equal({"Delta 2", "Delta 1"}, nave)
+        Finally
+            Executa("DELETE FROM navNave WHERE Id = 2")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ReimprospatareaArboreluiSiMetodaUnuiNod()
         Try
             Using r As New Raspunzator
