@@ -146,7 +146,7 @@ Public Class ImportExportTests
             Dim mesaje = Importa(Function(f) f.rbImportSalariiTarifare, Fisier("SalariiTarifare.xlsx"),
                                  Sub(f) f.dtpDataActeAditionale.Value = New Date(2025, 2, 1, 15, 30, 0))
             Assert.Contains("Act Aditional ADAUGAT", Assert.Single(mesaje))
-            Dim cm = ist.GetTableFromSelect("SELECT Denumire, DataIni, DataFinal, SalTarifar, IdTipClauzaCM FROM ContractM WHERE IdSalariat = 13101 ORDER BY DataIni")
+            Dim cm = ist.GetTableFromSelect("SELECT Id, Denumire, DataIni, DataFinal, SalTarifar, IdTipClauzaCM FROM ContractM WHERE IdSalariat = 13101 ORDER BY DataIni")
             Assert.Equal(2, cm.Rows.Count)
             Assert.Equal(New Date(2025, 1, 31), CDate(cm.Rows(0)("DataFinal")))
             Assert.Equal(New Date(2025, 2, 1), CDate(cm.Rows(1)("DataIni")))
@@ -154,6 +154,8 @@ Public Class ImportExportTests
             Assert.Equal(7000D, CDec(cm.Rows(1)("SalTarifar")))
             Assert.Equal(62, CInt(cm.Rows(1)("IdTipClauzaCM")))
             Assert.True(IsDBNull(cm.Rows(1)("DataFinal")))
+            ' Its Id comes from the program's Id counter, as every new row's does.
+            Assert.Single(ist.GetTableFromSelect("SELECT Id FROM _IndexRows WHERE Tabel = 'ContractM' AND Id = " & CInt(cm.Rows(1)("Id"))).Rows)
         Finally
             StergeSalariati(CnpA, CnpB)
         End Try

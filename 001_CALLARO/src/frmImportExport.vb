@@ -1367,11 +1367,6 @@ Public Class frmImportExport
             dtSalariati = uti.GetTableFromSelect(sqlSELECTsalariati)
             Dim StrSql As String
 
-            ' New ContractM Ids are handed out here as max(Id)+1, +2 and so on. For example, a max
-            ' of 540 gives 541 to the first amendment and 542 to the second. The counter is read
-            ' before the transaction opens.
-            Dim nextIdContractM As Integer = uti.ExecuteScalarSQL("ContractM", Utile._SelectScalar.MaxOfColumnValue, "Id", "")
-
             Dim strMsgErori As New StringBuilder
             Try
                 myCnn.Open()
@@ -1495,7 +1490,7 @@ Public Class frmImportExport
                                                           ,[xAux1]
                                                           ,[xAux2]
                                                           ,[xAux3]) 
-                                            SELECT " & nextIdContractM + 1 & " 
+                                            SELECT " & uti.GetNewId("ContractM") & " 
                                                         ,[IdTip]
                                                         ,[idStare]
                                                         ,[icon]
@@ -1530,10 +1525,6 @@ Public Class frmImportExport
                                              FROM ContractM WHERE Id=" & idCIMexist
                                     command.CommandText = StrSql
                                     command.ExecuteNonQuery()
-
-                                    ' The counter moves only after the insert has run, so the next
-                                    ' amendment takes the following Id.
-                                    nextIdContractM = nextIdContractM + 1
 
                                     strImport.Append("Act Aditional ADAUGAT cu succes pt " & denSalariat & " - Salariu nou=" & salariuNou & Environment.NewLine)
                                 End If
