@@ -37,6 +37,12 @@ Public Class FereastraPrincipalaTests
             End Using
             Dim pass = ist.GetDataRow("Users", dr("Id"))("pass")
             Assert.Equal("parola-noua", New isCriptare(dr("Id")).GetData(pass))
+            ' Logging in again (the status bar's user label) asks only for the password just set.
+            Using frm As New frmLogin
+                Control(Of ComboBox)(frm, "cmbUser").SelectedValue = dr("Id")
+                Control(Of TextBox)(frm, "txtPass").Text = "parola-noua"
+                Assert.Empty(Dialoguri.Raspunde(Sub() Assert.True(frm.CkPass())))
+            End Using
         Finally
             ist.ExecuteNQ("DELETE FROM Users WHERE Id = " & CInt(dr("Id")), New Data.SqlClient.SqlConnection(ISS.GetCnnStringCALLARO))
             ISS.dtUsers.Rows.Remove(dr)
