@@ -306,6 +306,35 @@ Public Class EcranTests
     End Sub
 
     <Fact>
+    Public Sub PivotulCuMedieLasaGolCeluleleFaraRanduri()
+        Pornire.Porneste()
+        ' Employees 1 and 2, their Id averaged per surname and Id: a cell with no rows on each row.
+        Executa("INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName, TabelPivot) " &
+                "VALUES (8004, 1, 8004, 1, 'Medii', 'Folder', 'Folder', 2020, 'Salariat_Id <= 2', '', false, '', @p)",
+                ("@p", "AVG;Salariat.Nume;Salariat.Id;250;-1|-1|-1;Nume|1|2;Verdana/8/0|Verdana/8/0|Verdana/8/0"))
+        Dim celule As New List(Of String)
+        Try
+            Using r As New Raspunzator
+                PeFereastraPrincipala(r,
+                    Sub(frm)
+                        ' Another node's pivot (four columns) shown first.
+                        SelecteazaNod(frm, 8000)
+                        SelecteazaNod(frm, 8004)
+                        Dim pivot = Camp(Of DataGridView)(frm, "dgvPivot")
+                        celule.AddRange(pivot.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
+                        For Each rand As DataGridViewRow In pivot.Rows
+                            celule.AddRange(rand.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value.ToString))
+                        Next
+                    End Sub)
+            End Using
+            Assert.Equal({"Nume", "1", "2", "Ionescu", "1", "", "Popa", "", "2"}, celule)
+            Assert.Equal("Nume|1|2", ist.GetDataRow("_Noduri", 8004)("TabelPivot").ToString.Split(";")(5))
+        Finally
+            Executa("DELETE FROM _Noduri WHERE Id = 8004")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ReimprospatareaArboreluiSiMetodaUnuiNod()
         Try
             Using r As New Raspunzator

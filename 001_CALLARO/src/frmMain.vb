@@ -538,6 +538,9 @@ Partial Public Class frmMain
             PivotTableString = ""
         Else
             PivotTableString = drcrrNode("TabelPivot")
+            ' The pivot pane still shows the previous node's columns, which SetTabelPivot would
+            ' otherwise take as this node's and save into its string.
+            dgvPivot.Columns.Clear()
             SetTabelPivot()
         End If
 
@@ -604,9 +607,9 @@ Partial Public Class frmMain
                 For Each anCol As DataColumn In dtnou.Columns
                     If anCol.Ordinal = 0 Then Continue For
                     ' Example: with field 0 "COUNT" this evaluates COUNT(Src) over rows where Src
-                    ' = '<column name>' AND Pivot = '<row value>'. The result must convert to
-                    ' Integer, and a zero is shown as an empty cell.
-                    Dim medCol As Integer = dtMainTable.Compute(tbMaster & "(" & sursaCol & ")", sursaCol & " = '" & anCol.ColumnName & "' AND " & pivotCol & "='" & objDrVal(0) & "'")
+                    ' = '<column name>' AND Pivot = '<row value>'. A cell with no rows (DBNull for
+                    ' SUM, AVG, MIN, MAX) counts as zero, and a zero is shown as an empty cell.
+                    Dim medCol As Integer = ist.getIntegerValue(dtMainTable.Compute(tbMaster & "(" & sursaCol & ")", sursaCol & " = '" & anCol.ColumnName & "' AND " & pivotCol & "='" & objDrVal(0) & "'"))
                     objDrVal(anCol.ColumnName) = If(medCol = 0, "", medCol)
                 Next
 
