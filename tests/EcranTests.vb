@@ -6,7 +6,8 @@ Imports torvaTia.IST_PUB
 Imports Xunit
 
 ' The main window from the start (splash, login, frmMain) and the jobs on it: task reminders,
-' printing a grid, the detail and pivot panes, the tree's refresh and methods, About and exit.
+' printing a grid, the detail and pivot panes, a vessel's file from its grid, the tree's refresh and
+' methods, About and exit.
 ' Needs the SQL Server stand-in (stubs/sqlserver/start) running with the shipped database.
 Public Class EcranTests
     Private ReadOnly ist As New Utile
