@@ -6,7 +6,8 @@ Imports torvaTia.IST_PUB
 Imports Xunit
 
 ' The main window from the start (splash, login, frmMain) and the jobs on it: task reminders,
-' printing a grid, the detail and pivot panes, the tree's refresh and methods, About and exit.
+' printing a grid, the detail and pivot panes, a vessel's file from its grid, the tree's refresh and
+' methods, About and exit.
 ' Needs the SQL Server stand-in (stubs/sqlserver/start) running with the shipped database.
 Public Class EcranTests
     Private ReadOnly ist As New Utile
@@ -281,6 +282,65 @@ Public Class EcranTests
             Assert.Equal(familie & "/12/0", pivotSalvat(6).Split("|")(3))
         Finally
             Executa("UPDATE _Noduri SET TabelPivot = @p WHERE Id = 8000", ("@p", pivotInitial))
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FisaNaveiDeschisaDinGrilaEsteANaveiAlese()
+        Pornire.Porneste()
+        Executa("INSERT INTO navNave (Id, Denumire, IdCatNav) VALUES (2, 'Delta 2', 1)")
+        Dim nave As New List(Of Object)
+        Try
+            Using r As New Raspunzator
+                PeFereastraPrincipala(r,
+                    Sub(frm)
+                        SelecteazaNod(frm, 14001)
+                        Dim grila = Camp(Of isGrid)(frm, "icgMain")
+                        ' Delta 2's file opened and closed, then a click on Delta 1's first cell
+                        ' and a double click on it.
+                        For Each id In {2, 1}
+                            Dim rand = grila.Grid.Rows.Cast(Of DataGridViewRow).First(Function(d) CInt(d.Cells("navNave_Id").Value) = id)
+                            grila.Grid.CurrentCell = rand.Cells(grila.Grid.FirstDisplayedScrollingColumnIndex)
+                            grila.Grid.GetType().GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grila.Grid, {EventArgs.Empty})
+                            Dim fisa = Application.OpenForms.OfType(Of CALLARO.FrmNave).Single()
+                            Application.DoEvents()
+                            nave.Add(fisa.iciFisa.drImput("navNave_Denumire"))
+                            fisa.Close()
+                        Next
+                    End Sub)
+            End Using
+            Assert.Equal({"Delta 2", "Delta 1"}, nave)
+        Finally
+            Executa("DELETE FROM navNave WHERE Id = 2")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PivotulCuMedieLasaGolCeluleleFaraRanduri()
+        Pornire.Porneste()
+        ' Employees 1 and 2, their Id averaged per surname and Id: a cell with no rows on each row.
+        Executa("INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName, TabelPivot) " &
+                "VALUES (8004, 1, 8004, 1, 'Medii', 'Folder', 'Folder', 2020, 'Salariat_Id <= 2', '', false, '', @p)",
+                ("@p", "AVG;Salariat.Nume;Salariat.Id;250;-1|-1|-1;Nume|1|2;Verdana/8/0|Verdana/8/0|Verdana/8/0"))
+        Dim celule As New List(Of String)
+        Try
+            Using r As New Raspunzator
+                PeFereastraPrincipala(r,
+                    Sub(frm)
+                        ' Another node's pivot (four columns) shown first.
+                        SelecteazaNod(frm, 8000)
+                        SelecteazaNod(frm, 8004)
+                        Dim pivot = Camp(Of DataGridView)(frm, "dgvPivot")
+                        celule.AddRange(pivot.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
+                        For Each rand As DataGridViewRow In pivot.Rows
+                            celule.AddRange(rand.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value.ToString))
+                        Next
+                    End Sub)
+            End Using
+            Assert.Equal({"Nume", "1", "2", "Ionescu", "1", "", "Popa", "", "2"}, celule)
+            Assert.Equal("Nume|1|2", ist.GetDataRow("_Noduri", 8004)("TabelPivot").ToString.Split(";")(5))
+        Finally
+            Executa("DELETE FROM _Noduri WHERE Id = 8004")
         End Try
     End Sub
 
