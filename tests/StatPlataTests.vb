@@ -38,9 +38,10 @@ Public Class StatPlataTests
     ''' <summary>
     ''' A statement of March 2025 opened in frmFisaStatPlata, its timesheet generated and filled with the
     ''' norm; then job on the form. Message boxes are answered Yes and returned; the statement with its
-    ''' rows goes afterwards, so the database stays as loaded.
+    ''' rows goes afterwards, so the database stays as loaded. sigrid: the company takes its employees from SIGRID.
     ''' </summary>
-    Private Shared Function CuStatulLunii(job As Action(Of CALLARO.frmFisaStatPlata, Integer), Optional inainte As Action = Nothing) As List(Of String)
+    Private Shared Function CuStatulLunii(job As Action(Of CALLARO.frmFisaStatPlata, Integer), Optional inainte As Action = Nothing,
+                                          Optional sigrid As Boolean = False) As List(Of String)
         Pornire.Porneste()
         ' The three employees as shipped: no dependants or medical leave (the employee file's tests
         ' leave theirs behind); then what the test puts in before the timesheet is made.
@@ -49,9 +50,9 @@ Public Class StatPlataTests
             ist0.ExecuteNQ("DELETE FROM " & t & " WHERE IdSalariat IN (1, 2, 3)")
         Next
         If inainte IsNot Nothing Then inainte()
-        ' A company that does not take its employees from SIGRID.
-        Dim sigrid = ISS.opAppSigrid
-        ISS.opAppSigrid = False
+        ' A company that does not take its employees from SIGRID, unless asked.
+        Dim sigridInainte = ISS.opAppSigrid
+        ISS.opAppSigrid = sigrid
         Dim id As Integer
         Try
             Return Dialoguri.Raspunde(
@@ -73,7 +74,7 @@ Public Class StatPlataTests
                     End Try
                 End Sub)
         Finally
-            ISS.opAppSigrid = sigrid
+            ISS.opAppSigrid = sigridInainte
             Dim ist As New IST_PUB.Utile
             Dim idAvans = ist.GetDataRow("StatePlata", id)("IdAvans")
             For Each t In {"CalculStatPlata", "MatrixPontaj", "IPV"}
@@ -342,6 +343,28 @@ Public Class StatPlataTests
         Assert.StartsWith("ContPlatitor;ContBeneficiar;", linii(0))
         Assert.Contains(linii, Function(l) l.StartsWith(Iban & ";RO49AAAA1B31007593840001;Popa Andrei;895") AndAlso l.Contains(";RON;20250331;") AndAlso l.Contains(";salarii - lichidare ") AndAlso l.Contains("1900725400024"))
         Assert.StartsWith("Nr. Linii  =;2;SumaTotala=;", linii.Last())
+    End Sub
+
+    <Fact>
+    Public Sub PreluarePontajeSigridDeDouaOri()
+        Pornire.Porneste()
+        Dim ist As New IST_PUB.Utile
+        Dim hmores = "[" & ISS.ServerNameSIGRID & "].[" & ISS.DataBaseNameSIGRID & "].dbo.hmores"
+        Try
+            ' Ionescu Maria's 7.5 hours of 3 March in SIGRID, pulled twice on the computed timesheet.
+            ist.ExecuteNQ("INSERT INTO " & hmores & " (ide, reside, horide, hmoide, fec, can) VALUES (99, 101, 1, 701, '20250303', 7.5)")
+            CuStatulLunii(
+                Sub(frm, id)
+                    frm.btnPreluarePontajeSIG.PerformClick()
+                    frm.btnPreluarePontajeSIG.PerformClick()
+                    Assert.Equal("7.50", RandPontaj(frm, 1).Cells("MatrixPontaj_z03").Value.ToString)
+                End Sub, sigrid:=True)
+        Finally
+            ist.ExecuteNQ("DELETE FROM " & hmores & " WHERE ide = 99")
+            ' The pull also empties the rows' IdStatPlata, so they go by month.
+            ist.ExecuteNQ("DELETE FROM MatrixPontaj WHERE Data = '2025-03-01'")
+            ist.ExecuteNQ("DELETE FROM Salariat WHERE CNP IN ('1880410400041', '2950505400010')")
+        End Try
     End Sub
 
     ''' <summary>The rows the report stand-in shows on a tab of frmFastReport (its first grid: the data band's).</summary>

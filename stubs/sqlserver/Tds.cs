@@ -308,6 +308,14 @@ class ParamReader
                     t = NpgsqlDbType.Bytea; v = b == null ? DBNull.Value : b;
                     break;
                 }
+            case 0x63: case 0x23: case 0x22: // NTEXT, TEXT, IMAGE: 4-byte max and length (-1 for NULL)
+                {
+                    U32(); if (type != 0x22) Take(5);
+                    uint len = U32(); var b = len == uint.MaxValue ? null : Take((int)len);
+                    t = type == 0x22 ? NpgsqlDbType.Bytea : NpgsqlDbType.Unknown;
+                    v = b == null ? DBNull.Value : type == 0x22 ? (object)b : (type == 0x63 ? Encoding.Unicode : Encoding.Latin1).GetString(b);
+                    break;
+                }
             default:
                 throw new NotSupportedException($"parameter type 0x{type:X2}");
         }
