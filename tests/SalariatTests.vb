@@ -91,6 +91,48 @@ Public Class SalariatTests
         Inchide(frm)
     End Sub
 
+    ''' <summary>A certificate as the user types it in the row the grid's Add gives.</summary>
+    Private Shared Sub Certificat(icg As torvaTia.isGrid, numar As String, start As Date, stop_ As Date, idInitial As Integer)
+        icg.btnAdd.PerformClick()
+        Dim r = icg.drAdded
+        r("ConcediiMedicale_Serie") = "CCMAM"
+        r("ConcediiMedicale_Numar") = numar
+        r("ConcediiMedicale_DataEmitere") = start
+        r("ConcediiMedicale_DataStart") = start
+        r("ConcediiMedicale_DataStop") = stop_
+        r("ConcediiMedicale_NumarZile") = (stop_ - start).Days + 1
+        r("ConcediiMedicale_IdTipConcediuMedical") = 1
+        r("xCMedTipuri_Valoare") = 75
+        r("ConcediiMedicale_IdBoala") = 1
+        r("ConcediiMedicale_Initial") = idInitial = 0
+        r("ConcediiMedicale_IdCertificatInitial") = idInitial
+        r("ConcediiMedicale_CasaAsigurari") = "CASMB"
+    End Sub
+
+    <Fact>
+    Public Sub CertificatInContinuareSalvatOdataCuInitialul()
+        Sterge("ConcediiMedicale", 3)
+        Dim frm = DeschideFisa(3)
+        Try
+            frm.tab.SelectedTab = frm.pagCMedicale
+            Dim icg = frm.IcgCMedicale
+            ' CCMAM 501 of 2-4 March 2026 and CCMAM 502 of 5-13 March continuing it, added and saved in one go.
+            Dialoguri.Raspunde(Sub()
+                                   Certificat(icg, "501", New Date(2026, 3, 2), New Date(2026, 3, 4), 0)
+                                   Certificat(icg, "502", New Date(2026, 3, 5), New Date(2026, 3, 13), CInt(icg.drAdded("ConcediiMedicale_Id")))
+                                   icg.btnUpdate.PerformClick()
+                               End Sub)
+            ' The leave's first day is 501's: 502 gets S days 5-6 March (of the first 5) and F 9-13.
+            Dim cm = ist.GetTableFromSelect("SELECT Valid, PrimaZiCM, NrZileS, NrZileF FROM ConcediiMedicale WHERE IdSalariat=3 AND Numar='502'").Rows(0)
+            Assert.True(CBool(cm("Valid")))
+            Assert.Equal(New Date(2026, 3, 2), CDate(cm("PrimaZiCM")))
+            Assert.Equal("2/5", cm("NrZileS") & "/" & cm("NrZileF"))
+        Finally
+            Inchide(frm)
+            Sterge("SalVenituriIstoric", 3)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub SalvareaConcediuluiRecalculeazaDrepturileCO()
         Sterge("SalCO", 2)

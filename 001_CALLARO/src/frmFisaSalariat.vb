@@ -120,7 +120,8 @@ Public Class frmFisaSalariat
         ' GridCMedicale is assigned in MyIni only once its tab is opened, so it may still be
         ' Nothing here.
         If IsNothing(GridCMedicale) Then GridCMedicale = IcgCMedicale.Grid
-        For Each rowCMed As DataGridViewRow In GridCMedicale.SelectedRows
+        ' In order of start, so an initial certificate saved with its continuation is done first.
+        For Each rowCMed As DataGridViewRow In GridCMedicale.SelectedRows.Cast(Of DataGridViewRow).OrderBy(Function(r) CDate(r.Cells("ConcediiMedicale_DataStart").Value))
             NrCMedCalc += 1
 
             ' An invalid row is not calculated but still has its calculated cells rewritten, with
@@ -163,6 +164,14 @@ Public Class frmFisaSalariat
         Dim CMNRInit, IdSalCMedInit, IdBoalaInit As Integer
         Dim serieCMedInit, numarCMedInit As String
         Dim dataStartInit, dataStopInit As Date
+        ' The CMInitial_ columns are joined when the grid is filled: for an initial certificate in
+        ' the grid (added or changed since) they are taken from its row.
+        Dim drCMInit As DataRow = IcgCMedicale.dtGrid.Rows.Find(cmIdCMedInit)
+        If Not IsNothing(drCMInit) Then
+            For Each camp As String In {"IdSalariat", "Serie", "Numar", "DataStart", "DataStop", "IdBoala", "IdTipConcediuMedical", "PrimaZiCM"}
+                rW("CMInitial_" & camp).Value = drCMInit("ConcediiMedicale_" & camp)
+            Next
+        End If
         If Not IsDBNull(rW("CMInitial_IdSalariat").Value) Then IdSalCMedInit = CInt(rW("CMInitial_IdSalariat").Value)
         If Not IsDBNull(rW("CMInitial_Serie").Value) Then serieCMedInit = CStr(rW("CMInitial_Serie").Value)
         If Not IsDBNull(rW("CMInitial_Numar").Value) Then numarCMedInit = CStr(rW("CMInitial_Numar").Value)
