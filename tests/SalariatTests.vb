@@ -111,6 +111,7 @@ Public Class SalariatTests
 
     <Fact>
     Public Sub CertificatInContinuareSalvatOdataCuInitialul()
+        Pornire.Porneste()
         Sterge("ConcediiMedicale", 3)
         Dim frm = DeschideFisa(3)
         Try
@@ -127,6 +128,32 @@ Public Class SalariatTests
             Assert.True(CBool(cm("Valid")))
             Assert.Equal(New Date(2026, 3, 2), CDate(cm("PrimaZiCM")))
             Assert.Equal("2/5", cm("NrZileS") & "/" & cm("NrZileF"))
+        Finally
+            Inchide(frm)
+            Sterge("SalVenituriIstoric", 3)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CertificatInvalidNuPastreazaCifreleCeluiDinainte()
+        Pornire.Porneste()
+        Sterge("ConcediiMedicale", 3)
+        Dim frm = DeschideFisa(3)
+        Try
+            frm.tab.SelectedTab = frm.pagCMedicale
+            Dim icg = frm.IcgCMedicale
+            ' CCMAM 501 of 2-10 March 2026, then CCMAM 503 of 16-18 March, a continuation with no
+            ' initial named, reported invalid; saved together.
+            Dim mesaje = Dialoguri.Raspunde(Sub()
+                                                Certificat(icg, "501", New Date(2026, 3, 2), New Date(2026, 3, 10), 0)
+                                                Certificat(icg, "503", New Date(2026, 3, 16), New Date(2026, 3, 18), 0)
+                                                icg.drAdded("ConcediiMedicale_Initial") = False
+                                                icg.btnUpdate.PerformClick()
+                                            End Sub)
+            Assert.Contains(mesaje, Function(m) m.Contains("Serie/Număr inițiale TREBUIE completate"))
+            ' Its own 3 days, no S/F days and no initial series or first day of 501's.
+            Dim cm = ist.GetTableFromSelect("SELECT Valid, NumarZile, NrZileS, NrZileF, PrimaZiCM, coalesce(SerieCMIni, '') FROM ConcediiMedicale WHERE IdSalariat=3 AND Numar='503'").Rows(0)
+            Assert.Equal("0/3/0/0/" & New Date(2026, 3, 16).ToString & "/", String.Join("/", cm.ItemArray))
         Finally
             Inchide(frm)
             Sterge("SalVenituriIstoric", 3)

@@ -130,7 +130,7 @@ Public Class frmFisaSalariat
                 Dim PrimaZiCM As Date = CDate(rowCMed.Cells("ConcediiMedicale_DataStart").Value)
                 CalculCM(DataGridRow:=rowCMed, dataCM:=PrimaZiCM)
             Else
-                ResetVariabileCM()
+                ResetVariabileCM(rowCMed.Cells)
                 SetVariabileCMedicale(cells:=rowCMed.Cells)
             End If
             ' Rows.Find needs ConcediiMedicale_Id as dtGrid's primary key.
@@ -411,7 +411,7 @@ Public Class frmFisaSalariat
     End Function
     Public Sub CalculCM(ByVal DataGridRow As DataGridViewRow, ByVal dataCM As Date)
         Dim rowGrid = DataGridRow.Cells
-        ResetVariabileCM()
+        ResetVariabileCM(rowGrid)
         Dim CMInitial As Boolean = CType(rowGrid("ConcediiMedicale_Initial").Value, Boolean)
         IdTipCMed = CInt(rowGrid("ConcediiMedicale_IdTipConcediuMedical").Value)
         PrimaZiCerificat = CDate(rowGrid("ConcediiMedicale_DataStart").Value)
@@ -951,9 +951,10 @@ Public Class frmFisaSalariat
         Dim drInt As DataRow = IcgCMedicale.dtGrid.Rows.Find(idInt)
         ist.UpdateDataRowInterogare(drInt)
     End Sub
-    Private Sub ResetVariabileCM()
+    Private Sub ResetVariabileCM(ByVal cells As DataGridViewCellCollection)
         IndS = 0 : IndF = 0
         aCAScm = 0
+        aCASScm = 0
         aSOMAJcm = 0
         sCAScm = 0
         sCASScm = 0
@@ -961,6 +962,15 @@ Public Class frmFisaSalariat
         sCCIcm = 0
         sCFGCScm = 0
         sCFAMBPcm = 0
+        nrzLS = 0 : nrzLF = 0 : V6 = 0 : nrzV6 = 0 : V6Mzi = 0
+        BazaCAScm = 0 : BazaCASScm = 0 : BazaCAMcm = 0 : BazaCFAMBPcm = 0
+        ' The rest of what SetVariabileCMedicale writes is the row's own until calculated: its
+        ' days, first day (its start when it has none), initial series and number, remarks.
+        nrzCalCertif = CInt(cells("ConcediiMedicale_NumarZile").Value)
+        PrimaZiConcediu = CDate(If(IsDBNull(cells("ConcediiMedicale_PrimaZiCM").Value), cells("ConcediiMedicale_DataStart").Value, cells("ConcediiMedicale_PrimaZiCM").Value))
+        SerieCMIni = ist.getStringValue(cells("ConcediiMedicale_SerieCMIni").Value)
+        NumarCMIni = ist.getStringValue(cells("ConcediiMedicale_NumarCMIni").Value)
+        msgCalculCmed = ist.getStringValue(cells("ConcediiMedicale_Observatii").Value)
     End Sub
     Private Sub ShowPanIstoricV12(ByVal show As Boolean)
         splcCMedicale.Panel2Collapsed = Not show
