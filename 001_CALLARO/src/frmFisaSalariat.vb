@@ -120,7 +120,8 @@ Public Class frmFisaSalariat
         ' GridCMedicale is assigned in MyIni only once its tab is opened, so it may still be
         ' Nothing here.
         If IsNothing(GridCMedicale) Then GridCMedicale = IcgCMedicale.Grid
-        For Each rowCMed As DataGridViewRow In GridCMedicale.SelectedRows
+        ' In order of start, so an initial certificate saved with its continuation is done first.
+        For Each rowCMed As DataGridViewRow In GridCMedicale.SelectedRows.Cast(Of DataGridViewRow).OrderBy(Function(r) CDate(r.Cells("ConcediiMedicale_DataStart").Value))
             NrCMedCalc += 1
 
             ' An invalid row is not calculated but still has its calculated cells rewritten, with
@@ -129,7 +130,7 @@ Public Class frmFisaSalariat
                 Dim PrimaZiCM As Date = CDate(rowCMed.Cells("ConcediiMedicale_DataStart").Value)
                 CalculCM(DataGridRow:=rowCMed, dataCM:=PrimaZiCM)
             Else
-                ResetVariabileCM()
+                ResetVariabileCM(rowCMed.Cells)
                 SetVariabileCMedicale(cells:=rowCMed.Cells)
             End If
             ' Rows.Find needs ConcediiMedicale_Id as dtGrid's primary key.
@@ -163,6 +164,14 @@ Public Class frmFisaSalariat
         Dim CMNRInit, IdSalCMedInit, IdBoalaInit As Integer
         Dim serieCMedInit, numarCMedInit As String
         Dim dataStartInit, dataStopInit As Date
+        ' The CMInitial_ columns are joined when the grid is filled: for an initial certificate in
+        ' the grid (added or changed since) they are taken from its row.
+        Dim drCMInit As DataRow = IcgCMedicale.dtGrid.Rows.Find(cmIdCMedInit)
+        If Not IsNothing(drCMInit) Then
+            For Each camp As String In {"IdSalariat", "Serie", "Numar", "DataStart", "DataStop", "IdBoala", "IdTipConcediuMedical", "PrimaZiCM"}
+                rW("CMInitial_" & camp).Value = drCMInit("ConcediiMedicale_" & camp)
+            Next
+        End If
         If Not IsDBNull(rW("CMInitial_IdSalariat").Value) Then IdSalCMedInit = CInt(rW("CMInitial_IdSalariat").Value)
         If Not IsDBNull(rW("CMInitial_Serie").Value) Then serieCMedInit = CStr(rW("CMInitial_Serie").Value)
         If Not IsDBNull(rW("CMInitial_Numar").Value) Then numarCMedInit = CStr(rW("CMInitial_Numar").Value)
@@ -402,7 +411,7 @@ Public Class frmFisaSalariat
     End Function
     Public Sub CalculCM(ByVal DataGridRow As DataGridViewRow, ByVal dataCM As Date)
         Dim rowGrid = DataGridRow.Cells
-        ResetVariabileCM()
+        ResetVariabileCM(rowGrid)
         Dim CMInitial As Boolean = CType(rowGrid("ConcediiMedicale_Initial").Value, Boolean)
         IdTipCMed = CInt(rowGrid("ConcediiMedicale_IdTipConcediuMedical").Value)
         PrimaZiCerificat = CDate(rowGrid("ConcediiMedicale_DataStart").Value)
@@ -942,9 +951,10 @@ Public Class frmFisaSalariat
         Dim drInt As DataRow = IcgCMedicale.dtGrid.Rows.Find(idInt)
         ist.UpdateDataRowInterogare(drInt)
     End Sub
-    Private Sub ResetVariabileCM()
+    Private Sub ResetVariabileCM(ByVal cells As DataGridViewCellCollection)
         IndS = 0 : IndF = 0
         aCAScm = 0
+        aCASScm = 0
         aSOMAJcm = 0
         sCAScm = 0
         sCASScm = 0
@@ -952,6 +962,15 @@ Public Class frmFisaSalariat
         sCCIcm = 0
         sCFGCScm = 0
         sCFAMBPcm = 0
+        nrzLS = 0 : nrzLF = 0 : V6 = 0 : nrzV6 = 0 : V6Mzi = 0
+        BazaCAScm = 0 : BazaCASScm = 0 : BazaCAMcm = 0 : BazaCFAMBPcm = 0
+        ' The rest of what SetVariabileCMedicale writes is the row's own until calculated: its
+        ' days, first day (its start when it has none), initial series and number, remarks.
+        nrzCalCertif = CInt(cells("ConcediiMedicale_NumarZile").Value)
+        PrimaZiConcediu = CDate(If(IsDBNull(cells("ConcediiMedicale_PrimaZiCM").Value), cells("ConcediiMedicale_DataStart").Value, cells("ConcediiMedicale_PrimaZiCM").Value))
+        SerieCMIni = ist.getStringValue(cells("ConcediiMedicale_SerieCMIni").Value)
+        NumarCMIni = ist.getStringValue(cells("ConcediiMedicale_NumarCMIni").Value)
+        msgCalculCmed = ist.getStringValue(cells("ConcediiMedicale_Observatii").Value)
     End Sub
     Private Sub ShowPanIstoricV12(ByVal show As Boolean)
         splcCMedicale.Panel2Collapsed = Not show
