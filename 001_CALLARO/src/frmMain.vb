@@ -1762,7 +1762,7 @@ Partial Public Class frmMain
                     frm = New frmFisaContractM(icgMain.IdLinie, icgMain)
                 Case 521750
                 Case 647249
-                    frm = New FrmNave(Grid.CurrentRow.Cells("navNave_Id").Value, icgMain)
+                    frm = New FrmNave(icgMain.IdLinie, icgMain)
                 Case "649856"
                     Dim frmDoc As New frmDocument(icgMain.CurrentDataRow("Documente_Id"), icgMain)
                     frmDoc.ShowDialog()

@@ -208,6 +208,8 @@ Partial Public Class isGrid
 
         ResetCurrentCell(True)
         SuspentEvent = False
+        ' The row made current by the reload is taken as the grid's current row (IdLinie).
+        SetCurrentColumn()
     End Sub
 
     Private Sub bkw_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bkw.DoWork
