@@ -316,15 +316,22 @@ Public Class EcranTests
     End Sub
 
     <Fact>
-    Public Sub PivotulCuMedieLasaGolCeluleleFaraRanduri()
+    Public Sub PivotulDinEditorulNoduluiSeCompleteazaSiIsiPastreazaAspectul()
         Pornire.Porneste()
-        ' Employees 1 and 2, their Id averaged per surname and Id: a cell with no rows on each row.
+        ' Employees 1 and 2, their Id averaged per surname and Id (a cell with no rows on each row),
+        ' in the four fields the node editor saves.
         Executa("INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName, TabelPivot) " &
                 "VALUES (8004, 1, 8004, 1, 'Medii', 'Folder', 'Folder', 2020, 'Salariat_Id <= 2', '', false, '', @p)",
-                ("@p", "AVG;Salariat.Nume;Salariat.Id;250;-1|-1|-1;Nume|1|2;Verdana/8/0|Verdana/8/0|Verdana/8/0"))
+                ("@p", "AVG;Salariat.Nume;Salariat.Id;250"))
         Dim celule As New List(Of String)
+        Dim antete As New List(Of String)
         Try
             Using r As New Raspunzator
+                r.Raspunsuri("frmImput") =
+                    Sub(f)
+                        f.Controls.OfType(Of TextBox).Last().Text = "Unu"
+                        Camp(Of Button)(f, "btnOK").PerformClick()
+                    End Sub
                 PeFereastraPrincipala(r,
                     Sub(frm)
                         ' Another node's pivot (four columns) shown first.
@@ -335,10 +342,25 @@ Public Class EcranTests
                         For Each rand As DataGridViewRow In pivot.Rows
                             celule.AddRange(rand.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value.ToString))
                         Next
+                        ' The column of Id 1 renamed through the pane's menu.
+                        pivot.ClearSelection()
+                        pivot.Rows(0).Cells(1).Selected = True
+                        Apeleaza(frm, "FormatPivotTable", Camp(Of ToolStripMenuItem)(frm, "cmnPivRename"))
                     End Sub)
             End Using
-            Assert.Equal({"Nume", "1", "2", "Ionescu", "1", "", "Popa", "", "2"}, celule)
-            Assert.Equal("Nume|1|2", ist.GetDataRow("_Noduri", 8004)("TabelPivot").ToString.Split(";")(5))
+            Assert.Equal({"Salariat_Nume", "1", "2", "Ionescu", "1", "", "Popa", "", "2"}, celule)
+            Assert.Equal({"-1|-1|-1", "Salariat_Nume|Unu|2"}, ist.GetDataRow("_Noduri", 8004)("TabelPivot").ToString.Split(";").Skip(4).Take(2))
+            ' Employee 3 shown after a restart: a new column of the plain look, the others keep theirs.
+            Executa("UPDATE _Noduri SET ispWhere = 'Salariat_Id <= 3' WHERE Id = 8004")
+            Using r As New Raspunzator
+                PeFereastraPrincipala(r,
+                    Sub(frm)
+                        SelecteazaNod(frm, 8004)
+                        antete.AddRange(Camp(Of DataGridView)(frm, "dgvPivot").Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
+                    End Sub)
+            End Using
+            Assert.Equal({"Salariat_Nume", "Unu", "2", "3"}, antete)
+            Assert.Equal("Salariat_Nume|Unu|2|3", ist.GetDataRow("_Noduri", 8004)("TabelPivot").ToString.Split(";")(5))
         Finally
             Executa("DELETE FROM _Noduri WHERE Id = 8004")
         End Try

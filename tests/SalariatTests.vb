@@ -143,17 +143,22 @@ Public Class SalariatTests
             frm.tab.SelectedTab = frm.pagCMedicale
             Dim icg = frm.IcgCMedicale
             ' CCMAM 501 of 2-10 March 2026, then CCMAM 503 of 16-18 March, a continuation with no
-            ' initial named, reported invalid; saved together.
+            ' initial named, and CCMAM 504 of 23-24 March, one whose initial is no certificate,
+            ' both reported invalid; saved together.
             Dim mesaje = Dialoguri.Raspunde(Sub()
                                                 Certificat(icg, "501", New Date(2026, 3, 2), New Date(2026, 3, 10), 0)
                                                 Certificat(icg, "503", New Date(2026, 3, 16), New Date(2026, 3, 18), 0)
                                                 icg.drAdded("ConcediiMedicale_Initial") = False
+                                                Certificat(icg, "504", New Date(2026, 3, 23), New Date(2026, 3, 24), 99999)
                                                 icg.btnUpdate.PerformClick()
                                             End Sub)
             Assert.Contains(mesaje, Function(m) m.Contains("Serie/Număr inițiale TREBUIE completate"))
-            ' Its own 3 days, no S/F days and no initial series or first day of 501's.
+            Assert.Contains(mesaje, Function(m) m.Contains("aparține unui alt angajat"))
+            ' Their own days, no S/F days and no initial series or first day of 501's.
             Dim cm = ist.GetTableFromSelect("SELECT Valid, NumarZile, NrZileS, NrZileF, PrimaZiCM, coalesce(SerieCMIni, '') FROM ConcediiMedicale WHERE IdSalariat=3 AND Numar='503'").Rows(0)
             Assert.Equal("0/3/0/0/" & New Date(2026, 3, 16).ToString & "/", String.Join("/", cm.ItemArray))
+            cm = ist.GetTableFromSelect("SELECT Valid, NumarZile, NrZileS, NrZileF, PrimaZiCM, coalesce(SerieCMIni, '') FROM ConcediiMedicale WHERE IdSalariat=3 AND Numar='504'").Rows(0)
+            Assert.Equal("0/2/0/0/" & New Date(2026, 3, 23).ToString & "/", String.Join("/", cm.ItemArray))
         Finally
             Inchide(frm)
             Sterge("SalVenituriIstoric", 3)

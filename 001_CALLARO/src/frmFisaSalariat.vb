@@ -243,9 +243,12 @@ Public Class frmFisaSalariat
                     Valid = False
                 End If
                 ' A continuation inherits the leave's first day, so stage and base are measured
-                ' from the start of the whole leave.
-                rW("ConcediiMedicale_PrimaZiCM").Value = rW("CMInitial_PrimaZiCM").Value
-                PrimaZiCM = CDate(rW("ConcediiMedicale_PrimaZiCM").Value)
+                ' from the start of the whole leave; one whose initial names no certificate keeps
+                ' its own.
+                If Not IsDBNull(rW("CMInitial_PrimaZiCM").Value) Then
+                    rW("ConcediiMedicale_PrimaZiCM").Value = rW("CMInitial_PrimaZiCM").Value
+                    PrimaZiCM = CDate(rW("ConcediiMedicale_PrimaZiCM").Value)
+                End If
             End If
         End If
         If IdTipCM = 7 And Obs = "" Then

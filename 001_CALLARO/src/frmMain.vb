@@ -538,9 +538,6 @@ Partial Public Class frmMain
             PivotTableString = ""
         Else
             PivotTableString = drcrrNode("TabelPivot")
-            ' The pivot pane still shows the previous node's columns, which SetTabelPivot would
-            ' otherwise take as this node's and save into its string.
-            dgvPivot.Columns.Clear()
             SetTabelPivot()
         End If
 
@@ -562,27 +559,18 @@ Partial Public Class frmMain
 
         '//daca nu sunt suficiente parametrii(nou) se actualizeaza
         Dim arrPivot = PivotTableString.Split(";")
-        ' Strings with fewer than 7 fields are rebuilt from the current grid and saved, which
-        ' upgrades shorter stored formats.
-        If arrPivot.Length < 7 Then
-            UpdatePivotTableString()
-            arrPivot = PivotTableString.Split(";")
-        End If
-        '//verifica daca nu cumva a fost adaugat un camp la grid si nu exista in pivot table string ->se actualizeaza(adauga)
-        Dim arrPivotColors = arrPivot(5).Split("|")
-        If arrPivotColors.Length < dgvPivot.Columns.Count Then
-            UpdatePivotTableString()
-            arrPivot = PivotTableString.Split(";")
-        End If
+        ' A string with fewer than 7 fields (the node editor saves 4) has no entries yet: its
+        ' columns get the plain look, and the string is completed from them and saved below.
+        Dim nrIntrari As Integer = If(arrPivot.Length < 7, 0, arrPivot(5).Split("|").Length)
 
         Dim tbMaster = arrPivot(0)
         ' Configured names use "Table.Column", while grid columns are named "Table_Column".
         Dim pivotCol As String = arrPivot(1).Replace(".", "_")
         Dim sursaCol As String = arrPivot(2).Replace(".", "_")
-        Dim splitterDist As Integer = arrPivot(3)
-        Dim colCulori = arrPivot(4)
-        Dim headersText = arrPivot(5)
-        Dim fontulItem = arrPivot(6)
+        Dim splitterDist As Integer = If(arrPivot.Length < 4, panTree.SplitterDistance, arrPivot(3))
+        Dim colCulori = If(nrIntrari = 0, "", arrPivot(4))
+        Dim headersText = If(nrIntrari = 0, "", arrPivot(5))
+        Dim fontulItem = If(nrIntrari = 0, "", arrPivot(6))
         Dim dtnou As New DataTable
 
         '//adauga prima coloana:cea dupa care se face pivot
@@ -634,8 +622,9 @@ Partial Public Class frmMain
             dgvPivot.Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
 
             For Each col As DataGridViewColumn In dgvPivot.Columns
-                ' Colours, headers and fonts are read by DisplayIndex. Each list needs at least as
-                ' many entries as there are columns, or the catch collapses the pivot pane.
+                ' Colours, headers and fonts are read by DisplayIndex. A column with no entry yet
+                ' (a new string, or a value added later to the source column) keeps the plain look.
+                If col.DisplayIndex >= nrIntrari Then Continue For
                 col.DefaultCellStyle.BackColor = Color.FromArgb(colCulori.Split("|")(col.DisplayIndex))
                 ' Backgrounds with brightness below 0.6 get white text, all others black.
                 col.DefaultCellStyle.ForeColor = If(Color.FromArgb(colCulori.Split("|")(col.DisplayIndex)).GetBrightness < 0.6, Color.White, Color.Black)
@@ -653,6 +642,8 @@ Partial Public Class frmMain
                 col.DefaultCellStyle.Font = New Font(rfontF, CInt(fntitem.Split("/")(1)), CType(fntitem.Split("/")(2), FontStyle))
 
             Next
+            '//verifica daca nu cumva a fost adaugat un camp la grid si nu exista in pivot table string ->se actualizeaza(adauga)
+            If nrIntrari < dgvPivot.Columns.Count Then UpdatePivotTableString()
 
         Catch ex As Exception
             Dim fre As New torvaTia.msgException(ex.Message, ex.StackTrace)
