@@ -41,7 +41,7 @@ INSERT INTO _Icons (Id, ico, icoimage) VALUES
 -- The columns of the options window's grids, the query builder's lists and the node editor's pickers
 -- (icgLista), shown in query order (a column the program meets first is hidden until someone shows it);
 -- keys and the password stay hidden. The query builder's name dialog (iciReden) places its fields one
--- under another.
+-- under another; the name is mandatory.
 INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
     asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
     cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
@@ -50,7 +50,7 @@ SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], regexp_repl
     CASE WHEN g.grid = 'iciReden' THEN 100 ELSE 50 END, '', 0,
     'Verdana; 8pt', -16777216, -1, (c.m[1] NOT LIKE '%\_Id' ESCAPE '\' OR g.grid LIKE 'icg%Builder' OR g.grid = 'icgPreview') AND c.m[1] <> 'Users_pass',
     CASE WHEN g.grid = 'iciReden' THEN '0 ' || ((c.n - 1) * 26) ELSE (c.n - 1)::text END,
-    false, false, false, false, 0, 0, 0, 0, ' -1', '', '', CASE WHEN g.grid = 'iciReden' THEN 350 ELSE 100 END
+    false, false, false, g.grid = 'iciReden' AND c.m[1] = '_Interogari_Denumire', 0, 0, 0, 0, ' -1', '', '', CASE WHEN g.grid = 'iciReden' THEN 350 ELSE 100 END
 FROM (VALUES ('icgUsers', 148549), ('icgRol', 150381), ('IcgRolKey', 150382), ('icgConcepte', 500529),
     ('icgStari', 500530), ('icgProcese', 500531), ('icgRolKeyProces', 3), ('icgOpApp', 150746),
     ('icgListeAnexe', 4), ('icgListaAnexa', 15000), ('icgListaAnexa', 15001), ('icgImagini', 6),

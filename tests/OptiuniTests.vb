@@ -469,6 +469,26 @@ Public Class OptiuniTests
                 Assert.Equal("Departamente", f.txtSQLDenInterogare.Text)
                 CuDialog(Of torvaTia.frmAddFromList)(Sub() f.btnAcces.PerformClick(), Sub(d) Alege(d, "UserRol_Denumire", "Admin"))
                 Assert.Equal("Admin", f.txtAcces.Text)
+                ' Two roles with the mouse: a click on Admin, a Ctrl+click on Operator, OK.
+                CuDialog(Of torvaTia.frmAddFromList)(Sub() f.btnAcces.PerformClick(),
+                    Sub(d)
+                        For Each rol In {"Admin", "Operator"}
+                            Dim grila = d.icgLista.Grid
+                            Dim celula = grila.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("UserRol_Denumire").Value) = rol).Cells("UserRol_Denumire")
+                            Dim zona = grila.GetCellDisplayRectangle(celula.ColumnIndex, celula.RowIndex, False)
+                            Dim punct = grila.PointToScreen(New Point(zona.X + zona.Width \ 2, zona.Y + zona.Height \ 2))
+                            ' The X server's events, each one taken by the program before the next.
+                            For Each pas In {"mousemove " & punct.X & " " & punct.Y, If(rol = "Admin", "", "keydown ctrl"), "click 1", "keyup ctrl"}
+                                If pas <> "" Then Process.Start("xdotool", pas).WaitForExit()
+                                Dim pana = Date.Now.AddSeconds(0.5)
+                                Do While Date.Now < pana
+                                    Application.DoEvents()
+                                Loop
+                            Next
+                        Next
+                        d.btnOK.PerformClick()
+                    End Sub)
+                Assert.Equal({"Admin", "Operator"}, f.txtAcces.Text.Split(" "c).OrderBy(Function(x) x))
             End Using
         Finally
             Utilizator()
@@ -586,6 +606,20 @@ Public Class OptiuniTests
                 Assert.Equal("Departamente.Id", nou("PK"))
                 Assert.Equal(2, New torvaTia.isInterog(CInt(nou("Id"))).ispDataTable.Columns.Count)
                 f.tabSQLBuilder.TabPages.Remove(f.tabSQLBuilder.SelectedTab)
+                ' Another new query whose name is left empty: the dialog's buttons below its fields,
+                ' its message at OK, and no query without a name.
+                Apasa(f, "btnNew_Click")
+                mesaje = CuDialog(Of torvaTia.frmImputInterogare)(
+                    Sub() Apasa(f, "btnSalvare_Click"),
+                    Sub(d)
+                        Assert.True(d.iciReden.Bottom <= d.Panel1.Top AndAlso d.Panel1.Bottom <= d.ClientSize.Height)
+                        d.iciReden.btnEdit.PerformClick()
+                        d.iciReden.Controls.OfType(Of torvaTia.isTextPanel).Single(Function(p) p.Name = "_Interogari_Denumire").txt.Text = ""
+                        d.btnOK.PerformClick()
+                    End Sub)
+                Assert.Contains(mesaje, Function(m) m.Contains("obligatorii"))
+                Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM _Interogari WHERE Denumire = ''")))
+                f.tabSQLBuilder.TabPages.Remove(f.tabSQLBuilder.SelectedTab)
                 ' Its text edited in the SQL editor (the list's edit button): one more column.
                 Dim lista = f.icgSQLBuilder.Grid
                 Dim rand = lista.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("_Interogari_Id").Value) = CInt(nou("Id")))
@@ -629,7 +663,7 @@ Public Class OptiuniTests
             End Using
             Using cnn As New SqlConnection(ISS.GetCnnStringCALLARO)
                 cnn.Open()
-                Call New SqlCommand("DELETE FROM _Interogari WHERE Denumire = 'Departamente T15' OR Valoare = 'x'", cnn).ExecuteNonQuery()
+                Call New SqlCommand("DELETE FROM _Interogari WHERE Denumire IN ('Departamente T15', 'NewSQL') OR Valoare = 'x'", cnn).ExecuteNonQuery()
             End Using
             For Each r In ISS.dtInterogari.Select("Denumire = 'Departamente T15'")
                 ISS.dtInterogari.Rows.Remove(r)

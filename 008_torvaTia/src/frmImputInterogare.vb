@@ -40,6 +40,9 @@ Public Class frmImputInterogare
     Public Sub Ini()
         Select Case mi
             Case modImput.interogare
+                ' The form follows the editor's size (iciReden_Resize). Mono would lay an AutoSize
+                ' form's docked button panel out within its preferred size, under the fields.
+                Me.AutoSize = False
                 iciReden.ispIdStringInterogare = IdStringInterogare
                 iciReden.ispIdLinie = IdDataRow
                 If NxBk Then

@@ -226,7 +226,14 @@ Partial Public Class isGrid
 
 #Region "MEMOTEXT"
 
+    ' Mono clears a bound grid's selection when a Ctrl+click moves the current row, then toggles the
+    ' clicked row off. The rows selected before and the clicked row are kept at MouseDown and set at
+    ' MouseUp as Windows Forms leaves them: the others kept, the clicked one toggled.
+    Private randuriCtrl As List(Of DataGridViewRow)
+    Private randCtrl As Integer
     Private Sub Grid_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Grid.MouseDown
+        randCtrl = Grid.HitTest(e.X, e.Y).RowIndex
+        If Control.ModifierKeys = Keys.Control AndAlso randCtrl >= 0 AndAlso Grid.SelectionMode = DataGridViewSelectionMode.FullRowSelect Then randuriCtrl = Grid.SelectedRows.Cast(Of DataGridViewRow).ToList()
         Try
             If Grid.Rows.Count > 0 And Not IsNothing(icColCrr) Then
                 ' The popup opens only on memo columns with more than 10 characters, after a 500
@@ -246,6 +253,13 @@ Partial Public Class isGrid
 
     Private Sub Grid_MouseUp(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Grid.MouseUp
         timMemo.Stop()
+        If randuriCtrl IsNot Nothing Then
+            For Each r In randuriCtrl
+                r.Selected = True
+            Next
+            Grid.Rows(randCtrl).Selected = Not randuriCtrl.Contains(Grid.Rows(randCtrl))
+            randuriCtrl = Nothing
+        End If
     End Sub
 
 
