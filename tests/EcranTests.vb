@@ -350,7 +350,8 @@ Public Class EcranTests
             End Using
             Assert.Equal({"Salariat_Nume", "1", "2", "Ionescu", "1", "", "Popa", "", "2"}, celule)
             Assert.Equal({"-1|-1|-1", "Salariat_Nume|Unu|2"}, ist.GetDataRow("_Noduri", 8004)("TabelPivot").ToString.Split(";").Skip(4).Take(2))
-            ' Employee 3 shown after a restart: a new column of the plain look, the others keep theirs.
+            ' Employee 3 shown after a restart: a new column of the plain look, the others keep theirs,
+            ' the pane its height.
             Executa("UPDATE _Noduri SET ispWhere = 'Salariat_Id <= 3' WHERE Id = 8004")
             Using r As New Raspunzator
                 PeFereastraPrincipala(r,
@@ -360,7 +361,7 @@ Public Class EcranTests
                     End Sub)
             End Using
             Assert.Equal({"Salariat_Nume", "Unu", "2", "3"}, antete)
-            Assert.Equal("Salariat_Nume|Unu|2|3", ist.GetDataRow("_Noduri", 8004)("TabelPivot").ToString.Split(";")(5))
+            Assert.Equal({"250", "-1|-1|-1|-1", "Salariat_Nume|Unu|2|3"}, ist.GetDataRow("_Noduri", 8004)("TabelPivot").ToString.Split(";").Skip(3).Take(3))
         Finally
             Executa("DELETE FROM _Noduri WHERE Id = 8004")
         End Try

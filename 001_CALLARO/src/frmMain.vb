@@ -611,8 +611,9 @@ Partial Public Class frmMain
             ' SplitterMoved would call UpdatePivotTableString and rewrite the saved string in the
             ' middle of loading it.
             RemoveHandler panTree.SplitterMoved, AddressOf panTree_SplitterMoved
-            panTree.SplitterDistance = splitterDist
+            ' Shown first: Mono ignores a distance given while the pane is collapsed.
             panTree.Panel2Collapsed = False
+            panTree.SplitterDistance = splitterDist
             AddHandler panTree.SplitterMoved, AddressOf panTree_SplitterMoved
 
             dgvPivot.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.None
