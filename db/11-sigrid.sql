@@ -31,19 +31,6 @@ INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat
  (11001, 1, 12, 1, 'Parteneri SIGRID', 'Folder', 'Folder', 11002, '', '', false, ''),
  (11002, 1, 13, 1, 'Facturi SIGRID', 'Folder', 'Folder', 11003, '', '', false, ''),
  (11003, 1, 14, 1, 'OP SIGRID', 'Folder', 'Folder', 509364, '', '', false, '');
--- The lists' columns, shown in query order (a column the program meets first is hidden until
--- someone shows it). Id = <grid>.<query>.<column>, as the program looks it up.
-INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
-    asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
-    cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,
-    asWidth)
-SELECT g.grid || '.' || q.Id || '.' || c.m[1], g.grid, q.Id, c.m[1], regexp_replace(c.m[1], '^[^_]+_', ''), 0, 50, '', 0,
-    'Verdana; 8pt', -16777216, -1, c.m[1] NOT LIKE '%\_Id' ESCAPE '\', (c.n - 1)::text, false, false, false, false,
-    0, 0, 0, 0, ' -1', '', '', 100
-FROM (VALUES ('icgMain', 11001), ('icgMain', 11002), ('icgMain', 11003), ('icgMain', 509364)) AS g(grid, qid)
-JOIN _Interogari q ON q.Id = g.qid
-CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
-ON CONFLICT (Id) DO NOTHING;
 -- The button that fills the three lists from SIGRID, on each list's toolbar (tipItem 1 = button).
 INSERT INTO _NoduriBTN (Id, IdNod, Pozitie, tipItem, ico, MethodName, ToolTip, Aliniere) VALUES
  (11000, 11000, 1, 1, 'Folder', 'isClient.Registratura.FillSig', 'Preluare liste din SIGRID', 1),

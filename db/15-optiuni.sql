@@ -38,8 +38,8 @@ INSERT INTO _Icons (Id, ico, icoimage) VALUES
  (15008, 'add.ico', decode('89504e470d0a1a0a0000000d49484452000000100000001008060000001ff3ff610000001249444154789c63601805a360148c020800000410000155375ad00000000049454e44ae426082', 'hex')),
  (15009, 'emptyBTN.ico', decode('89504e470d0a1a0a0000000d49484452000000100000001008060000001ff3ff610000001249444154789c63601805a360148c020800000410000155375ad00000000049454e44ae426082', 'hex'));
 
--- The columns of the options window's grids, the query builder's lists and the node editor's pickers
--- (icgLista), shown in query order (a column the program meets first is hidden until someone shows it);
+-- The columns of the options window's grids, the query builder's lists, the node editor's pickers
+-- (icgLista) and the SIGRID lists of the main window (db/11-sigrid.sql), shown in query order (a column the program meets first is hidden until someone shows it);
 -- keys and the password stay hidden. The query builder's name dialog (iciReden) places its fields one
 -- under another; the name is mandatory.
 INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
@@ -55,7 +55,8 @@ FROM (VALUES ('icgUsers', 148549), ('icgRol', 150381), ('IcgRolKey', 150382), ('
     ('icgStari', 500530), ('icgProcese', 500531), ('icgRolKeyProces', 3), ('icgOpApp', 150746),
     ('icgListeAnexe', 4), ('icgListaAnexa', 15000), ('icgListaAnexa', 15001), ('icgImagini', 6),
     ('icgSocietate', 4194), ('icgSQLBuilder', 4), ('icgPreview', 5), ('icgLista', 4), ('icgLista', 501250),
-    ('icgLista', 501251), ('iciReden', 4)) AS g(grid, qid)
+    ('icgLista', 501251), ('iciReden', 4), ('icgMain', 11001), ('icgMain', 11002), ('icgMain', 11003),
+    ('icgMain', 509364)) AS g(grid, qid)
 JOIN _Interogari q ON q.Id = g.qid
 CROSS JOIN LATERAL regexp_matches(q.Valoare, '\sAs\s+(\w+)', 'gi') WITH ORDINALITY AS c(m, n)
 ON CONFLICT (Id) DO NOTHING;

@@ -70,8 +70,10 @@ Public Class frmLogin
 
             Dim cripObj As New isCriptare(Me.cmbUser.SelectedValue)
             ist.UpdateSQLTable("Users", New String() {"Id", "pass"}, New Object() {Me.cmbUser.SelectedValue, cripObj.SetData(txtPass.Text)})
-            ISS.dtUsers.Rows.Find(Me.cmbUser.SelectedValue)("pass") = cripObj.SetData(txtPass.Text)
-            ISS.dtUsers.Rows.Find(Me.cmbUser.SelectedValue).AcceptChanges()
+            With ISS.dtUsers.Rows.Find(Me.cmbUser.SelectedValue)
+                .Item("pass") = cripObj.SetData(txtPass.Text)
+                .AcceptChanges()
+            End With
         End If
         Dim dr2 As DataRow = ISS.dtUsers.Rows.Find(Me.cmbUser.SelectedValue)
 
