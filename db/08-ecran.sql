@@ -38,7 +38,7 @@ CREATE TABLE SeriiSiruri (Id int PRIMARY KEY, Valoare int, Data timestamp(3), Ga
 INSERT INTO SeriiSiruri (Id, Valoare, Data, Gap) VALUES (8000, 1, '2025-01-01', 0);
 INSERT INTO Serii (Id, IdSir, Lungime, SimbolFirst, Simbol, icon) VALUES ('FACT', 8000, 4, true, 'F', 'Folder');
 INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
- (8000, 'Registratura', 'SELECT dbo.Registratura.Id As Registratura_Id, dbo.Registratura.Denumire As Registratura_Denumire, dbo.Registratura.obData As Registratura_obData, dbo.Registratura.obSimb As Registratura_obSimb, dbo.Registratura.obIcon As Registratura_obIcon, dbo.Registratura.obTip As Registratura_obTip, dbo.Registratura.Fisier As Registratura_Fisier, dbo.Registratura.Culoare As Registratura_Culoare FROM dbo.Registratura', 'Registratura.Id');
+ (8000, 'Registratura', 'Select dbo.Registratura.Id As Registratura_Id, dbo.Registratura.Denumire As Registratura_Denumire, dbo.Registratura.obData As Registratura_obData, dbo.Registratura.obSimb As Registratura_obSimb, dbo.Registratura.obIcon As Registratura_obIcon, dbo.Registratura.obTip As Registratura_obTip, dbo.Registratura.Fisier As Registratura_Fisier, dbo.Registratura.Culoare As Registratura_Culoare FROM dbo.Registratura', 'Registratura.Id');
 -- The register's folder with the invoices' list (its filter gives new rows their type).
 INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName) VALUES
  (8002, 1, 8002, 1, 'Registratura', 'Folder', 'Folder', 0, '', '', true, ''),
@@ -61,7 +61,7 @@ ON CONFLICT (Id) DO NOTHING;
 -- description (memo box) and the owner picked from the users' list, which writes the owner's Id and
 -- name into the row.
 INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
- (8001, 'UtilizatoriLista', 'SELECT dbo.Users.Id As Users_Id, dbo.Users.username As Users_username, dbo.Users.NumePrenume As Users_NumePrenume FROM dbo.Users', 'Users.Id');
+ (8001, 'UtilizatoriLista', 'Select dbo.Users.Id As Users_Id, dbo.Users.username As Users_username, dbo.Users.NumePrenume As Users_NumePrenume FROM dbo.Users', 'Users.Id');
 INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
     asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,
     cmObligatoriu, cmConstr_1, cmConstr_2, cmConstr_3, cmModImput, cmCodImput, cmStrImput, cmValoarePredefinita,

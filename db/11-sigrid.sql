@@ -19,12 +19,12 @@ INSERT INTO _Stari (Id, Denumire, IdConcept, Pozitie, ico) VALUES
  (11000, 'Activ', 11000, 1, 'Folder'), (11001, 'Incetat', 11000, 2, 'Folder');
 
 INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
- (500529, 'Concepte', 'SELECT dbo._Concepte.Id As _Concepte_Id, dbo._Concepte.Denumire As _Concepte_Denumire, dbo._Concepte.Tabel As _Concepte_Tabel FROM dbo._Concepte', '_Concepte.Id'),
- (500530, 'StariConcepte', 'SELECT dbo._Stari.Id As _Stari_Id, dbo._Stari.Denumire As _Stari_Denumire, dbo._Stari.IdConcept As _Stari_IdConcept, dbo._Stari.Pozitie As _Stari_Pozitie, dbo._Stari.ico As _Stari_ico FROM dbo._Stari', '_Stari.Id'),
- (509364, 'SigOP', 'SELECT dbo.SigOP.Id As SigOP_Id, dbo.SigOP.fec As SigOP_fec, dbo.SigOP.seriePlata As SigOP_seriePlata, dbo.SigOP.numePlata As SigOP_numePlata, dbo.SigOP.numeNotaContabila As SigOP_numeNotaContabila, dbo.SigOP.valoare As SigOP_valoare, dbo.SigOP.OP As SigOP_OP, dbo.SigOP.contBancar As SigOP_contBancar FROM dbo.SigOP', 'SigOP.Id'),
- (11001, 'SigLucrari', 'SELECT dbo.SigLucrari.Id As SigLucrari_Id, dbo.SigLucrari.cod As SigLucrari_cod, dbo.SigLucrari.res As SigLucrari_res FROM dbo.SigLucrari', 'SigLucrari.Id'),
- (11002, 'SigPartener', 'SELECT dbo.SigPartener.Id As SigPartener_Id, dbo.SigPartener.res As SigPartener_res, dbo.SigPartener.tip As SigPartener_tip FROM dbo.SigPartener', 'SigPartener.Id'),
- (11003, 'SigFacturaVanzare', 'SELECT dbo.SigFacturaVanzare.Id As SigFacturaVanzare_Id, dbo.SigFacturaVanzare.cod As SigFacturaVanzare_cod, dbo.SigFacturaVanzare.denumire As SigFacturaVanzare_denumire, dbo.SigFacturaVanzare.data As SigFacturaVanzare_data, dbo.SigFacturaVanzare.client As SigFacturaVanzare_client, dbo.SigFacturaVanzare.valoare As SigFacturaVanzare_valoare, dbo.SigFacturaVanzare.entref As SigFacturaVanzare_entref FROM dbo.SigFacturaVanzare', 'SigFacturaVanzare.Id');
+ (500529, 'Concepte', 'Select dbo._Concepte.Id As _Concepte_Id, dbo._Concepte.Denumire As _Concepte_Denumire, dbo._Concepte.Tabel As _Concepte_Tabel FROM dbo._Concepte', '_Concepte.Id'),
+ (500530, 'StariConcepte', 'Select dbo._Stari.Id As _Stari_Id, dbo._Stari.Denumire As _Stari_Denumire, dbo._Stari.IdConcept As _Stari_IdConcept, dbo._Stari.Pozitie As _Stari_Pozitie, dbo._Stari.ico As _Stari_ico FROM dbo._Stari', '_Stari.Id'),
+ (509364, 'SigOP', 'Select dbo.SigOP.Id As SigOP_Id, dbo.SigOP.fec As SigOP_fec, dbo.SigOP.seriePlata As SigOP_seriePlata, dbo.SigOP.numePlata As SigOP_numePlata, dbo.SigOP.numeNotaContabila As SigOP_numeNotaContabila, dbo.SigOP.valoare As SigOP_valoare, dbo.SigOP.OP As SigOP_OP, dbo.SigOP.contBancar As SigOP_contBancar FROM dbo.SigOP', 'SigOP.Id'),
+ (11001, 'SigLucrari', 'Select dbo.SigLucrari.Id As SigLucrari_Id, dbo.SigLucrari.cod As SigLucrari_cod, dbo.SigLucrari.res As SigLucrari_res FROM dbo.SigLucrari', 'SigLucrari.Id'),
+ (11002, 'SigPartener', 'Select dbo.SigPartener.Id As SigPartener_Id, dbo.SigPartener.res As SigPartener_res, dbo.SigPartener.tip As SigPartener_tip FROM dbo.SigPartener', 'SigPartener.Id'),
+ (11003, 'SigFacturaVanzare', 'Select dbo.SigFacturaVanzare.Id As SigFacturaVanzare_Id, dbo.SigFacturaVanzare.cod As SigFacturaVanzare_cod, dbo.SigFacturaVanzare.denumire As SigFacturaVanzare_denumire, dbo.SigFacturaVanzare.data As SigFacturaVanzare_data, dbo.SigFacturaVanzare.client As SigFacturaVanzare_client, dbo.SigFacturaVanzare.valoare As SigFacturaVanzare_valoare, dbo.SigFacturaVanzare.entref As SigFacturaVanzare_entref FROM dbo.SigFacturaVanzare', 'SigFacturaVanzare.Id');
 
 INSERT INTO _Noduri (Id, Idp, IndexNod, LevelNod, Denumire, icon, icoNodSelectat, codSQL, ispWhere, Acces, tipFolder, MethodName) VALUES
  (11000, 1, 11, 1, 'Lucrari SIGRID', 'Folder', 'Folder', 11001, '', '', false, ''),

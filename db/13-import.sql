@@ -27,10 +27,10 @@ INSERT INTO xCasaAS (Id, Simbol, Denumire) VALUES
 ON CONFLICT (Id) DO NOTHING;
 
 INSERT INTO _Interogari (Id, Denumire, Valoare, PK) VALUES
- (3886, 'COR', 'SELECT dbo.xCOR.Id As xCOR_Id, dbo.xCOR.Simbol As xCOR_Simbol, dbo.xCOR.Denumire As xCOR_Denumire FROM dbo.xCOR', 'xCOR.Id'),
- (4199, 'CAEN', 'SELECT dbo.xCAENTR.Id As xCAEN_Id, dbo.xCAENTR.Cod As xCAEN_Simbol, dbo.xCAENTR.Denumire As xCAEN_Denumire FROM dbo.xCAENTR', 'xCAENTR.Id'),
- (649856, 'Documente', 'SELECT dbo.Documente.Id As Documente_Id, dbo.Documente.Denumire As Documente_Denumire, dbo.Documente.DataDoc As Documente_DataDoc, dbo.Documente.idStare As Documente_idStare, dbo.Documente.Scadent As Documente_Scadent, dbo.Documente.ZileScadent As Documente_ZileScadent, dbo.Documente.IdPartener As Documente_IdPartener, dbo.Documente.IdDepartament As Documente_IdDepartament, dbo._Stari.Pozitie As _Stari_Pozitie, dbo._Stari.Denumire As _Stari_Denumire, dbo._Icons.icoimage As _Stari_icoimage FROM dbo.Documente LEFT OUTER JOIN dbo._Stari ON dbo._Stari.Id = dbo.Documente.idStare LEFT OUTER JOIN dbo._Icons ON dbo._Icons.ico = dbo._Stari.ico', 'Documente.Id'),
- (649984, 'DocAtasate', 'SELECT dbo.DocAtasate.Id As DocAtasate_Id, dbo.DocAtasate.codDoc As DocAtasate_codDoc, dbo.DocAtasate.FileName As DocAtasate_FileName, dbo.DocAtasate.Data As DocAtasate_Data FROM dbo.DocAtasate', 'DocAtasate.Id')
+ (3886, 'COR', 'Select dbo.xCOR.Id As xCOR_Id, dbo.xCOR.Simbol As xCOR_Simbol, dbo.xCOR.Denumire As xCOR_Denumire FROM dbo.xCOR', 'xCOR.Id'),
+ (4199, 'CAEN', 'Select dbo.xCAENTR.Id As xCAEN_Id, dbo.xCAENTR.Cod As xCAEN_Simbol, dbo.xCAENTR.Denumire As xCAEN_Denumire FROM dbo.xCAENTR', 'xCAENTR.Id'),
+ (649856, 'Documente', 'Select dbo.Documente.Id As Documente_Id, dbo.Documente.Denumire As Documente_Denumire, dbo.Documente.DataDoc As Documente_DataDoc, dbo.Documente.idStare As Documente_idStare, dbo.Documente.Scadent As Documente_Scadent, dbo.Documente.ZileScadent As Documente_ZileScadent, dbo.Documente.IdPartener As Documente_IdPartener, dbo.Documente.IdDepartament As Documente_IdDepartament, dbo._Stari.Pozitie As _Stari_Pozitie, dbo._Stari.Denumire As _Stari_Denumire, dbo._Icons.icoimage As _Stari_icoimage FROM dbo.Documente LEFT OUTER JOIN dbo._Stari ON dbo._Stari.Id = dbo.Documente.idStare LEFT OUTER JOIN dbo._Icons ON dbo._Icons.ico = dbo._Stari.ico', 'Documente.Id'),
+ (649984, 'DocAtasate', 'Select dbo.DocAtasate.Id As DocAtasate_Id, dbo.DocAtasate.codDoc As DocAtasate_codDoc, dbo.DocAtasate.FileName As DocAtasate_FileName, dbo.DocAtasate.Data As DocAtasate_Data FROM dbo.DocAtasate', 'DocAtasate.Id')
 ON CONFLICT (Id) DO NOTHING;
 
 -- The document register with its attachments below, the column-mapping import and the register's

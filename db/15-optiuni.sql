@@ -6,18 +6,18 @@
 -- and states' queries 500529/500530 are db/11-sigrid.sql's).
 
 INSERT INTO _Interogari (Id, Denumire, Valoare, PK, IdTip) VALUES
- (4, 'Interogari', 'SELECT dbo._Interogari.Id As _Interogari_Id, dbo._Interogari.Denumire As _Interogari_Denumire, dbo._Interogari.IdTip As _Interogari_IdTip, dbo._Interogari.TipCompanie As _Interogari_TipCompanie FROM dbo._Interogari', '_Interogari.Id', NULL),
- (5, 'FieldProp', 'SELECT dbo._FieldProp.Id As _FieldProp_Id, dbo._FieldProp.ParentName As _FieldProp_ParentName, dbo._FieldProp.IdInterogare As _FieldProp_IdInterogare, dbo._FieldProp.colName As _FieldProp_colName, dbo._FieldProp.asLabelText As _FieldProp_asLabelText, dbo._FieldProp.asVizibil As _FieldProp_asVizibil, dbo._FieldProp.asPozitie As _FieldProp_asPozitie FROM dbo._FieldProp', '_FieldProp.Id', NULL),
- (148549, 'Users', 'SELECT dbo.Users.Id As Users_Id, dbo.Users.username As Users_username, dbo.Users.pass As Users_pass, dbo.Users.NumePrenume As Users_NumePrenume, dbo.Users.IdRol As Users_IdRol, dbo.Users.activ As Users_activ FROM dbo.Users', 'Users.Id', NULL),
- (150381, 'UserRol', 'SELECT dbo.UserRol.Id As UserRol_Id, dbo.UserRol.Denumire As UserRol_Denumire FROM dbo.UserRol', 'UserRol.Id', NULL),
- (150382, 'UserRolKey', 'SELECT dbo.UserRolKey.Id As UserRolKey_Id, dbo.UserRolKey.IdRol As UserRolKey_IdRol, dbo.UserRolKey.IdScop As UserRolKey_IdScop, dbo.UserRolKey.UserView As UserRolKey_UserView, dbo.UserRolKey.UserAdd As UserRolKey_UserAdd, dbo.UserRolKey.UserUp As UserRolKey_UserUp, dbo.UserRolKey.UserDel As UserRolKey_UserDel FROM dbo.UserRolKey', 'UserRolKey.Id', NULL),
- (150746, 'OpApp', 'SELECT dbo._OpApp.Id As _OpApp_Id, dbo._OpApp.Valoare As _OpApp_Valoare, dbo._OpApp.Explicatii As _OpApp_Explicatii, dbo._OpApp.Visible As _OpApp_Visible FROM dbo._OpApp', '_OpApp.Id', NULL),
- (500531, 'ProceseConcepte', 'SELECT dbo._Procese.Id As _Procese_Id, dbo._Procese.Denumire As _Procese_Denumire, dbo._Procese.IdConcept As _Procese_IdConcept, dbo._Procese.IdStareFinal As _Procese_IdStareFinal, dbo._Procese.MethodName As _Procese_MethodName, dbo._Procese.ico As _Procese_ico FROM dbo._Procese', '_Procese.Id', NULL),
- (501250, 'ListaIcons', 'SELECT dbo._Icons.Id As _Icons_Id, dbo._Icons.ico As _Icons_Ico FROM dbo._Icons', '_Icons.Id', NULL),
- (501251, 'ListaAcces', 'SELECT dbo.UserRol.Id As UserRol_Id, dbo.UserRol.Denumire As UserRol_Denumire FROM dbo.UserRol', 'UserRol.Id', NULL),
+ (4, 'Interogari', 'Select dbo._Interogari.Id As _Interogari_Id, dbo._Interogari.Denumire As _Interogari_Denumire, dbo._Interogari.IdTip As _Interogari_IdTip, dbo._Interogari.TipCompanie As _Interogari_TipCompanie FROM dbo._Interogari', '_Interogari.Id', NULL),
+ (5, 'FieldProp', 'Select dbo._FieldProp.Id As _FieldProp_Id, dbo._FieldProp.ParentName As _FieldProp_ParentName, dbo._FieldProp.IdInterogare As _FieldProp_IdInterogare, dbo._FieldProp.colName As _FieldProp_colName, dbo._FieldProp.asLabelText As _FieldProp_asLabelText, dbo._FieldProp.asVizibil As _FieldProp_asVizibil, dbo._FieldProp.asPozitie As _FieldProp_asPozitie FROM dbo._FieldProp', '_FieldProp.Id', NULL),
+ (148549, 'Users', 'Select dbo.Users.Id As Users_Id, dbo.Users.username As Users_username, dbo.Users.pass As Users_pass, dbo.Users.NumePrenume As Users_NumePrenume, dbo.Users.IdRol As Users_IdRol, dbo.Users.activ As Users_activ FROM dbo.Users', 'Users.Id', NULL),
+ (150381, 'UserRol', 'Select dbo.UserRol.Id As UserRol_Id, dbo.UserRol.Denumire As UserRol_Denumire FROM dbo.UserRol', 'UserRol.Id', NULL),
+ (150382, 'UserRolKey', 'Select dbo.UserRolKey.Id As UserRolKey_Id, dbo.UserRolKey.IdRol As UserRolKey_IdRol, dbo.UserRolKey.IdScop As UserRolKey_IdScop, dbo.UserRolKey.UserView As UserRolKey_UserView, dbo.UserRolKey.UserAdd As UserRolKey_UserAdd, dbo.UserRolKey.UserUp As UserRolKey_UserUp, dbo.UserRolKey.UserDel As UserRolKey_UserDel FROM dbo.UserRolKey', 'UserRolKey.Id', NULL),
+ (150746, 'OpApp', 'Select dbo._OpApp.Id As _OpApp_Id, dbo._OpApp.Valoare As _OpApp_Valoare, dbo._OpApp.Explicatii As _OpApp_Explicatii, dbo._OpApp.Visible As _OpApp_Visible FROM dbo._OpApp', '_OpApp.Id', NULL),
+ (500531, 'ProceseConcepte', 'Select dbo._Procese.Id As _Procese_Id, dbo._Procese.Denumire As _Procese_Denumire, dbo._Procese.IdConcept As _Procese_IdConcept, dbo._Procese.IdStareFinal As _Procese_IdStareFinal, dbo._Procese.MethodName As _Procese_MethodName, dbo._Procese.ico As _Procese_ico FROM dbo._Procese', '_Procese.Id', NULL),
+ (501250, 'ListaIcons', 'Select dbo._Icons.Id As _Icons_Id, dbo._Icons.ico As _Icons_Ico FROM dbo._Icons', '_Icons.Id', NULL),
+ (501251, 'ListaAcces', 'Select dbo.UserRol.Id As UserRol_Id, dbo.UserRol.Denumire As UserRol_Denumire FROM dbo.UserRol', 'UserRol.Id', NULL),
  -- Annex lists (IdTip 32) shown in the options window's "Liste" page.
- (15000, 'Tipuri', 'SELECT dbo._Tipuri.Id As _Tipuri_Id, dbo._Tipuri.Obiect As _Tipuri_Obiect, dbo._Tipuri.Tip As _Tipuri_Tip, dbo._Tipuri.Denumire As _Tipuri_Denumire, dbo._Tipuri.Pozitie As _Tipuri_Pozitie FROM dbo._Tipuri', '_Tipuri.Id', 32),
- (15001, 'Departamente', 'SELECT dbo.Departamente.Id As Departamente_Id, dbo.Departamente.Denumire As Departamente_Denumire, dbo.Departamente.Grup As Departamente_Grup FROM dbo.Departamente', 'Departamente.Id', 32)
+ (15000, 'Tipuri', 'Select dbo._Tipuri.Id As _Tipuri_Id, dbo._Tipuri.Obiect As _Tipuri_Obiect, dbo._Tipuri.Tip As _Tipuri_Tip, dbo._Tipuri.Denumire As _Tipuri_Denumire, dbo._Tipuri.Pozitie As _Tipuri_Pozitie FROM dbo._Tipuri', '_Tipuri.Id', 32),
+ (15001, 'Departamente', 'Select dbo.Departamente.Id As Departamente_Id, dbo.Departamente.Denumire As Departamente_Denumire, dbo.Departamente.Grup As Departamente_Grup FROM dbo.Departamente', 'Departamente.Id', 32)
 ON CONFLICT (Id) DO NOTHING;
 
 INSERT INTO _Tipuri (Id, Obiect, Tip, Denumire, Pozitie) VALUES (15000, 'Interogari', 'Liste', 'Liste anexe', 32);

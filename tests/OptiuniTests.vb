@@ -364,6 +364,31 @@ Public Class OptiuniTests
             Dim mesaje = Dialoguri.Raspunde(Sub() Apasa(frm, "btnDeleteNod_Click"))
             Assert.Contains(mesaje, Function(m) m.Contains("fișierele"))
             Assert.NotNull(RandNod(folder.Name))
+            ' Access: a folder inside with two roles picked in its editor; a file added under it
+            ' takes them, kept under its own Id.
+            Apasa(frm, "btnAddFolder_Click")
+            Dim restrans = trv.SelectedNode
+            CuDialog(Of torvaTia.frmNod)(
+                Sub() frm.GetType().GetMethod("trvCALLARO_MouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).
+                    Invoke(frm, {trv, New MouseEventArgs(MouseButtons.Middle, 1, 10, 10, 0)}),
+                Sub(d)
+                    d.txtAcces.Text = "Admin Pontator"
+                    Apasa(d, "btnOK_Click")
+                End Sub)
+            Apasa(frm, "btnAddFisier_Click")
+            Dim mostenit = trv.SelectedNode.Name
+            Assert.Equal("Admin Pontator", New torvaTia.isCriptare("").GetData(RandNod(mostenit)("Acces"), mostenit))
+            ' The tree of a user of another role: the nodes left with no role (the first file was
+            ' saved from its editor so) show, the folder with roles and its file do not; no message.
+            ISS.idUser = ISS.dtUsers.Select("username='admin'")(0)("Id")
+            ISS.RolName = "Operator"
+            Assert.Empty(Dialoguri.Raspunde(Sub() frm.GetType().GetMethod("RefreshTree", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)))
+            Assert.NotEmpty(trv.Nodes.Find(fisier.Name, True))
+            Assert.Empty(trv.Nodes.Find(restrans.Name, True))
+            ' A user of one of its roles sees the file.
+            ISS.RolName = "Pontator"
+            Assert.Empty(Dialoguri.Raspunde(Sub() frm.GetType().GetMethod("RefreshTree", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)))
+            Assert.NotEmpty(trv.Nodes.Find(mostenit, True))
         Finally
             If frm IsNot Nothing Then frm.Dispose()
             Threading.Thread.CurrentThread.CurrentCulture = cultura
@@ -429,6 +454,8 @@ Public Class OptiuniTests
                 CuDialog(Of torvaTia.frmTabelPivot)(
                     Sub() Apasa(f, "btnTabPiv_Click"),
                     Sub(p)
+                        ' Just the query's columns.
+                        Assert.Equal({"Departamente.Id", "Departamente.Denumire", "Departamente.Grup"}, p.lstVertical.Items.Cast(Of String))
                         p.rbtAVERAGE.Checked = True
                         p.lstVertical.SelectedItem = "Departamente.Denumire"
                         p.lstOrizontal.SelectedItem = "Departamente.Grup"
@@ -464,6 +491,14 @@ Public Class OptiuniTests
         Try
             Using f As New torvaTia.frmNod(nod, dtBTN)
                 f.Show()
+                ' OK with no row picked takes the row shown first, as under Windows Forms.
+                Dim primul As String = Nothing
+                CuDialog(Of torvaTia.frmAddFromList)(Sub() f.btnAcces.PerformClick(),
+                    Sub(d)
+                        primul = CStr(d.icgLista.Grid.Rows(0).Cells("UserRol_Denumire").Value)
+                        d.btnOK.PerformClick()
+                    End Sub)
+                Assert.Equal(primul, f.txtAcces.Text)
                 ' The query picker and the role picker list the names: the row clicked is the one taken.
                 CuDialog(Of torvaTia.frmAddFromList)(Sub() f.btnInterogare.PerformClick(), Sub(d) Alege(d, "_Interogari_Denumire", "Departamente"))
                 Assert.Equal("Departamente", f.txtSQLDenInterogare.Text)
@@ -602,7 +637,9 @@ Public Class OptiuniTests
                 Assert.Empty(mesaje)
                 Dim nou = ist.GetDataRow("SELECT * FROM _Interogari WHERE Denumire = 'Departamente T15'")
                 Assert.Equal("Departamente T15", nou("Denumire"))
-                Assert.Equal("SELECT dbo.Departamente.Id AS Departamente_Id, dbo.Departamente.Denumire AS Departamente_Denumire" & vbCrLf & "FROM dbo.Departamente", CStr(nou("Valoare")))
+                ' In the form the program reads (the node editor's pivot lists, the column names).
+                Assert.Equal("Select dbo.Departamente.Id As Departamente_Id, dbo.Departamente.Denumire As Departamente_Denumire FROM dbo.Departamente", CStr(nou("Valoare")))
+                Assert.Equal({"Departamente_Id", "Departamente_Denumire"}, New torvaTia.isInterog(CInt(nou("Id"))).ispColumnNames)
                 Assert.Equal("Departamente.Id", nou("PK"))
                 Assert.Equal(2, New torvaTia.isInterog(CInt(nou("Id"))).ispDataTable.Columns.Count)
                 f.tabSQLBuilder.TabPages.Remove(f.tabSQLBuilder.SelectedTab)
@@ -630,7 +667,7 @@ Public Class OptiuniTests
                     Sub() Apasa(f, "btnCkInterogari_Click"),
                     Sub(d)
                         Assert.Equal("Departamente.Id", d.txtPK.Text)
-                        d.txtSQL.Text = d.txtSQL.Text.Replace("AS Departamente_Denumire", "AS Departamente_Denumire, dbo.Departamente.Grup AS Departamente_Grup")
+                        d.txtSQL.Text = d.txtSQL.Text.Replace("As Departamente_Denumire", "As Departamente_Denumire, dbo.Departamente.Grup As Departamente_Grup")
                         d.DialogResult = DialogResult.OK
                     End Sub)
                 Dim editat = New torvaTia.isInterog(CInt(nou("Id")))

@@ -61,6 +61,10 @@ Public Module Pornire
         ISS.ServerNameSIGRID = ISS.ServerName
         ISS.DataBaseNameSIGRID = "SIGRID"
         ISS.DataBaseName = "CALLARO"
+        ' The data folder (backups, declarations, import projects) under the tests' own HOME (tests/run),
+        ' not the user's.
+        ISS.FolderGarneTo_Date = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "GarneTo-Date")
+        Directory.CreateDirectory(Path.Combine(ISS.FolderGarneTo_Date, "SQL_CALLARO"))
         Dialoguri.PornestePaza()
         If Not New CALLARO.CALLARO_PUB.isComune().IniAppShared() Then Throw New InvalidOperationException("IniAppShared")
         ' The user frmLogin lets in (LoginApp's OK branch).

@@ -277,11 +277,10 @@ Partial Public Class frmMain
     ''' open to every user, and otherwise the user's role name must appear in the list.
     ''' </summary>
     Private Function AreDrepturiNod(ByVal drNodUL As DataRow) As Boolean
-        Dim acces As String = If(IsDBNull(drNodUL.Item("Acces")), "", drNodUL.Item("Acces"))
-
         ' The isCriptare object is built from the node's own Id. Its GetData result is split on
         ' spaces into role names.
-        Dim rolAcces() As String = New torvaTia.isCriptare(drNodUL("Id")).GetData(acces).ToString.Split(" "c)
+        Dim acces As String = New torvaTia.isCriptare(drNodUL("Id")).GetData(drNodUL.Item("Acces")).ToString
+        Dim rolAcces() As String = acces.Split(" "c)
 
         Select Case True
             Case ISS.idUser = -1 '//pt user de impplementare
@@ -386,7 +385,8 @@ Partial Public Class frmMain
 
         dr("codSQL") = 0
         dr("ispWhere") = ""
-        dr("Acces") = nodCrr.Tag(0)("Acces")
+        Dim cript As New torvaTia.isCriptare("")
+        dr("Acces") = cript.SetData(cript.GetData(nodCrr.Tag(0)("Acces"), nodCrr.Name), dr("Id"))
         dr("tipFolder") = tipFolder
 
         dtNoduri.Rows.Add(dr)

@@ -512,13 +512,22 @@ Partial Public Class isGrid
 
 
     End Sub
+    ' The top-left cell shown, as Windows Forms gives it; Mono's DataGridView never fills
+    ' FirstDisplayedCell, so there it is the first visible cell of the first row shown.
+    Private Function PrimaCelulaAfisata() As DataGridViewCell
+        If Not IsNothing(Grid.FirstDisplayedCell) Then Return Grid.FirstDisplayedCell
+        Dim col As DataGridViewColumn = Grid.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).FirstOrDefault
+        If IsNothing(col) OrElse Grid.Rows.Count = 0 Then Return Nothing
+        Return Grid.Rows(Math.Min(Math.Max(Grid.FirstDisplayedScrollingRowIndex, 0), Grid.Rows.Count - 1)).Cells(col.Index)
+    End Function
+
     Public Sub ResetCurrentCell(ByVal setare As Boolean)
         If Grid.RowCount = 0 Then Exit Sub
         ' True remembers a row index and False restores it. A value of -1 means nothing is
         ' remembered.
         If setare Then
-            If IsNothing(Grid.CurrentCell) AndAlso Not IsNothing(Grid.FirstDisplayedCell) Then
-                Grid.CurrentCell = Grid.FirstDisplayedCell
+            If IsNothing(Grid.CurrentCell) AndAlso Not IsNothing(PrimaCelulaAfisata) Then
+                Grid.CurrentCell = PrimaCelulaAfisata
                 crrRowIndex = Grid.CurrentCell.RowIndex
             Else
                 crrRowIndex = 0
@@ -530,8 +539,8 @@ Partial Public Class isGrid
                 If crrRowIndex > Grid.Rows.Count - 1 Then
                     crrRowIndex = Grid.Rows.Count - 1
                 End If
-                If Not IsNothing(Grid.FirstDisplayedCell) Then
-                    crrColumnIndex = Grid.FirstDisplayedCell.ColumnIndex
+                If Not IsNothing(PrimaCelulaAfisata) Then
+                    crrColumnIndex = PrimaCelulaAfisata.ColumnIndex
                     Grid.CurrentCell = Grid.Rows(crrRowIndex).Cells(crrColumnIndex)
                     Grid.CurrentRow.Selected = True
                     ' The index is reset so the same position is restored only once.

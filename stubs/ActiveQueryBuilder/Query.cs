@@ -129,7 +129,7 @@ namespace ActiveDatabaseSoftware.ActiveQueryBuilder
         {
             first.QueryColumnList.Items.Clear();
             DataSources.Clear();
-            head = "SELECT"; mid = from = tail = "";
+            head = "Select"; mid = from = tail = "";
             IsSelect = true;
         }
 
@@ -153,13 +153,14 @@ namespace ActiveDatabaseSoftware.ActiveQueryBuilder
             return item;
         }
 
-        /// <summary>The SQL text from the parts, with each item as "expression AS alias".</summary>
+        /// <summary>The SQL text from the parts on one line, in the form the program reads: "Select expression As alias, ... FROM ...".</summary>
         internal string Build()
         {
             var items = first.QueryColumnList.Items.Select(i =>
-                i.AliasString.Length == 0 ? i.ExpressionString : i.ExpressionString + " AS " + MSSQLSyntaxProvider.QuoteIfNeeded(i.AliasString));
+                i.AliasString.Length == 0 ? i.ExpressionString : i.ExpressionString + " As " + MSSQLSyntaxProvider.QuoteIfNeeded(i.AliasString));
             string list = string.Join(", ", items);
-            return string.Join("\r\n", new[] { head + " " + (list.Length == 0 ? "*" : list), mid, from, tail }.Where(p => p.Length > 0));
+            string select = new Regex("SELECT", RegexOptions.IgnoreCase).Replace(head, "Select", 1);
+            return string.Join(" ", new[] { select + " " + (list.Length == 0 ? "*" : list), mid, from, tail }.Where(p => p.Length > 0));
         }
 
         void AddParsedItem(string item)
