@@ -329,15 +329,19 @@ Public Class OptiuniTests
                 Invoke(frm, {trv, New NodeLabelEditEventArgs(fisier, "Departamente")})
             fisier.Text = "Departamente" ' as the tree does when the edit ends
             Assert.Equal("Departamente", RandNod(fisier.Name)("Denumire"))
-            ' A middle click on the file opens its settings (frmNod): a filter, OK.
+            ' A middle click on the selected node opens its settings (frmNod): filled in, OK.
+            Dim setari = Sub(completeaza As Action(Of torvaTia.frmNod))
+                             CuDialog(Of torvaTia.frmNod)(
+                                 Sub() frm.GetType().GetMethod("trvCALLARO_MouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).
+                                     Invoke(frm, {trv, New MouseEventArgs(MouseButtons.Middle, 1, 10, 10, 0)}),
+                                 Sub(d)
+                                     completeaza(d)
+                                     Apasa(d, "btnOK_Click")
+                                 End Sub)
+                         End Sub
+            ' The file's: a filter.
             trv.SelectedNode = fisier
-            CuDialog(Of torvaTia.frmNod)(
-                Sub() frm.GetType().GetMethod("trvCALLARO_MouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).
-                    Invoke(frm, {trv, New MouseEventArgs(MouseButtons.Middle, 1, 10, 10, 0)}),
-                Sub(d)
-                    d.txtWhere.Text = "_Noduri_Id > 0"
-                    Apasa(d, "btnOK_Click")
-                End Sub)
+            setari(Sub(d) d.txtWhere.Text = "_Noduri_Id > 0")
             Assert.Equal("_Noduri_Id > 0", RandNod(fisier.Name)("ispWhere"))
             ' Move the second file up, before the first.
             trv.SelectedNode = alDoilea
@@ -368,13 +372,7 @@ Public Class OptiuniTests
             ' takes them, kept under its own Id.
             Apasa(frm, "btnAddFolder_Click")
             Dim restrans = trv.SelectedNode
-            CuDialog(Of torvaTia.frmNod)(
-                Sub() frm.GetType().GetMethod("trvCALLARO_MouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).
-                    Invoke(frm, {trv, New MouseEventArgs(MouseButtons.Middle, 1, 10, 10, 0)}),
-                Sub(d)
-                    d.txtAcces.Text = "Admin Pontator"
-                    Apasa(d, "btnOK_Click")
-                End Sub)
+            setari(Sub(d) d.txtAcces.Text = "Admin Pontator")
             Apasa(frm, "btnAddFisier_Click")
             Dim mostenit = trv.SelectedNode.Name
             Assert.Equal("Admin Pontator", New torvaTia.isCriptare("").GetData(RandNod(mostenit)("Acces"), mostenit))
@@ -382,12 +380,13 @@ Public Class OptiuniTests
             ' saved from its editor so) show, the folder with roles and its file do not; no message.
             ISS.idUser = ISS.dtUsers.Select("username='admin'")(0)("Id")
             ISS.RolName = "Operator"
-            Assert.Empty(Dialoguri.Raspunde(Sub() frm.GetType().GetMethod("RefreshTree", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)))
+            Dim arboreNou = Function() Dialoguri.Raspunde(Sub() frm.GetType().GetMethod("RefreshTree", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing))
+            Assert.Empty(arboreNou())
             Assert.NotEmpty(trv.Nodes.Find(fisier.Name, True))
             Assert.Empty(trv.Nodes.Find(restrans.Name, True))
             ' A user of one of its roles sees the file.
             ISS.RolName = "Pontator"
-            Assert.Empty(Dialoguri.Raspunde(Sub() frm.GetType().GetMethod("RefreshTree", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)))
+            Assert.Empty(arboreNou())
             Assert.NotEmpty(trv.Nodes.Find(mostenit, True))
         Finally
             If frm IsNot Nothing Then frm.Dispose()

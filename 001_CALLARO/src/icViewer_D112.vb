@@ -65,6 +65,9 @@ Public Class icViewer_D112
             ist.FastingGrid(cg, True)
             SetGrid(cg)
             pan2.Controls.Add(cg)
+            ' Mono binds a grid added to a hidden panel only once it is shown (Windows Forms when it is
+            ' added); filtrareGriduri reads its rows before pan2 is shown.
+            cg.BindingContext = pan2.BindingContext
             Dim pht As New Panel
             pht.Height = 28
             pan2.Controls.Add(pht)

@@ -513,9 +513,9 @@ Partial Public Class isGrid
 
     End Sub
     ' The top-left cell shown, as Windows Forms gives it; Mono's DataGridView never fills
-    ' FirstDisplayedCell, so there it is the first visible cell of the first row shown.
+    ' FirstDisplayedCell, so under Mono it is the first visible cell of the first row shown.
     Private Function PrimaCelulaAfisata() As DataGridViewCell
-        If Not IsNothing(Grid.FirstDisplayedCell) Then Return Grid.FirstDisplayedCell
+        If Not IsNothing(Grid.FirstDisplayedCell) OrElse Environment.OSVersion.Platform <> PlatformID.Unix Then Return Grid.FirstDisplayedCell
         Dim col As DataGridViewColumn = Grid.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).FirstOrDefault
         If IsNothing(col) OrElse Grid.Rows.Count = 0 Then Return Nothing
         Return Grid.Rows(Math.Min(Math.Max(Grid.FirstDisplayedScrollingRowIndex, 0), Grid.Rows.Count - 1)).Cells(col.Index)
