@@ -523,11 +523,12 @@ Partial Public Class isGrid
 
     Public Sub ResetCurrentCell(ByVal setare As Boolean)
         If Grid.RowCount = 0 Then Exit Sub
+        Dim prima As DataGridViewCell = PrimaCelulaAfisata()
         ' True remembers a row index and False restores it. A value of -1 means nothing is
         ' remembered.
         If setare Then
-            If IsNothing(Grid.CurrentCell) AndAlso Not IsNothing(PrimaCelulaAfisata) Then
-                Grid.CurrentCell = PrimaCelulaAfisata
+            If IsNothing(Grid.CurrentCell) AndAlso Not IsNothing(prima) Then
+                Grid.CurrentCell = prima
                 crrRowIndex = Grid.CurrentCell.RowIndex
             Else
                 crrRowIndex = 0
@@ -539,8 +540,8 @@ Partial Public Class isGrid
                 If crrRowIndex > Grid.Rows.Count - 1 Then
                     crrRowIndex = Grid.Rows.Count - 1
                 End If
-                If Not IsNothing(PrimaCelulaAfisata) Then
-                    crrColumnIndex = PrimaCelulaAfisata.ColumnIndex
+                If Not IsNothing(prima) Then
+                    crrColumnIndex = prima.ColumnIndex
                     Grid.CurrentCell = Grid.Rows(crrRowIndex).Cells(crrColumnIndex)
                     Grid.CurrentRow.Selected = True
                     ' The index is reset so the same position is restored only once.
