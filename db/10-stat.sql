@@ -4,7 +4,7 @@
 
 -- Nomenclatures the contracts query joins (occupation code, insured type).
 CREATE TABLE xCOR (Id int PRIMARY KEY, Simbol varchar(20), Denumire varchar(300));
-CREATE TABLE xTipAsigurat (Id int PRIMARY KEY, Cod int, Denumire varchar(300));
+CREATE TABLE xTipAsigurat (Id int PRIMARY KEY, Cod varchar(20), Denumire varchar(300));
 -- Types of other incomes/deductions (IdTip 150..155) and their history of bonuses per month.
 CREATE TABLE xSalTipAlteVenituri (Id int PRIMARY KEY, IdTip int, Denumire varchar(200));
 CREATE TABLE SporIstoric (Id int PRIMARY KEY, IdSalariat int, Data timestamp(3), IdTipSpor int, Valoare numeric(18,2));
@@ -14,7 +14,7 @@ CREATE TABLE SalNotaContabila (Id int PRIMARY KEY, Data timestamp(3), SubNota in
 
 INSERT INTO xCOR (Id, Simbol, Denumire) VALUES
  (1, '251201', 'Programator'), (2, '723302', 'Mecanic utilaj');
-INSERT INTO xTipAsigurat (Id, Cod, Denumire) VALUES (1, 1, 'Asigurat cu contract individual de munca');
+INSERT INTO xTipAsigurat (Id, Cod, Denumire) VALUES (1, 'AB 1', 'Asigurat cu contract individual de munca');
 INSERT INTO xSalTipAlteVenituri (Id, IdTip, Denumire) VALUES
  (150, 150, 'Spor'), (151, 151, 'Prima'), (152, 152, 'Retinere'), (153, 153, 'Penalizare'),
  (154, 154, 'Retinere datorie'), (155, 155, 'Avantaj in natura');

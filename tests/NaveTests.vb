@@ -13,6 +13,7 @@ Public Class NaveTests
     <Fact>
     Public Sub ConfigurareNaveSalveazaMatriceaStarePost()
         Pornire.Porneste()
+        Dim post As DataRow, idPost As Integer
         Using frm As New frmConfigNave
             frm.Show()
             Application.DoEvents()
@@ -24,12 +25,28 @@ Public Class NaveTests
             frm.icgEchipaj.dtGrid.Select("navCatNavPosturi_Id=22")(0)("12") = 3
             frm.icgEchipaj.dtGrid.Select("navCatNavPosturi_Id=23")(0)("13") = 0
             frm.icgEchipaj.btnUpdate.PerformClick()
+            ' A post added since the matrix was filled is saved with the count typed in its row.
+            frm.icgEchipaj.btnAdd.PerformClick()
+            post = frm.icgEchipaj.dtGrid.Rows.Find(frm.icgEchipaj.arrModifRows(0))
+            post("navCatNavPosturi_Post") = "Bucatar"
+            post("12") = 2
+            idPost = post("navCatNavPosturi_Id")
+            frm.icgEchipaj.btnUpdate.PerformClick()
             frm.Close()
         End Using
         Dim link = ist.GetFilledTable("navLinkCatNavStareCatNavPost", "IdCatNavPost IN (22, 23)")
         Assert.Equal(3, CInt(link.Select("IdCatNavStare=12 AND IdCatNavPost=22")(0)("Valoare")))
         ' A zero count is stored as no count: the post is not manned in that state.
         Assert.True(IsDBNull(link.Select("IdCatNavStare=13 AND IdCatNavPost=23")(0)("Valoare")))
+        ' Reopened, the new post shows its count.
+        Using frm As New frmConfigNave
+            frm.Show()
+            Application.DoEvents()
+            frm.icgNaveCat.Grid.CurrentCell = frm.icgNaveCat.Grid.Rows(0).Cells("navCatNav_Denumire")
+            Application.DoEvents()
+            Assert.Equal(2, CInt(frm.icgEchipaj.dtGrid.Select("navCatNavPosturi_Id=" & idPost)(0)("12")))
+            frm.Close()
+        End Using
     End Sub
 
     ''' <summary>frmNavePontaj: a new state of vessel 1 follows its latest one, its manned posts get

@@ -23,19 +23,32 @@ Public Class OptiuniTests
     Public Sub OptiunileArataUtilizatoriiRoluriileSiListeleAnexe()
         Pornire.Porneste()
         ISS.RolName = "Admin"
-        Using f As New CALLARO.frmOpApp(Nothing)
-            f.Show()
-            Dim users = f.icgUsers
-            Assert.NotEmpty(users.Tabel.Select("Users_username='admin'"))
-            Dim anexe = f.icgListeAnexe
-            ' Only the lists of type 32 are listed.
-            Assert.Equal(2, anexe.Tabel.Rows.Count)
-            Dim opApp = f.icgOpApp
-            ' A user who is not implementing sees only the visible options (row 0 is hidden).
-            Assert.Empty(opApp.Tabel.Select("_OpApp_Id=0"))
-            Assert.NotEmpty(opApp.Tabel.Select("_OpApp_Id=1"))
-            f.Close()
-        End Using
+        ' Opened twice: each page's grid shows its add, edit and delete buttons every time, also
+        ' after its first opening, filled before the window shows, stored its look.
+        For i = 1 To 2
+            Using f As New CALLARO.frmOpApp(Nothing)
+                f.Show()
+                For Each icg In {f.icgUsers, f.icgRol, f.icgListeAnexe, f.icgSocietate, f.icgConcepte}
+                    Dim pagina = icg.Parent
+                    While Not TypeOf pagina Is TabPage
+                        pagina = pagina.Parent
+                    End While
+                    CType(pagina.Parent, TabControl).SelectedTab = pagina
+                    Application.DoEvents()
+                    Assert.True(icg.btnAdd.Visible AndAlso icg.btnEdit.Visible AndAlso icg.btnDelete.Visible, icg.Name)
+                Next
+                Dim users = f.icgUsers
+                Assert.NotEmpty(users.Tabel.Select("Users_username='admin'"))
+                Dim anexe = f.icgListeAnexe
+                ' Only the lists of type 32 are listed.
+                Assert.Equal(2, anexe.Tabel.Rows.Count)
+                Dim opApp = f.icgOpApp
+                ' A user who is not implementing sees only the visible options (row 0 is hidden).
+                Assert.Empty(opApp.Tabel.Select("_OpApp_Id=0"))
+                Assert.NotEmpty(opApp.Tabel.Select("_OpApp_Id=1"))
+                f.Close()
+            End Using
+        Next
     End Sub
 
     <Fact>
@@ -75,6 +88,24 @@ Public Class OptiuniTests
         ' A missing backup file is an error, not a restore.
         Assert.NotEqual("ok", ist.RestoreBkUpDB("CALLARO_T15", bak & ".lipsa", ISS.ServerName))
         File.Delete(bak)
+        ' "Bază nouă" under the name of a database that exists leaves it as it is: its data file is
+        ' there (the program's own message), or, for the live database, the server refuses.
+        For Each nume In {"CALLARO_T15", "CALLARO"}
+            Dim numar = Scalar("SELECT COUNT(*) FROM Societati", nume)
+            Dim tip As New Timer With {.Interval = 100}
+            AddHandler tip.Tick,
+                Sub()
+                    For Each f In Application.OpenForms.OfType(Of torvaTia.frmImput).Where(Function(x) x.Modal).ToList()
+                        f.Controls.OfType(Of TextBox).First().Text = nume
+                        CType(f.Controls.Find("btnOK", True)(0), Button).PerformClick()
+                    Next
+                End Sub
+            tip.Start()
+            Dim mesaje = Dialoguri.Raspunde(Sub() ist.AddNewDB(ISS.ServerName, True))
+            tip.Dispose()
+            Assert.Contains(mesaje, Function(m) m.Contains(If(nume = "CALLARO", "other than the existing", "Există deja un fișier")))
+            Assert.Equal(numar, Scalar("SELECT COUNT(*) FROM Societati", nume))
+        Next
     End Sub
 
     ''' <summary>The state frmMain.LoginApp's Yes branch sets (implementation mode).</summary>

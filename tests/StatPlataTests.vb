@@ -143,6 +143,8 @@ Public Class StatPlataTests
                     Assert.Equal(230D, CDec(popa("CalculStatPlata_IPV")))
                     Assert.Equal(2695D, CDec(popa("CalculStatPlata_SalariuNet")))
                     Assert.Equal(101.25D, CDec(popa("CalculStatPlata_sCAM")))
+                    ' The insured type as D112 reads it: its code is the second word (AB 1).
+                    Assert.Equal("1", CStr(popa("CalculStatPlata_codTipAsigurat")).Split(" ")(1))
                     ' Dumitru Elena's contract is exempt from income tax (PlatesteIPV).
                     Assert.Equal(0D, CDec(Linie(id, 3)("CalculStatPlata_IPV")))
                     ' Ionescu's certificate: 5 days, 300 x 75% x 5 = 1125 paid by the employer (the first

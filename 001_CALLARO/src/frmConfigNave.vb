@@ -91,8 +91,17 @@ Public Class frmConfigNave
                 Dim drNewData As DataRow
                 Dim drData() As DataRow
                 drData = dtEchipaj.Select(Filter)
-                ' Takes the row that FillEchipaj created for this pair.
-                drNewData = drData(0)
+                ' Takes the row that FillEchipaj created for this pair; a post added since has none
+                ' yet and gets it here.
+                If drData.Count = 0 Then
+                    drNewData = dtEchipaj.NewRow
+                    drNewData("Id") = ist.GetNewId("StareEchipaj")
+                    drNewData("IdCatNavStare") = IdStare
+                    drNewData("IdCatNavPost") = IdPost
+                    dtEchipaj.Rows.Add(drNewData)
+                Else
+                    drNewData = drData(0)
+                End If
                 drNewData("Valoare") = drEchipaj(IdStare.ToString)
             Next
         Next

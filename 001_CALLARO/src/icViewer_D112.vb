@@ -203,7 +203,7 @@ Public Class icViewer_D112
   Public Sub fillD112Files()
     Dim [of] As New OpenFileDialog
     [of].Multiselect = True
-    [of].Filter = "(*.xml)|*.xml"
+    [of].Filter = "(*.xml)|*.xml;*.XML"
     If [of].ShowDialog = Windows.Forms.DialogResult.Cancel Then Me.Dispose()
     Dim dtAfiss As New DataTable
     dtAfiss.Columns.AddRange({New DataColumn("data"), New DataColumn("xmlName"), New DataColumn("xmlPath")})

@@ -208,8 +208,10 @@ Partial Public Class isGrid
 
         ResetCurrentCell(True)
         SuspentEvent = False
-        ' The row made current by the reload is taken as the grid's current row (IdLinie).
+        ' The row made current by the reload is taken as the grid's current row (IdLinie), and its
+        ' data row as CurrentDataRow (the one before left the table with Clear).
         SetCurrentColumn()
+        CurrentDataRow = If(IsNothing(Grid.CurrentRow) OrElse NumePKint.Contains("#"), Nothing, dtGrid.Rows.Find(Grid.CurrentRow.Cells(NumePKint.Replace(".", "_")).Value))
     End Sub
 
     Private Sub bkw_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bkw.DoWork

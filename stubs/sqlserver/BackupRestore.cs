@@ -1,7 +1,8 @@
 // Stand-in for SQL Server's BACKUP DATABASE and RESTORE DATABASE: a backup file is PostgreSQL's own
 // plain dump (pg_dump) of the database's schema; RESTORE loads such a dump under the name it is given
 // (the dumped schema is renamed), or loads a plain SQL script (the program's template database) into a
-// new schema. Paths are the server's own: backslashes are taken as folder separators.
+// new schema, refused over an existing database of another name unless WITH REPLACE; the files that
+// MOVE names are written. Paths are the server's own: backslashes are taken as folder separators.
 using System.Diagnostics;
 using System.Text.RegularExpressions;
 using Npgsql;
@@ -15,6 +16,8 @@ static class BackupRestore
     static readonly Regex Restore = new(@"^\s*RESTORE\s+DATABASE\s+\[?((?:[^\]]|\]\])+?)\]?\s+FROM\s+DISK\s*=\s*N?'((?:[^']|'')*)'",
         RegexOptions.IgnoreCase | RegexOptions.Singleline);
     static readonly Regex DumpedSchema = new(@"^CREATE SCHEMA (\w+);", RegexOptions.Multiline);
+    static readonly Regex Move = new(@"\bMOVE\s+N?'(?:[^']|'')*'\s+TO\s+N?'((?:[^']|'')*)'", RegexOptions.IgnoreCase);
+    static readonly Regex WithReplace = new(@"\bWITH\b.*\bREPLACE\b", RegexOptions.IgnoreCase | RegexOptions.Singleline);
 
     /// <summary>Runs a BACKUP or RESTORE statement; false when the statement is neither.</summary>
     public static bool TryRun(string sql)
@@ -33,6 +36,11 @@ static class BackupRestore
         if (!File.Exists(path)) throw new Exception($"Cannot open backup device '{m.Groups[2].Value}'. Operating system error 2.");
         string text = File.ReadAllText(path);
         var dumped = DumpedSchema.Match(text);
+        // As SQL Server: a backup of another database (the template is one) is not restored over an
+        // existing database unless WITH REPLACE.
+        if (Exists(target) && !(dumped.Success && dumped.Groups[1].Value == target) && !WithReplace.IsMatch(sql))
+            throw new Exception($"The backup set holds a backup of a database other than the existing '{m.Groups[1].Value}' database.\n" +
+                                "RESTORE DATABASE is terminating abnormally.");
         string script;
         if (!dumped.Success)
             script = $"DROP SCHEMA IF EXISTS \"{target}\" CASCADE;\nCREATE SCHEMA \"{target}\";\n" +
@@ -48,6 +56,14 @@ static class BackupRestore
                      (Exists(source) ? $"ALTER SCHEMA \"{keep}\" RENAME TO \"{source}\";\n" : "");
         }
         Run("psql", "--quiet --no-psqlrc --single-transaction -v ON_ERROR_STOP=1", script);
+        // The data and log files that MOVE names are made, as SQL Server makes them (here they hold
+        // only the database's name: the data stays in PostgreSQL).
+        foreach (Match f in Move.Matches(sql))
+        {
+            string file = FilePath(f.Groups[1].Value);
+            Directory.CreateDirectory(Path.GetDirectoryName(file));
+            File.WriteAllText(file, target + "\n");
+        }
         return true;
     }
 
