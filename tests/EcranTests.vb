@@ -502,16 +502,11 @@ Public Class EcranTests
                 Assert.False(grila.Grid.Columns("Taskuri_Descriere").Visible)
                 ' A column widened is saved at once.
                 grila.Grid.Columns("Taskuri_Task").Width = 137
-            End Using
-            ' The employees' grid finds them by their names as the tasks' grid by title.
-            Using frm As New Form
-                Dim salariati As New isGrid With {.Name = "icgMain"}
-                frm.Controls.Add(salariati)
-                frm.Show()
-                salariati.ispWhereInterogare = "Salariat_Id IN (1, 2, 3)"
-                salariati.ispIdInterogare = 2020
-                Camp(Of ToolStripTextBox)(salariati, "txtFind").Text = "escu"
-                Assert.Equal({1}, salariati.dvGrid.Cast(Of DataRowView).Select(Function(d) CInt(d("Salariat_Id"))))
+                ' The employees' grid finds them by their names as the tasks' grid by title.
+                grila.ispWhereInterogare = "Salariat_Id IN (1, 2, 3)"
+                grila.ispIdInterogare = 2020
+                Camp(Of ToolStripTextBox)(grila, "txtFind").Text = "escu"
+                Assert.Equal({1}, grila.dvGrid.Cast(Of DataRowView).Select(Function(d) CInt(d("Salariat_Id"))))
             End Using
             Assert.False(CBool(ist.GetFilledTable("_FieldProp", "Id = '" & Coloana & "'").Rows(0)("asVizibil")))
             Assert.Equal(137, CInt(ist.GetFilledTable("_FieldProp", "Id = '" & Latime & "'").Rows(0)("asWidth")))
