@@ -47,32 +47,32 @@ Public Class frmConfigNave
             Dim IdStare As Integer = dc.ColumnName
             For Each drEchipaj As Object In icgEchipaj.dtGrid.Rows
                 Dim IdPost As Integer = drEchipaj("navCatNavPosturi_Id")
-                Dim Filter As String = "IdCatNavStare =" & IdStare & "  and IdCatNavPost =" & IdPost
-                Dim drNewData As DataRow
-                Dim drData() As DataRow
-                drData = dtEchipaj.Select(Filter)
-                ' A missing state and post pair gets a link row with Valoare 0, so every visible
-                ' cell then has a row to save into.
-                If drData.Count = 0 Then
-                    '** add
-                    drNewData = dtEchipaj.NewRow
-                    drNewData("Id") = ist.GetNewId("StareEchipaj")
-                    drNewData("IdCatNavStare") = IdStare
-                    drNewData("IdCatNavPost") = IdPost
-                    drNewData("Valoare") = 0
-                    dtEchipaj.Rows.Add(drNewData)
-                    ' Each new row is saved at once, before the next pair is looked up.
-                    ist.UpdateDataTable(dtEchipaj)
-                Else
-                    '** existing
-                    drNewData = drData(0)
-                End If
+                Dim drNewData As DataRow = LinieEchipaj(dtEchipaj, IdStare, IdPost)
+                ' Each new row is saved at once, before the next pair is looked up.
+                If drNewData.RowState = DataRowState.Added Then ist.UpdateDataTable(dtEchipaj)
 
                 '** set value
                 drEchipaj(IdStare.ToString) = drNewData("Valoare")
             Next
         Next
     End Sub
+
+    ''' <summary>
+    ''' The link row of a state and post pair. A missing pair gets a link row with Valoare 0, so every
+    ''' visible cell then has a row to save into.
+    ''' </summary>
+    Private Function LinieEchipaj(ByVal dtEchipaj As DataTable, ByVal IdStare As Integer, ByVal IdPost As Integer) As DataRow
+        Dim Filter As String = "IdCatNavStare =" & IdStare & "  and IdCatNavPost =" & IdPost
+        Dim drData() As DataRow = dtEchipaj.Select(Filter)
+        If drData.Count > 0 Then Return drData(0)
+        Dim drNewData As DataRow = dtEchipaj.NewRow
+        drNewData("Id") = ist.GetNewId("StareEchipaj")
+        drNewData("IdCatNavStare") = IdStare
+        drNewData("IdCatNavPost") = IdPost
+        drNewData("Valoare") = 0
+        dtEchipaj.Rows.Add(drNewData)
+        Return drNewData
+    End Function
 
     Private Sub SalvareEchipaj()
         Dim dtEchipaj As DataTable
@@ -87,21 +87,9 @@ Public Class frmConfigNave
                     drEchipaj(IdStare.ToString) = DBNull.Value
                 End If
 
-                Dim Filter As String = "IdCatNavStare =" & IdStare & "  and IdCatNavPost =" & IdPost
-                Dim drNewData As DataRow
-                Dim drData() As DataRow
-                drData = dtEchipaj.Select(Filter)
                 ' Takes the row that FillEchipaj created for this pair; a post added since has none
                 ' yet and gets it here.
-                If drData.Count = 0 Then
-                    drNewData = dtEchipaj.NewRow
-                    drNewData("Id") = ist.GetNewId("StareEchipaj")
-                    drNewData("IdCatNavStare") = IdStare
-                    drNewData("IdCatNavPost") = IdPost
-                    dtEchipaj.Rows.Add(drNewData)
-                Else
-                    drNewData = drData(0)
-                End If
+                Dim drNewData As DataRow = LinieEchipaj(dtEchipaj, IdStare, IdPost)
                 drNewData("Valoare") = drEchipaj(IdStare.ToString)
             Next
         Next
