@@ -59,6 +59,9 @@ Public Class DocumenteTests
                 File.Delete(jurnal)
                 f.Close()
             End Using
+            ' The register, refilled when the form closed, acts on the data row of its current row
+            ' (the one before left the table).
+            Assert.Same(registru.dtGrid.Rows.Find(registru.Grid.CurrentRow.Cells("Documente_Id").Value), registru.CurrentDataRow)
             End Using
             Dim copie = Assert.Single(Directory.GetFiles(temp).Except(inainte))
             Assert.EndsWith("AnexaContract.txt", copie)

@@ -514,9 +514,11 @@ Public Class EcranTests
             Executa("DELETE FROM Taskuri WHERE Id IN (8005, 8006, 8007)")
             Executa("UPDATE _FieldProp SET asVizibil = @v WHERE Id = @id", ("@v", True), ("@id", Coloana))
             Executa("UPDATE _FieldProp SET asWidth = 100 WHERE Id = @id", ("@id", Latime))
+            ' Only these two rows are taken as saved: the other grids' unsaved settings stay pending.
             ISS.dtFieldProp.Rows.Find(Coloana)("asVizibil") = True
+            ISS.dtFieldProp.Rows.Find(Coloana).AcceptChanges()
             ISS.dtFieldProp.Rows.Find(Latime)("asWidth") = 100
-            ISS.dtFieldProp.AcceptChanges()
+            ISS.dtFieldProp.Rows.Find(Latime).AcceptChanges()
         End Try
     End Sub
     <Fact>
@@ -683,7 +685,6 @@ Public Class EcranTests
                          Executa("DELETE FROM _FormProp WHERE Id = 'frmDocument'")
                          Dim dr = ISS.dtFormProp.Rows.Find("frmDocument")
                          If dr IsNot Nothing Then ISS.dtFormProp.Rows.Remove(dr)
-                         ISS.dtFormProp.AcceptChanges()
                      End Sub
         sterge()
         Try
