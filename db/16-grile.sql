@@ -34,8 +34,12 @@ CROSS JOIN (VALUES (1, 'ispSqlTop', '100', '100', '100', '100'),
 WHERE NOT EXISTS (SELECT 1 FROM _GridProp e WHERE e.icGridName = g.grid AND e.ParentName = g.form
                   AND e.ispIdInterogare = g.qid AND e.PropName = p.prop);
 
--- The search box finds rows by the text columns that name them (names, CNP, document numbers) in each
--- node's grid, the detail panes and the list pickers, as the tasks' grid does (db/08-ecran.sql).
+-- The search box finds rows by the text columns that name them (names, codes, CNP, document numbers) in
+-- each shipped grid that shows it: each node's grid, the detail panes, the list pickers, the options
+-- window's grids, the query builder's list, a document's attachments and the vessel configuration's grids,
+-- as the tasks' grid does (db/08-ecran.sql). The vessel file's crew grid has no text column to search.
 UPDATE _FieldProp SET cmFind = true
-WHERE ParentName IN ('icgMain', 'icgSecondPan', 'icgLista')
-  AND colName ~* '_(Denumire|Nume|Prenume|NumePrenume|CNP|username|Numar|Serie|NrInmatriculare|client|numePlata|FileName|Ico)$';
+WHERE ParentName IN ('icgMain', 'icgSecondPan', 'icgLista', 'icgUsers', 'icgRol', 'icgListeAnexe', 'icgListaAnexa',
+                     'icgSocietate', 'icgConcepte', 'icgStari', 'icgProcese', 'icgImagini', 'icgSQLBuilder', 'icgDoc',
+                     'icgNaveCat', 'icgEchipaj')
+  AND colName ~* '_(Denumire|Nume|Prenume|NumePrenume|CNP|username|Numar|Serie|NrInmatriculare|client|numePlata|FileName|Ico|Cod|res|OP|Post)$';

@@ -274,6 +274,16 @@ Public Class EcranTests
                         pivot.Rows(0).Cells(3).Selected = True
                         Apeleaza(frm, "FormatPivotTable", Camp(Of ToolStripMenuItem)(frm, "cmnFont"))
                         Assert.Equal(12, pivot.Columns(3).DefaultCellStyle.Font.Size)
+                        ' Popa's file opened with a double click and closed: the grid is refilled, and the
+                        ' pane lists the contracts of the row it shows current.
+                        Dim popa = grila.Grid.Rows.Cast(Of DataGridViewRow).First(Function(d) d.Cells("Salariat_Nume").Value = "Popa")
+                        grila.Grid.CurrentCell = popa.Cells(grila.Grid.FirstDisplayedScrollingColumnIndex)
+                        Apeleaza(grila.Grid, "OnDoubleClick", EventArgs.Empty)
+                        Application.OpenForms.OfType(Of CALLARO.frmFisaSalariat).Single().Close()
+                        Application.DoEvents()
+                        idSalariat = grila.Grid.CurrentRow.Cells("Salariat_Id").Value
+                        Assert.Equal("ContractM_IdSalariat=" & idSalariat, detalii.ispWhereInterogare)
+                        Assert.All(detalii.Grid.Rows.Cast(Of DataGridViewRow), Sub(d) Assert.Equal(idSalariat, d.Cells("ContractM_IdSalariat").Value))
                     End Sub)
             End Using
             Assert.NotEqual("", familie)

@@ -39,6 +39,13 @@ Public Class OptiuniTests
                 Next
                 Dim users = f.icgUsers
                 Assert.NotEmpty(users.Tabel.Select("Users_username='admin'"))
+                ' Its search box finds users by their names.
+                Dim cauta = EcranTests.Camp(Of ToolStripTextBox)(users, "txtFind")
+                cauta.Text = "zzz"
+                Assert.Equal(0, users.dvGrid.Count)
+                cauta.Text = "Admin"
+                Assert.NotEqual(0, users.dvGrid.Count)
+                cauta.Text = ""
                 Dim anexe = f.icgListeAnexe
                 ' Only the lists of type 32 are listed.
                 Assert.Equal(2, anexe.Tabel.Rows.Count)
@@ -88,8 +95,11 @@ Public Class OptiuniTests
         ' A missing backup file is an error, not a restore.
         Assert.NotEqual("ok", ist.RestoreBkUpDB("CALLARO_T15", bak & ".lipsa", ISS.ServerName))
         File.Delete(bak)
-        ' "Bază nouă" under the name of a database that exists leaves it as it is: its data file is
-        ' there (the program's own message), or, for the live database, the server refuses.
+        ' The server dialog's "Bază nouă" under the name of a database that exists leaves it as it is,
+        ' and says only why: its data file is there (the program's own message), or, for the live
+        ' database, the server refuses.
+        Dim dialog As New torvaTia.frmSQLConnect(False)
+        dialog.Show()
         For Each nume In {"CALLARO_T15", "CALLARO"}
             Dim numar = Scalar("SELECT COUNT(*) FROM Societati", nume)
             Dim tip As New Timer With {.Interval = 100}
@@ -101,11 +111,13 @@ Public Class OptiuniTests
                     Next
                 End Sub
             tip.Start()
-            Dim mesaje = Dialoguri.Raspunde(Sub() ist.AddNewDB(ISS.ServerName, True))
+            Dim mesaje = Dialoguri.Raspunde(Sub() dialog.Controls.OfType(Of Button).First(Function(b) b.Text = "Bază nouă").PerformClick())
             tip.Dispose()
             Assert.Contains(mesaje, Function(m) m.Contains(If(nume = "CALLARO", "other than the existing", "Există deja un fișier")))
+            Assert.DoesNotContain(mesaje, Function(m) m.Contains("a fost creată"))
             Assert.Equal(numar, Scalar("SELECT COUNT(*) FROM Societati", nume))
         Next
+        dialog.Dispose()
     End Sub
 
     ''' <summary>The state frmMain.LoginApp's Yes branch sets (implementation mode).</summary>

@@ -208,14 +208,11 @@ Partial Public Class isGrid
 
         ResetCurrentCell(True)
         SuspentEvent = False
-        ' The row made current by the reload is taken as the grid's current row (IdLinie), and its
-        ' data row as CurrentDataRow, with its states' buttons (the one before left the table with
-        ' Clear).
-        SetCurrentColumn()
-        Try
-            SetCurrentDataRow()
-        Catch ex As Exception
-        End Try
+        ' The row made current by the reload is taken as a move to it: IdLinie, its data row as
+        ' CurrentDataRow with its states' buttons, and _CurrentRowChanged (the rows before left the
+        ' table with Clear).
+        crRow = Nothing
+        CrrCellChanged()
     End Sub
 
     Private Sub bkw_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bkw.DoWork

@@ -546,7 +546,10 @@ Public Class Utile
         Try
             If Not System.IO.File.Exists(pathData & "\" & DataBaseName & ".mdf") Then
                 msgResult = RestoreBkUpDB(DataBaseName, Application.StartupPath & "\Referinte\MDB\" & FisNameBaza & ".bak", numeServer)
-                If Not msgResult = "ok" Then MsgBox(msgResult)
+                If Not msgResult = "ok" Then
+                    MsgBox(msgResult)
+                    Return False
+                End If
             Else
                 MsgBox("5.Copiere fișier MDF " & pathData & "\" & DataBaseName & ".mdf" & vbCrLf & _
                        "Există deja un fișier cu numele " & pathData & "\" & DataBaseName)
