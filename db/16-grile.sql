@@ -42,4 +42,4 @@ UPDATE _FieldProp SET cmFind = true
 WHERE ParentName IN ('icgMain', 'icgSecondPan', 'icgLista', 'icgUsers', 'icgRol', 'icgListeAnexe', 'icgListaAnexa',
                      'icgSocietate', 'icgConcepte', 'icgStari', 'icgProcese', 'icgImagini', 'icgSQLBuilder', 'icgDoc',
                      'icgNaveCat', 'icgEchipaj')
-  AND colName ~* '_(Denumire|Nume|Prenume|NumePrenume|CNP|username|Numar|Serie|NrInmatriculare|client|numePlata|FileName|Ico|Cod|res|OP|Post)$';
+  AND colName ~* '_(Denumire|Nume|Prenume|NumePrenume|CNP|username|Numar|Serie|NrInmatriculare|client|numePlata|FileName|Ico|Cod|res|OP|seriePlata|Post)$';
