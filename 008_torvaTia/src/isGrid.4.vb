@@ -562,36 +562,29 @@ finish:
 
 #Region "|---------------------------------------EVENTS -------------------------------------------------|"
 
-    ''' <summary>
-    ''' CurrentDataRow is the data row of the grid's current row; SetStare is rebuilt only when it
-    ''' actually changes.
-    ''' </summary>
-    Private Sub SetCurrentDataRow()
-        If Not IsNothing(Grid.CurrentRow) AndAlso
-          NumePKint.Contains("#") = False AndAlso
-          NumePKint.Contains("#") = False Then
-            If Not CurrentDataRow Is dtGrid.Rows.Find(Grid.CurrentRow.Cells(NumePKint.Replace(".", "_")).Value) Then
-                CurrentDataRow = dtGrid.Rows.Find(Grid.CurrentRow.Cells(NumePKint.Replace(".", "_")).Value)
-                SetStare = New torvaTia.isSetConcept(btnProcese, DataTableName, CurrentDataRow)
-                If SetStare.EsteConcept = True Then
-                    SetStare.SetBtnProcese(Me)
-                End If
-            End If
-        Else
-            CurrentDataRow = Nothing
-            btnProcese.Visible = False
-        End If
-    End Sub
-
     Private Sub CrrCellChanged()
         If SuspentEvent Then Exit Sub
         SetCurrentColumn()
         txtMemoText.Visible = False
         panMem.Visible = False
         Try
-            ' _CurrentRowChanged is raised only for a different grid row. All exceptions here are
-            ' swallowed.
-            SetCurrentDataRow()
+            If Not IsNothing(Grid.CurrentRow) AndAlso
+              NumePKint.Contains("#") = False AndAlso
+              NumePKint.Contains("#") = False Then
+                ' SetStare is rebuilt only when the current data row actually changes, and
+                ' _CurrentRowChanged is raised only for a different grid row. All exceptions here
+                ' are swallowed.
+                If Not CurrentDataRow Is dtGrid.Rows.Find(Grid.CurrentRow.Cells(NumePKint.Replace(".", "_")).Value) Then
+                    CurrentDataRow = dtGrid.Rows.Find(Grid.CurrentRow.Cells(NumePKint.Replace(".", "_")).Value)
+                    SetStare = New torvaTia.isSetConcept(btnProcese, DataTableName, CurrentDataRow)
+                    If SetStare.EsteConcept = True Then
+                        SetStare.SetBtnProcese(Me)
+                    End If
+                End If
+            Else
+                CurrentDataRow = Nothing
+                btnProcese.Visible = False
+            End If
 
             If Not SuspentEvent AndAlso Not IsNothing(Grid.CurrentRow) Then
                 If crRow IsNot Grid.CurrentRow Then
