@@ -40,7 +40,6 @@ Partial Public Class isGrid
                     HidePanelCkColumns()
                     Me.Visible = True
                     FillGridDataTable()
-                    CrrCellChanged()
                     SuspentEvent = False
                 End If
 
