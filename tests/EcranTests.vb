@@ -230,6 +230,8 @@ Public Class EcranTests
         Pornire.Porneste()
         Dim pivotInitial = ist.GetDataRow("_Noduri", 8000)("TabelPivot")
         Dim familie As String = ""
+        ' A second open contract of Popa (an act, another department): he is still listed once.
+        Executa("INSERT INTO ContractM (Id, IdSalariat, Denumire, DataIni, SalTarifar, IdTipClauzaCM, idDepartament) VALUES (13900, 2, 'AA 1/2026', '2026-12-01', 5000, 62, 1)")
         Try
             Using r As New Raspunzator
                 r.Raspunsuri("frmImput") =
@@ -257,6 +259,7 @@ Public Class EcranTests
                         ' The detail pane: the contracts of the current employee.
                         Dim idSalariat = grila.Grid.CurrentRow.Cells("Salariat_Id").Value
                         Assert.NotEqual(0, detalii.Grid.Rows.Count)
+                        Assert.Equal("Administrativ", grila.Grid.Rows.Cast(Of DataGridViewRow).Single(Function(d) d.Cells("Salariat_Nume").Value = "Popa").Cells("Departamente_Denumire").Value)
                         Assert.Contains(detalii.Grid.Columns.Cast(Of DataGridViewColumn), Function(c) c.Visible AndAlso c.Name = "ContractM_Denumire")
                         Assert.All(detalii.Grid.Rows.Cast(Of DataGridViewRow), Sub(d) Assert.Equal(idSalariat, d.Cells("ContractM_IdSalariat").Value))
                         ' The pivot: one row per company, one column per surname, the count.
@@ -292,6 +295,7 @@ Public Class EcranTests
             Assert.Equal(familie & "/12/0", pivotSalvat(6).Split("|")(3))
         Finally
             Executa("UPDATE _Noduri SET TabelPivot = @p WHERE Id = 8000", ("@p", pivotInitial))
+            Executa("DELETE FROM ContractM WHERE Id = 13900")
         End Try
     End Sub
 
