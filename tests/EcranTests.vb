@@ -216,6 +216,16 @@ Public Class EcranTests
                     cnp.ispVizibil = False
                     grila.btnPrint.PerformClick()
                     cnp.ispVizibil = True
+                    ' The grid scrolled to the right by a click on its scroll bar's track, then another
+                    ' node chosen: its grid shows from the first column.
+                    Dim bara = grila.Grid.Controls.OfType(Of HScrollBar).Single()
+                    Dim clic As New MouseEventArgs(MouseButtons.Left, 1, bara.Width - bara.Height - 5, bara.Height \ 2, 0)
+                    Apeleaza(bara, "OnMouseDown", clic)
+                    Apeleaza(bara, "OnMouseUp", clic)
+                    Assert.NotEqual(0, bara.Value)
+                    SelecteazaNod(frm, 5)
+                    Assert.Equal(0, bara.Value)
+                    Assert.NotEqual(0, grila.Grid.Rows.Count)
                 End Sub)
         End Using
         Dim date_ = tabele("bndDate")

@@ -32,6 +32,15 @@ Partial Public Class isGrid
                     ' the old table.
                     VerificareStareGrid()
                     adpGrid = icgInterogare.ispDataAdapter
+                    ' Windows Forms scrolls back to the first column when the columns are cleared;
+                    ' Mono keeps the grid scrolled, then paints and selects past the new columns. Its
+                    ' grid takes the position from the scroll bar when resized.
+                    Dim bara = Grid.Controls.OfType(Of HScrollBar).FirstOrDefault
+                    If Environment.OSVersion.Platform = PlatformID.Unix AndAlso Not IsNothing(bara) AndAlso bara.Value > 0 Then
+                        bara.Value = 0
+                        Grid.Width -= 1
+                        Grid.Width += 1
+                    End If
                     ' The table is named after the query id; the delete prompts show this name.
                     dtGrid = New DataTable(IdStringInterogare.ToString)
                     dvGrid.Table = dtGrid
