@@ -269,7 +269,8 @@ Public Class EcranTests
                         ' The detail pane: the contracts of the current employee.
                         Dim idSalariat = grila.Grid.CurrentRow.Cells("Salariat_Id").Value
                         Assert.NotEqual(0, detalii.Grid.Rows.Count)
-                        Assert.Equal("Administrativ", grila.Grid.Rows.Cast(Of DataGridViewRow).Single(Function(d) d.Cells("Salariat_Nume").Value = "Popa").Cells("Departamente_Denumire").Value)
+                        Dim popa = grila.Grid.Rows.Cast(Of DataGridViewRow).Single(Function(d) d.Cells("Salariat_Nume").Value = "Popa")
+                        Assert.Equal("Administrativ", popa.Cells("Departamente_Denumire").Value)
                         Assert.Contains(detalii.Grid.Columns.Cast(Of DataGridViewColumn), Function(c) c.Visible AndAlso c.Name = "ContractM_Denumire")
                         Assert.All(detalii.Grid.Rows.Cast(Of DataGridViewRow), Sub(d) Assert.Equal(idSalariat, d.Cells("ContractM_IdSalariat").Value))
                         ' The pivot: one row per company, one column per surname, the count.
@@ -289,7 +290,6 @@ Public Class EcranTests
                         Assert.Equal(12, pivot.Columns(3).DefaultCellStyle.Font.Size)
                         ' Popa's file opened with a double click and closed: the grid is refilled, and the
                         ' pane lists the contracts of the row it shows current.
-                        Dim popa = grila.Grid.Rows.Cast(Of DataGridViewRow).First(Function(d) d.Cells("Salariat_Nume").Value = "Popa")
                         grila.Grid.CurrentCell = popa.Cells(grila.Grid.FirstDisplayedScrollingColumnIndex)
                         Apeleaza(grila.Grid, "OnDoubleClick", EventArgs.Empty)
                         Application.OpenForms.OfType(Of CALLARO.frmFisaSalariat).Single().Close()
