@@ -1609,14 +1609,14 @@ Public Class D112_2022_09
                              IIf(CInt(drCSP("CalculStatPlata_VenitTotalRealizatScutit")) <= 0 AndAlso CInt(drCSP("CalculStatPlata_VenitTotalRealizat")) <= 0, CInt(drCSP("CalculStatPlata_BazaCAScm")), 0))))
             drAsiguratB4("B4_7") = drD112New("B4_7i") + drD112New("B4_7f")
 
-            drAsiguratB4("B4_29") = drAsiguratB4("B4_7") - drAsiguratB4("B4_21") - drAsiguratB4("B4_23")
+            drAsiguratB4("B4_29") = drAsiguratB4("B4_7") - drAsiguratB4("B4_21") - bazaCASB4_23
 
 
-            drD112New("B4_8i") = ist.getIntegerValue(drCSP("CalculStatPlata_aCAS")) + ist.getIntegerValue(drCSPant("CalculStatPlata_aCASstc")) + CInt(drCSP("CalculStatPlata_aCASlsc"))
+            drD112New("B4_8i") = ist.getIntegerValue(drCSP("CalculStatPlata_aCAS")) + ist.getIntegerValue(drCSPant("CalculStatPlata_aCASstc")) + ist.getIntegerValue(drCSP("CalculStatPlata_aCASlsc"))
             drD112New("B4_8f") = ist.getIntegerValue(drCSP("CalculStatPlata_aCAScons"))
             drAsiguratB4("B4_8") = drD112New("B4_8i") + drD112New("B4_8f")
 
-            drAsiguratB4("B4_30") = drAsiguratB4("B4_8") - drAsiguratB4("B4_25") - drAsiguratB4("B4_27")
+            drAsiguratB4("B4_30") = drAsiguratB4("B4_8") - drAsiguratB4("B4_25") - CASB4_27
 
 
             ' For construction-exempt staff, the CM base and LSC income are counted in the exempt
@@ -1741,8 +1741,8 @@ Public Class D112_2022_09
             drD112New("D_3") = Trim(drCM("CMInitial_Serie").ToString)
             drD112New("D_4") = drCM("CMInitial_Numar").ToString
 
-            drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)
-            If IsDBNull(drD112New("D_3")) OrElse IsDBNull(drD112New("D_4")) Then
+            If Not IsDBNull(drCM("CMInitial_DataStart")) Then drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)
+            If Trim(drD112New("D_3").ToString) = "" OrElse Trim(drD112New("D_4").ToString) = "" Then
                 msjCasa = msjCasa & vbCrLf & NumePrenume & vbCrLf & "Certificate medicale inițiale nedefinite. Completați și/sau recalculați certificatele."
             End If
 
@@ -1937,7 +1937,7 @@ sariPest:
             drD112New("E3_10") = DBNull.Value
             drD112New("E3_43") = 0
             drD112New("E3_44") = 0
-            drD112New("E3_14") = CInt(drCSP("CalculStatPlata_VenitBazaCalculScutit"))
+            drD112New("E3_14") = CInt(drCSP("CalculStatPlata_VenitBazaCalcul")) + CInt(drCSP("CalculStatPlata_VenitBazaCalculScutit"))
 
             If drD112New("E3_3") = 1 Then
                 drAsiguratE1!E1_6 += drD112New("E3_14")
