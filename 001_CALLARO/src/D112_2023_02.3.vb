@@ -157,7 +157,7 @@ Partial Public Class D112_2023_02
 
         Dim sComm As String = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " " &
                               "AND data <= '" & ist.GetDateForSQL(dataStat) & "' " &
-                              " AND data >= '" & ist.GetDateForSQL(dataInceput) & "'"
+                              " AND data >= '" & ist.GetDateForSQL(dataInceput) & "' ORDER BY data"
 
         Dim dtTmp As DataTable = ist.GetTableFromSelect(sComm)
         aCutiePontaj = True
@@ -221,10 +221,10 @@ Partial Public Class D112_2023_02
             ' Collapses triple and double spaces, then takes the first word as surname and the
             ' second as first name. Further words are dropped, so "POPESCU  ION   VASILE" gives
             ' POPESCU / ION.
-            Dim sNumeCognomen() As String = drPI("Denumire").ToString.Replace("   ", " ").Replace("  ", " ").Split(" ")
+            Dim sNumeCognomen() As String = drPI("Denumire").ToString.Replace("   ", " ").Replace("  ", " ").Trim.Split(" ")
             drD112New("cnp") = drPI("CNP")
             drD112New("nume") = sNumeCognomen(0)
-            drD112New("prenume") = sNumeCognomen(1)
+            drD112New("prenume") = If(sNumeCognomen.Length > 1, sNumeCognomen(1), "")
             drD112New("asigurat_Id") = nrcrt
             dsD112.Tables("coAsigurati").Rows.Add(drD112New)
             Return True
@@ -329,8 +329,8 @@ Partial Public Class D112_2023_02
 
 #Region "Procedura Asigurat A1"
     Private Sub Secţiunea_Asigurat_A1(ByVal drCSP As DataRow)
-        ' Built only for construction employers. It overwrites the P fields of drAsiguratA, so for
-        ' each employee it must run after Secţiunea_Asigurat_A.
+        ' Built only for construction employers. It overwrites the P fields of drAsiguratA for
+        ' construction-coded employees, so for each employee it must run after Secţiunea_Asigurat_A.
         If Constructii Then
             drD112New = dsD112.Tables("asiguratA1").NewRow
             ist.setDataRowNonNull(drD112New)
@@ -352,23 +352,23 @@ Partial Public Class D112_2023_02
             drD112New("A_14iP") = ist.RotRON(drD112New("A_13iP") * iscom.paCAS / 100)
             If Constructii Then
                 drD112New("A_13fP") = 0
-                drAsiguratA("A_13P") = drD112New("A_13iP") + drD112New("A_13fP")
+                If drAsiguratA("A_1") = 25 Then drAsiguratA("A_13P") = drD112New("A_13iP") + drD112New("A_13fP")
             Else : drD112New("A_13fP") = 0
             End If
             If Constructii Then
                 drD112New("A_11fP") = 0
-                drAsiguratA("A_11P") = drD112New("A_11iP") + drD112New("A_11fP")
+                If drAsiguratA("A_1") = 25 Then drAsiguratA("A_11P") = drD112New("A_11iP") + drD112New("A_11fP")
             Else : drD112New("A_11fP") = 0
             End If
             If Constructii Then
                 drD112New("A_12fP") = ist.RotRON(drD112New("A_11fP") * iscom.paCASS / 100)
-                drAsiguratA("A_12P") = drD112New("A_12iP") + drD112New("A_12fP")
+                If drAsiguratA("A_1") = 25 Then drAsiguratA("A_12P") = drD112New("A_12iP") + drD112New("A_12fP")
             Else : drD112New("A_12fP") = 0
             End If
             If Constructii Then
                 ' The construction part uses paCAScons rather than paCAS.
                 drD112New("A_14fP") = ist.RotRON(drD112New("A_13fP") * iscom.paCAScons / 100)
-                drAsiguratA("A_14P") = drD112New("A_14iP") + drD112New("A_14fP")
+                If drAsiguratA("A_1") = 25 Then drAsiguratA("A_14P") = drD112New("A_14iP") + drD112New("A_14fP")
             Else : drD112New("A_14fP") = 0
             End If
 
