@@ -436,7 +436,7 @@ Partial Public Class D112_2023_02
         ' The D columns are filled only when a minimum-based contribution was computed. Otherwise
         ' they are 0.
         If drD112New("B4_8P") > 0 Then
-            drD112New("B4_8D") = ist.RotRON(drD112New("B4_8P") - drD112New("B4_8") + (drD112New("B3_7") * iscom.paCAS / 100))
+            drD112New("B4_8D") = ist.RotRON(drD112New("B4_8P") - drD112New("B4_8") + (drAsiguratB3("B3_7") * iscom.paCAS / 100))
 
         Else
             drD112New("B4_8D") = 0
