@@ -146,13 +146,13 @@ Partial Public Class D112_2023_11
     ''' Sets dataAng and dataSf from the timesheet rows between the current CM base start date and
     ''' dataCalcul. A row whose CCC plus CFS hours equal its norm hours opens a run of leave, and
     ''' the first such row's Data becomes dataSf. A later row that breaks the run clears dataSf and
-    ''' moves dataAng to that row's first day marked with anything other than CC, CFS or blank. The
-    ''' result depends on the order the rows come back in.
+    ''' moves dataAng to that row's first day marked with anything other than CC, CFS or blank. Rows
+    ''' are read in date order.
     ''' </summary>
     Private Sub SetAsiguratCASS(ByRef drD112New As DataRow, ByVal IdSalariat As Integer, ByVal dataCalcul As DateTime)
         Dim DataInc As DateTime = Me.iscom.GetCMBazaActual(dataCalcul, IdSalariat)("DataIni")
         Dim dataInv As DateTime
-        Dim zile As String = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " AND data <= '" & Me.ist.GetDateForSQL(dataCalcul) & "' " & " AND data >= '" & Me.ist.GetDateForSQL(DataInc) & "'"
+        Dim zile As String = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " AND data <= '" & Me.ist.GetDateForSQL(dataCalcul) & "' " & " AND data >= '" & Me.ist.GetDateForSQL(DataInc) & "'" & " ORDER BY data"
         Dim dtZile As DataTable = Me.ist.GetTableFromSelect(zile)
         Dim sw As Boolean = True
         For Each drPont As DataRow In dtZile.Rows
@@ -214,12 +214,12 @@ Partial Public Class D112_2023_11
             End Select
 
             ' Runs of spaces are collapsed before splitting. The first word is the surname and the
-            ' second the first name, and later words are dropped. A one-word Denumire makes
-            ' nume(1) throw.
+            ' second the first name, and later words are dropped. A one-word Denumire leaves
+            ' the first name empty.
             Dim nume As String() = drPI("Denumire").ToString.Replace("   ", " ").Replace("  ", " ").Split(" ")
             drD112New("cnp") = drPI("CNP")
             drD112New("nume") = nume(0)
-            drD112New("prenume") = nume(1)
+            drD112New("prenume") = If(nume.Length > 1, nume(1), "")
 
             drD112New("asigurat_Id") = nrcrt
 
