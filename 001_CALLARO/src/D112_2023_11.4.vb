@@ -353,7 +353,7 @@ Partial Public Class D112_2023_11
         If CInt(drCSP("CalculStatPlata_VenitFaraTaxe")) > 0 Then
             drD112New("B2_5S") = CInt(drCSP("CalculStatPlata_VenitFaraTaxe"))
             ' The combined value is the base income plus the untaxed income.
-            drD112New("B2_5C") = drD112New("B2_5") + drD112New("B2_5S")
+            drD112New("B2_5C") = If(IsDBNull(drD112New("B2_5")), 0, CInt(drD112New("B2_5"))) + CInt(drD112New("B2_5S"))
             drD112New("B2_6S") = 0
             drD112New("B2_6C") = 0
             drD112New("B2_7S") = 0
