@@ -258,8 +258,8 @@ Partial Public Class D112_2023_11
         Else
             drD112New("D_3") = Trim(drCM("CMInitial_Serie").ToString())    ''sd values : All character strings acceptable except : " , "
             drD112New("D_4") = drCM("CMInitial_Numar").ToString()     ''sd values : A string with max 8 positions
-            drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)
-            If IsDBNull(drD112New("D_3")) OrElse IsDBNull(drD112New("D_4")) Then
+            If Not IsDBNull(drCM("CMInitial_DataStart")) Then drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)
+            If drD112New("D_3").ToString = "" OrElse drD112New("D_4").ToString = "" Then
                 erCM = erCM & vbCrLf & NumePrenume & vbCrLf & "Certificate medicale inițiale nedefinite. Completați și/sau recalculați certificatele."
             End If
         End If
@@ -328,7 +328,7 @@ Partial Public Class D112_2023_11
                     End If
 
 
-                    erCM = erCM & vbCrLf & CStr(MsgBox(NumePrenume & vbCrLf & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS"))
+                    erCM = erCM & vbCrLf & NumePrenume & vbCrLf & "Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS"
                 End If
             Case Else
                 drD112New("D_13") = drCM("ConcediiMedicale_NrAvizMedic")  ''sd values : A string with max 12 positions
