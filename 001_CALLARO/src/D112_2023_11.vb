@@ -249,12 +249,12 @@ Partial Public Class D112_2023_11
                     ' covering the whole month, then contracts that start and end inside it, then
                     ' contracts that started earlier and end inside it. Descending start date
                     ' makes drContr(0) the newest match.
-                    If dtPlataStat.Select("ContractM_idSalariat=" & CInt(r("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<='#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "#' And (ContractM_DataFinal>='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "#' OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC").Length = 1 Then
-                        drContr = dtPlataStat.Select("ContractM_idSalariat=" & CInt(r("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<='#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "#' And (ContractM_DataFinal>='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "#' OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC")
-                    ElseIf dtPlataStat.Select("ContractM_idSalariat=" & CInt(r("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni>='#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "#' And (ContractM_DataFinal<='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "#' OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC").Length >= 1 Then
-                        drContr = dtPlataStat.Select("ContractM_idSalariat=" & CInt(r("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni>='#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "#' And (ContractM_DataFinal<='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "#' OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC")
-                    ElseIf dtPlataStat.Select("ContractM_idSalariat=" & CInt(r("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<='#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "#' And (ContractM_DataFinal<='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "#' OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC").Length >= 1 Then
-                        drContr = dtPlataStat.Select("ContractM_idSalariat=" & CInt(r("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<='#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "#' And (ContractM_DataFinal<='#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "#' OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC")
+                    If dtPlataStat.Select("ContractM_idSalariat=" & CInt(r("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<=#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "# And (ContractM_DataFinal>=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "# OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC").Length = 1 Then
+                        drContr = dtPlataStat.Select("ContractM_idSalariat=" & CInt(r("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<=#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "# And (ContractM_DataFinal>=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "# OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC")
+                    ElseIf dtPlataStat.Select("ContractM_idSalariat=" & CInt(r("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni>=#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "# And (ContractM_DataFinal<=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "# OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC").Length >= 1 Then
+                        drContr = dtPlataStat.Select("ContractM_idSalariat=" & CInt(r("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni>=#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "# And (ContractM_DataFinal<=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "# OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC")
+                    ElseIf dtPlataStat.Select("ContractM_idSalariat=" & CInt(r("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<=#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "# And (ContractM_DataFinal<=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "# OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC").Length >= 1 Then
+                        drContr = dtPlataStat.Select("ContractM_idSalariat=" & CInt(r("CalculStatPlata_IdSalariat")) & " AND  ContractM_DataIni<=#" & ist.GetDateForSQL(intervalStat.PrimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "# And (ContractM_DataFinal<=#" & ist.GetDateForSQL(intervalStat.UltimaZi, IST_PUB.Utile._ReturnDateTime.DataScurta) & "# OR ContractM_DataFinal IS NULL)", "ContractM_DataIni DESC")
                     Else
                         ' Exit For stops the whole employee loop, so employees after this one are
                         ' not checked. The message then blocks file generation.
@@ -342,9 +342,9 @@ Partial Public Class D112_2023_11
                 _luna = ""
             End If
             If rectif > 0 Then
-                ' Rectifications also carry the type and the first 10 characters of today's date
-                ' as text, so a later rectification does not overwrite the initial file.
-                unicD112 = DataStat.Year & "." & _luna & DataStat.Month & "_REC _" & rectif & "_" & Today.ToString.Substring(0, 10)
+                ' Rectifications also carry the type and today's date as dd.MM.yyyy text,
+                ' so a later rectification does not overwrite the initial file.
+                unicD112 = DataStat.Year & "." & _luna & DataStat.Month & "_REC _" & rectif & "_" & Today.ToString("dd.MM.yyyy")
             Else
                 unicD112 = DataStat.Year & "." & _luna & DataStat.Month
             End If
@@ -409,8 +409,10 @@ Partial Public Class D112_2023_11
     Private Sub SalvareDateD112()
         'Salvare Set date
         Dim dsD012MD As DataSet = New DataSet
-        ' This reads the file under the startup path, not the folder Fill_D112 writes to.
-        dsD012MD.ReadXml(Application.StartupPath + " \ Xml \ D112 \ D112_" & unicD112 & ".XML")
+        ' This reads the file from the same folder and name that Fill_D112 writes to.
+        Dim numeSocietate As String = appShared.ISS.dtSocietati.Select("_Tipuri_Tip='Principală'")(0)("Societati_Denumire")
+        numeSocietate = numeSocietate.Split(" ")(0)
+        dsD012MD.ReadXml(appShared.ISS.FolderGarneTo_Date & "\XML\D112" & "\D112_" & numeSocietate & "_" & unicD112 & ".XML")
         Dim dt As DataTable
         Dim dr As DataRow
         For Each dt In dsD012MD.Tables
