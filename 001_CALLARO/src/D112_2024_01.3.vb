@@ -152,7 +152,7 @@ Partial Public Class D112_2024_01
 
         strSel = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat &
                 " AND data <= '" & ist.GetDateForSQL(dataStatCalc) & "' " &
-                " AND data >= '" & ist.GetDateForSQL(dInc) & "'"
+                " AND data >= '" & ist.GetDateForSQL(dInc) & "' ORDER BY data"
 
         Dim dt As DataTable = ist.GetTableFromSelect(strSel)
         Dim ziIncLucr As Boolean = True
@@ -214,10 +214,10 @@ Partial Public Class D112_2024_01
             End Select
             ' Runs of two or three spaces are collapsed before splitting. The first token becomes
             ' nume, the second prenume, and further tokens are dropped.
-            Dim filDen() As String = drPI("Denumire").ToString.Replace("   ", " ").Replace("  ", " ").Split(" ")
+            Dim filDen() As String = drPI("Denumire").ToString.Replace("   ", " ").Replace("  ", " ").Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
             drD112New.Item("cnp") = drPI("CNP")
-            drD112New.Item("nume") = filDen(0)
-            drD112New.Item("prenume") = filDen(1)
+            drD112New.Item("nume") = If(filDen.Length > 0, filDen(0), "")
+            drD112New.Item("prenume") = If(filDen.Length > 1, filDen(1), "")
             drD112New.Item("asigurat_Id") = nrcrt
             dsD112.Tables("coAsigurati").Rows.Add(drD112New)
             Return True
