@@ -358,7 +358,7 @@ Partial Public Class D112_2024_01
         If CInt(drCSP("CalculStatPlata_VenitFaraTaxe")) > 0 Then
             drD112New("B2_5S") = CInt(drCSP("CalculStatPlata_VenitFaraTaxe"))  ' DUPA ART 60
             ' The combined base is the health base plus the untaxed income.
-            drD112New("B2_5C") = drD112New("B2_5") + drD112New("B2_5S")
+            drD112New("B2_5C") = ist.getIntegerValue(drD112New("B2_5")) + drD112New("B2_5S")
             drD112New("B2_6S") = 0                                                  ' DUPA ART 60
             drD112New("B2_6C") = 0
             drD112New("B2_7S") = 0                                                  ' DUPA ART 60
