@@ -411,7 +411,9 @@ Partial Public Class D112_2024_01
                     drD112New("E3_56") = DBNull.Value
                     drD112New("E3_59") = DBNull.Value
                     drD112New("E3_10") = DBNull.Value
+                    drD112New("E3_72") = DBNull.Value
                     drD112New("E3_73") = DBNull.Value
+                    drD112New("E3_74") = DBNull.Value
                     drD112New("E3_75") = DBNull.Value
                     drD112New("E3_57") = DBNull.Value
                     drD112New("E3_58") = DBNull.Value
