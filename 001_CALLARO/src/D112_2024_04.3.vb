@@ -137,7 +137,7 @@ Partial Public Class D112_2024_04
         ' The timesheet scan starts at the current leave base start date, and that date is the
         ' default dataAng.
         Dim dtStart As Date = iscom.GetCMBazaActual(dataCalcul, IdSalariat)("DataIni")
-        Dim strsql As String = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " AND data <= '" & ist.GetDateForSQL(dataCalcul) & "' " & " AND data >= '" & ist.GetDateForSQL(dtStart) & "'"
+        Dim strsql As String = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " AND data <= '" & ist.GetDateForSQL(dataCalcul) & "' " & " AND data >= '" & ist.GetDateForSQL(dtStart) & "' ORDER BY data"
         Dim dtPontaj As DataTable = ist.GetTableFromSelect(strsql)
         Dim DataAng_prima As Boolean = False
         For Each dr As DataRow In dtPontaj.Rows
