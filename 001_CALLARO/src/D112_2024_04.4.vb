@@ -73,16 +73,20 @@ Partial Public Class D112_2024_04
                         obDetCSP.dataD2 = New Date(intervalStat.PrimaZi.Year, intervalStat.PrimaZi.Month, idx - 1)
                         dicD2CSP.Add(obDetCSP.dataD1.Day, obDetCSP)
                         If intervalStat.Este_ZiLucratoare(idx) Then
-                            p = ist.getStringValue(drPont("z" & zi))
+                            p = ""
                         End If
 
                     End If
                 End If
                 idx += 1
             Loop Until idx > 31
+            If {"D1", "D2"}.Contains(p) AndAlso Not dicD2CSP.ContainsKey(obDetCSP.dataD1.Day) Then
+                obDetCSP.dataD2 = New Date(intervalStat.UltimaZi.Year, intervalStat.UltimaZi.Month, intervalStat.UltimaZi.Day)
+                dicD2CSP.Add(obDetCSP.dataD1.Day, obDetCSP)
+            End If
         Next
-        ' Only the last posting can still be open here. It is closed on the last day of the period
-        ' unless it was already stored.
+        ' A posting still open here is closed on the last day of the period unless it was already
+        ' stored.
         If Not IsNothing(obDetCSP) AndAlso Not dicD2CSP.ContainsKey(obDetCSP.dataD1.Day) Then
             obDetCSP.dataD2 = New Date(intervalStat.UltimaZi.Year, intervalStat.UltimaZi.Month, intervalStat.UltimaZi.Day)
             dicD2CSP.Add(obDetCSP.dataD1.Day, obDetCSP)
@@ -349,10 +353,9 @@ Partial Public Class D112_2024_04
             bazaCassB4_5 += drD112New("B1_17")
             drD112New("asigurat_Id") = nrcrt
             dsD112.Tables("asiguratB1").Rows.Add(drD112New)
+            ' Of the rows built in this method, only the LSC row sets B1_16 to non-zero.
+            C1_11 += ist.getIntegerValue(drD112New("B1_16"))
         End If
-        ' This uses the last row built. Of the rows built in this method, only the LSC row sets
-        ' B1_16 to non-zero.
-        C1_11 += ist.getIntegerValue(drD112New("B1_16"))
     End Sub
 
     Private Sub Secţiunea_Asigurat_B2(ByVal drCSP As DataRow)
@@ -389,7 +392,7 @@ Partial Public Class D112_2024_04
         ' income. Otherwise all S and C fields are 0.
         If CInt(drCSP("CalculStatPlata_VenitFaraTaxe")) > 0 Then
             drD112New("B2_5S") = CInt(drCSP("CalculStatPlata_VenitFaraTaxe"))
-            drD112New("B2_5C") = drD112New("B2_5") + drD112New("B2_5S")
+            drD112New("B2_5C") = ist.getIntegerValue(drD112New("B2_5")) + drD112New("B2_5S")
             drD112New("B2_6S") = 0
             drD112New("B2_6C") = 0
             drD112New("B2_7S") = 0
