@@ -350,8 +350,6 @@ Partial Public Class D112_2024_04
             drD112New("E3_83") = DBNull.Value
             drD112New("E3_92") = DBNull.Value
             drD112New("E3_93") = DBNull.Value
-            drD112New("E3_94") = DBNull.Value
-            drD112New("E3_95") = DBNull.Value
             drD112New("asigurat_Id") = nrcrt
             dsD112.Tables("asiguratE3").Rows.Add(drD112New)
         Else
@@ -482,7 +480,9 @@ Partial Public Class D112_2024_04
                     drD112New("E3_59") = DBNull.Value
 
                     drD112New("E3_10") = DBNull.Value
+                    drD112New("E3_72") = DBNull.Value
                     drD112New("E3_73") = DBNull.Value
+                    drD112New("E3_74") = DBNull.Value
                     drD112New("E3_75") = DBNull.Value
                     drD112New("E3_57") = DBNull.Value
                     drD112New("E3_58") = DBNull.Value
@@ -584,8 +584,6 @@ Partial Public Class D112_2024_04
                 drD112New("E3_83") = DBNull.Value
                 drD112New("E3_92") = DBNull.Value
                 drD112New("E3_93") = DBNull.Value
-                drD112New("E3_94") = DBNull.Value
-                drD112New("E3_95") = DBNull.Value
                 drD112New("asigurat_Id") = nrcrt
                 dsD112.Tables("asiguratE3").Rows.Add(drD112New)
             End If
