@@ -350,9 +350,8 @@ Partial Public Class D112_2024_04
         Else : luna_r = ""
         End If
         If tipRect > 0 Then
-            ' For a rectification, the type and the first 10 characters of today's date are
-            ' appended. That date text depends on the current culture.
-            unicD112 = DataStat.Year & "." & luna_r & DataStat.Month & "_REC _" & tipRect & "_" & Today.ToString.Substring(0, 10)
+            ' For a rectification, the type and today's date as dd.MM.yyyy are appended.
+            unicD112 = DataStat.Year & "." & luna_r & DataStat.Month & "_REC _" & tipRect & "_" & Today.ToString("dd.MM.yyyy", Globalization.CultureInfo.InvariantCulture)
         Else
             unicD112 = DataStat.Year & "." & luna_r & DataStat.Month
         End If
