@@ -77,7 +77,7 @@ Partial Public Class D112_2025_02
         Dim Dat As Date = iscom.GetCMBazaActual(dtStat, IdSalariat)("DataIni")
         Dim DataStop As Date
         Dim strSQL As String = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " AND data <= '" & ist.GetDateForSQL(dtStat) &
-                "'  AND data >= '" & ist.GetDateForSQL(Dat) & "'"
+                "'  AND data >= '" & ist.GetDateForSQL(Dat) & "' ORDER BY data"
         Dim tabMP As DataTable = ist.GetTableFromSelect(strSQL)
         Dim prm As Boolean = True
         For Each drMP As DataRow In tabMP.Rows
@@ -141,6 +141,10 @@ Partial Public Class D112_2025_02
         ' Denumire must hold surname and first name separated by spaces. Runs of two or three
         ' spaces are collapsed first, and words after the second are ignored.
         Dim somn() As String = drPI("Denumire").ToString.Replace("   ", " ").Replace("  ", " ").Split(" ")
+        If somn.Length < 2 Then
+            m &= vbCrLf & "Coasiguratul " & drPI("Denumire").ToString & " nu are numele si prenumele separate prin spatiu"
+            Return False
+        End If
         drD112New("cnp") = drPI("CNP")
         drD112New("nume") = somn(0)
         drD112New("prenume") = somn(1)
