@@ -53,7 +53,7 @@ Partial Public Class D112_2025_02
                     rdet.dataD2 = New Date(intervalStat.PrimaZi.Year, intervalStat.PrimaZi.Month, x - 1)
                     dictdet1.Add(rdet.dataD1.Day, rdet)
                     If intervalStat.Este_ZiLucratoare(x) Then
-                        cod = ist.getStringValue(dr2("z" & z))
+                        cod = ""
                     End If
                 End If
             Next
@@ -320,9 +320,9 @@ Partial Public Class D112_2025_02
             dsD112.Tables("asiguratB1").Rows.Add(drD112New)
         End If
 
-        ' This adds B1_16 from whichever row was assigned to drD112New last. Only the leave row
+        ' This adds B1_16 from the leave row when one was written this call. Only the leave row
         ' above sets B1_16 to a non-zero value.
-        C1_11 += ist.getIntegerValue(drD112New("B1_16"))
+        If ist.getIntegerValue(drCSP("CalculStatPlata_NrZileLSC")) > 0 Then C1_11 += ist.getIntegerValue(drD112New("B1_16"))
     End Sub
 
     Private Sub Secţiunea_Asigurat_B2(ByVal drCSP As DataRow)
@@ -363,7 +363,7 @@ Partial Public Class D112_2025_02
         If CInt(drCSP("CalculStatPlata_VenitFaraTaxe")) > 0 Then
             drD112New("B2_5S") = CInt(drCSP("CalculStatPlata_VenitFaraTaxe"))
             ' For example, 4000 taxed plus 300 tax-free gives 4300.
-            drD112New("B2_5C") = drD112New("B2_5") + drD112New("B2_5S")
+            drD112New("B2_5C") = ist.getIntegerValue(drD112New("B2_5")) + drD112New("B2_5S")
 
             drD112New("B2_6S") = 0
             drD112New("B2_6C") = 0
