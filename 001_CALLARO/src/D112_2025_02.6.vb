@@ -261,7 +261,7 @@ Partial Public Class D112_2025_02
                 drD112New("E3_68") = valoareTotalaALT847
                 drD112New("E3_77") = valoareTotalaALT849
                 drD112New("E3_78") = valoareTotalaALT8411
-                drD112New("E3_79") = getIntegerValue(drVenitAsimilatAvantaje.Compute("SUM(SalAlteVenituri_Valoare)", "xTipVenitD112_CodD112='8.4.11'"))
+                drD112New("E3_79") = getIntegerValue(drVenitAsimilatAvantaje.Compute("SUM(SalAlteVenituri_Valoare)", "xTipVenitD112_CodD112='8.5.7'"))
 
                 drD112New("E3_86") = getIntegerValue(drVenitAsimilatAvantaje.Compute("SUM(SalAlteVenituri_Valoare)", "xTipVenitD112_CodD112='8.4.1B'")) '8.4.1.1 Contributia manager/administrator 
                 drD112New("E3_87") = getIntegerValue(drVenitAsimilatAvantaje.Compute("SUM(SalAlteVenituri_Valoare)", "xTipVenitD112_CodD112='8.4.2B'")) '8.4.2.1 Suma determinata de manager/administrator
@@ -448,7 +448,9 @@ Partial Public Class D112_2025_02
                     drD112New("E3_56") = DBNull.Value
                     drD112New("E3_59") = DBNull.Value
                     drD112New("E3_10") = DBNull.Value
+                    drD112New("E3_72") = DBNull.Value
                     drD112New("E3_73") = DBNull.Value
+                    drD112New("E3_74") = DBNull.Value
                     drD112New("E3_75") = DBNull.Value
                     drD112New("E3_57") = DBNull.Value
                     drD112New("E3_58") = DBNull.Value
