@@ -398,7 +398,7 @@ Partial Public Class D112_2025_02
                     'schimb specificatiile de anaf de schema xmlns="${project.groupId}:declaratie_unica:${project.artifactId}:v${project.version}
                     linieSalv = linie.Trim.Replace(">", " xmlns=""mfp:anaf:dgti:declaratie_unica:declaratie:v6"">")
                 ElseIf linie Like "*asiguratD*" Then
-                    asigD.Add(linie)
+                    asigD.Add(linie.Replace("D_4=""""", "").Replace("D_3=""""", ""))
                 ElseIf linie Like "*asiguratE*" And asigD.Count > 0 Then
                     For i As Integer = 0 To asigD.Count - 1
                         linieSalv += asigD(i)
