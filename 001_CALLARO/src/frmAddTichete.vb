@@ -39,7 +39,7 @@ Public Class frmAddTichete
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         ' Meal and gift defaults are kept in separate settings, while the proportional flag is
         ' shared by both types.
-        If (ckbPredefinit.Checked) Then
+        If (ckbPredefinit.Checked AndAlso IsNumeric(txtValTichet.Text) AndAlso IsNumeric(txtNrTichete.Text) AndAlso txtNrTichete.Text >= 0) Then
             If (rbtMasa.Checked) Then
                 My.Settings.AddTicheteProportional = ckbProportional.Checked
                 My.Settings.AddTicheteMasaValoareTichet = txtValTichet.Text
@@ -56,7 +56,7 @@ Public Class frmAddTichete
         If (Not IsNumeric(txtValTichet.Text) Or Not IsNumeric(txtNrTichete.Text)) Then
             MsgBox("Valoare si numărul de tichete trebuie sa fie număr")
             Return
-        ElseIf (txtNrTichete.Text > nrZileMAx) Then
+        ElseIf (txtNrTichete.Text > nrZileMAx OrElse txtNrTichete.Text < 1) Then
             MsgBox("Numărul de tichete trebuie să fie între 1 și " & nrZileMAx)
             Return
         ElseIf (rbtMasa.Checked AndAlso txtValTichet.Text > valMAxTichete) Then
@@ -91,12 +91,12 @@ Public Class frmAddTichete
             End If
         Else
             IdTip = 116
-            If (My.Settings.AddTicheteMasaNrTichete = 0) Then
+            If (My.Settings.AddTicheteCadouNrTichete = 0) Then
                 txtNrTichete.Text = txtNrZileLucLuna.Text
             Else
                 txtNrTichete.Text = My.Settings.AddTicheteCadouNrTichete
             End If
-            If (My.Settings.AddTicheteMasaValoareTichet = 0) Then
+            If (My.Settings.AddTicheteCadouValoareTichet = 0) Then
                 txtValTichet.Text = txtValoareMaxTichet.Text
             Else
                 txtValTichet.Text = My.Settings.AddTicheteCadouValoareTichet
