@@ -38,7 +38,7 @@ Public Class frmDocument
             ist.InsertFileToSQL("DocAtasate", CInt(icgDoc.CurrentDataRow.Item("DocAtasate_Id")), True)
             icgDoc.ResetGrid()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
