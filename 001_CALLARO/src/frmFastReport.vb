@@ -249,8 +249,8 @@ Partial Public Class frmFastReport
         Dim totZileFemei As Integer = 0
         Dim totZileObligBarbati As Integer = 0
         Dim totCMBarbati As Integer = 0
-        Dim totMedieSalObl As Integer = 0
-        Dim totOreObligBarbati As Integer = 0
+        Dim totMedieSalObl As Double = 0
+        Dim totOreObligBarbati As Double = 0
         Dim totOreFemeiPontaj As Integer = 0
         Dim totOreFemei As Integer = 0
         Dim totOreBarbatiPontaj As Integer = 0
@@ -332,8 +332,8 @@ Partial Public Class frmFastReport
                         totZileObligBarbati += nrBarbOblig
                         totZileFemei += nrBarbAligConco
                         totCMBarbati += nrBarbObligConco
-                        ' These totals are Integer, so each day's fractional sum is rounded when
-                        ' added. For example, 2.5 becomes 2.
+                        ' These totals are Double, so each day's fractional sum is kept as is when
+                        ' added. For example, 2.5 stays 2.5.
                         totMedieSalObl += nrProcOreBarbAlg
                         totOreObligBarbati += nrProcOreBarbOblig
                         totOreFemeiPontaj += totOreFemeiProd
