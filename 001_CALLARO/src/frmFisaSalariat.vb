@@ -262,7 +262,7 @@ Public Class frmFisaSalariat
         ' A continuation without its initial certificate has no first day, so no stage to check.
         If Not IsDBNull(rW("ConcediiMedicale_PrimaZiCM").Value) Then ValidareStagiu(Valid, IdTipCM, rW)
 
-        If PrimaZiCM > dataStart Then
+        If PrimaZiCM > Date.MinValue AndAlso PrimaZiCM < dataStart Then
             If (dataStop.Subtract(PrimaZiCM).Days >= 90) AndAlso (NrAvizMedic = "") Then
                 AddToMessageCMed("Concediile medicale mai mari de 90 de zile trebuie completate cu Nr. aviz medic expert al CASS")
                 Valid = False
@@ -382,7 +382,7 @@ Public Class frmFisaSalariat
         Dim NZLReturnCM As Integer
         ' Select Case True takes the first branch that holds. From 1 Oct 2018 the listed types
         ' return -1 and the others get the working days of the six months before the leave's
-        ' month. From July through August 2018, types 8, 9 and 15 need 22 days and the rest need
+        ' month. From July through September 2018, types 8, 9 and 15 need 22 days and the rest need
         ' 132. Before July 2018 every type needs 22. Other dates reach Case Else and return -1.
         Select Case True
 
@@ -396,7 +396,7 @@ Public Class frmFisaSalariat
                                              PrimaZiConcediu.AddDays(-1 * PrimaZiConcediu.Day + 1).AddDays(-1)).NrZileLucratoare
                 End If
 
-            Case (PrimaZiCM >= ist.GetData(1, 7, 2018)) And (PrimaZiCM < ist.GetData(1, 9, 2018))
+            Case (PrimaZiCM >= ist.GetData(1, 7, 2018)) And (PrimaZiCM < ist.GetData(1, 10, 2018))
                 If OpereazaSatgiuri = ((PrimaZiCM < ist.GetData(1, 7, 2018)) Or (idTipCMed = 8) Or (idTipCMed = 9) Or (idTipCMed = 15)) Then
                     NZLReturnCM = 22
                 Else
@@ -809,6 +809,9 @@ Public Class frmFisaSalariat
 
         For Each IdInt As Integer In icgCO.arrModifRows
             Dim DataDeLa As Date = CDate(icgCO.dtGrid.Rows.Find(IdInt)("SalCO_DataIni"))
+            If DataDeLa <= DataBlocajultimaZiLuna Then
+                Return "Nu pot fi modificate concedii cu Data intrării în vigoare mai devreme decât data unui stat de plată închis. " & vbNewLine & DataBlocajultimaZiLuna
+            End If
             If icgCO.dtGrid.Rows.Find(IdInt)("SalCO_idObiectTipuri") = 4 Then
                 Dim dataColab As Date = CDate(icgCO.dtGrid.Rows.Find(IdInt)("SalCO_DataFinal"))
                 ' This moves to the last day of the month before DataFinal. Example: DataFinal 15
@@ -931,7 +934,7 @@ Public Class frmFisaSalariat
                 For Each row As DataGridViewRow In GridCMedicale.Rows
                     ' Fore and back colors are set equal, so the cell shows only as a green or red
                     ' block.
-                    If CBool(row.Cells("ConcediiMedicale_Valid").Value) Then
+                    If ist.getBoolValue(row.Cells("ConcediiMedicale_Valid").Value) Then
                         row.Cells("ConcediiMedicale_Valid").Style.SelectionBackColor = Color.Green
                         row.Cells("ConcediiMedicale_Valid").Style.BackColor = Color.Green
                         row.Cells("ConcediiMedicale_Valid").Style.SelectionForeColor = Color.Green
@@ -1271,7 +1274,7 @@ Public Class frmFisaSalariat
                     Dim r As Integer = 0
                     ' The end is extended one day at a time until the period holds the requested
                     ' working days.
-                    While NrZileLucratoare <> perCO.NrZileLucratoare
+                    While NrZileLucratoare > perCO.NrZileLucratoare
                         dataTmpSf = dataTmp.AddDays(r)
                         perCO = New isDateTime(dataTmp, dataTmpSf)
                         r += 1
