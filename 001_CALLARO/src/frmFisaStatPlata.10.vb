@@ -10,7 +10,7 @@ Partial Public Class frmFisaStatPlata
     Private Sub AddTichete(ByVal automat As Boolean)
         Dim MsgZeroZileLuc, MsgRotunjire, mtchz, msgerr As String
         Dim nrSal, nuHasTichet As Integer
-        If icgPontaj.Grid.SelectedRows.Count = 0 Then MsgBox("Selectați cel putin un salariat", MsgBoxStyle.Exclamation)
+        If icgPontaj.Grid.SelectedRows.Count = 0 Then MsgBox("Selectați cel putin un salariat", MsgBoxStyle.Exclamation) : Exit Sub
 
         btnViewVenSup.Checked = True
         ' Fiscal parameters for the statement month must be loaded before pValTichetMasa is read
@@ -32,7 +32,7 @@ Partial Public Class frmFisaStatPlata
         Dim ZileProportional As Decimal = 0
 
         If Not automat Then
-            If frmAddTichete.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
+            If frmAddTichete.ShowDialog <> Windows.Forms.DialogResult.OK Then frmAddTichete.Dispose() : Exit Sub
             NrTichete = frmAddTichete.txtNrTichete.Text
             ValTichet = frmAddTichete.txtValTichet.Text
             Proportional = frmAddTichete.ckbProportional.Checked
@@ -48,7 +48,7 @@ Partial Public Class frmFisaStatPlata
             ' Employees whose contract is not their base function get no vouchers and count as not
             ' entitled.
             If Not drnConCM("ContractM_FunctiaDeBaza") Then
-                mtchz = msgTichete & " - Nu are FUNCȚIE DE BAZĂ"
+                mtchz = mtchz & vbNewLine & msgTichete & " - Nu are FUNCȚIE DE BAZĂ"
                 nuHasTichet += 1
 
             Else
@@ -77,7 +77,7 @@ Partial Public Class frmFisaStatPlata
                 ' With no hours present, any existing allocation is deleted and the person counts
                 ' as not entitled.
                 If OrePrNormal < 1 Then
-                    MsgZeroZileLuc = msgTichete & " - Zile prezente în unitate = 0"
+                    MsgZeroZileLuc = MsgZeroZileLuc & vbNewLine & msgTichete & " - Zile prezente în unitate = 0"
                     nuHasTichet += 1
                     If aDrnTich.Count = 1 Then aDrnTich(0).Delete()
                 ElseIf NrTichete = 0 And aDrnTich.Count = 1 Then
@@ -99,7 +99,7 @@ Partial Public Class frmFisaStatPlata
                         ' Proportional count is days present times vouchers per working day. For
                         ' example, 20 × 20/22 is about 18.18 before RotRON rounds it.
                         nrTichetePers = ist.RotRON(NrTHabt * ZileProportional)
-                        If nrTichetePers < NrTichete Then MsgRotunjire = msgTichete & ": Numărul de zile prezent în unitate este mai mic decât " & intervalStat.NrZileLucratoare & ", numărul de tichete ajustat la: " & nrTichetePers
+                        If nrTichetePers < NrTichete Then MsgRotunjire = MsgRotunjire & vbNewLine & msgTichete & ": Numărul de zile prezent în unitate este mai mic decât " & intervalStat.NrZileLucratoare & ", numărul de tichete ajustat la: " & nrTichetePers
                     Else
                         nrTichetePers = NrTichete
                     End If
@@ -109,11 +109,12 @@ Partial Public Class frmFisaStatPlata
                     drnTichet("Valoare") = nrTichetePers * ValTichet
 
                     nrSal += 1
-                    msgerr = msgerr & vbNewLine & msgTichete & " NR TICHETE: " & NrTHabt & "; VALOARE = " & drnTichet("Valoare")
+                    msgerr = msgerr & vbNewLine & msgTichete & " NR TICHETE: " & nrTichetePers & "; VALOARE = " & drnTichet("Valoare")
                 End If
 
             End If
         Next
+        frmAddTichete.Dispose()
         Dim msg As String = "Au fost acordate  tichete pentru " & nrSal & " persoane"
         If nuHasTichet > 0 Then msg &= vbNewLine & vbNewLine & "Un număr de " & nuHasTichet & " persoane nu au dreptul la Tichete"
 
