@@ -28,6 +28,7 @@ Partial Public Class frmFisaStatPlata
 
     Public Sub New()
         MyBase.New()
+        InitializeComponent()
         icsal = New isClient.Salarii(ISS.CIF)
     End Sub
     Public Sub New(ByVal IdLinie As Integer, icgParent As torvaTia.isGrid)
