@@ -429,7 +429,7 @@ Partial Public Class frmFisaStatPlata
             MsgBox("Statul de plată generat cu ERORI! ", MsgBoxStyle.Exclamation, "ERORI")
             SetErrInStat(mesErrTotal, True)
         Else
-            MsgBox("Statul de plată generat cu succes! durată:" & (Now - t).Seconds)
+            MsgBox("Statul de plată generat cu succes! durată:" & CInt((Now - t).TotalSeconds))
             SetErrInStat(mesErrTotal, True)
         End If
         Me.Cursor = Cursors.Default
@@ -446,7 +446,7 @@ Partial Public Class frmFisaStatPlata
             iciFisa.drImput("StatePlata_MsgErr") = mesErr
             iciFisa.UpdateImput(False)
         Else
-            mesErr = iciFisa.drImput("StatePlata_MsgErr")
+            mesErr = iciFisa.drImput("StatePlata_MsgErr").ToString
 
         End If
 
