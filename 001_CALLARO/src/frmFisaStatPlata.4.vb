@@ -69,7 +69,6 @@ Partial Public Class frmFisaStatPlata
                 Else
                     sCAScm = 0
                 End If
-                sCAScm = iscom.psCAScn
             Case "2"
                 MsgBox("Nu este tratat sCAS la conditii de muncă = 2")
             Case "3"
@@ -383,7 +382,7 @@ Partial Public Class frmFisaStatPlata
 
             ' STC and LSC net amounts enter the net salary only from 2019.
             If DataStat >= ist.GetData(1, 1, 2019) Then
-                SalariuNet = VenitNet - IPV + VenitNetstc - IPVstc + VenitNetlsc - IPVlsc
+                SalariuNet = VenitNet + VenitNetScutit - IPV + VenitNetstc - IPVstc + VenitNetlsc - IPVlsc
             Else
                 SalariuNet = VenitNet - IPV
             End If
