@@ -375,10 +375,10 @@ Partial Public Class frmFisaStatPlata
 
             Case DataStat >= #8/1/2017# And DataStat < #1/1/2018#
                 Dim aCASCM_Majorat As Integer = 0
-                ' aCASCM_Majorat is always 0, so only the sick-leave base is charged here and
-                ' realized income is not.
-                aCAS_Realizat = ist.RotRON((aCASCM_Majorat + BazaCAScm) * (iscom.paCAS / 100))
-                aCAS_supSoc = ist.RotRON((aCASCM_Majorat + BazaCAScm) * (psCAS / 100))
+                ' aCASCM_Majorat is always 0, so only realized income and the sick-leave base
+                ' are charged here.
+                aCAS_Realizat = ist.RotRON((VenitTotalRealizat + aCASCM_Majorat + BazaCAScm) * (iscom.paCAS / 100))
+                aCAS_supSoc = ist.RotRON((VenitTotalRealizat + aCASCM_Majorat + BazaCAScm) * (psCAS / 100))
 
             Case DataStat >= #2/1/2017# And DataStat < #8/1/2017#
                 ' The parts written to aCASr, aCAScm, sCASr and sCAScm are left unrounded, and
@@ -592,7 +592,7 @@ Partial Public Class frmFisaStatPlata
                 aCASS_SupSoc = sCASSr + sCASScm 'dif cas lunara
             Case DataStat >= #8/1/2017# And DataStat < #1/1/2018#
                 aCASS_Realizat = ist.RotRON(VenitTotalRealizat * iscom.paCASS / 100)
-                sCASSr = ist.RotRON(Venit * iscom.paCASS / 100)
+                sCASSr = ist.RotRON(VenitTotalRealizat * iscom.psCASS / 100)
                 aCASS_SupSoc = sCASSr + sCASScm 'dif cas luna curenta
         End Select
     End Sub
