@@ -103,7 +103,7 @@ Partial Public Class frmFisaStatPlata
             drCalcSP("CalculStatPlata_NormaOre") = -1
         End If
         If IsDBNull(drCMActiva("ContractM_idConditiiMunca")) OrElse drCMActiva("ContractM_idConditiiMunca") > 4 Then
-            strErrCM = " - Condiții de muncă incorect sau lipsa"
+            strErrCM &= " - Condiții de muncă incorect sau lipsa"
             drCalcSP("CalculStatPlata_NormaOre") = -1
         End If
         Return strErrCM
@@ -261,9 +261,9 @@ Partial Public Class frmFisaStatPlata
     ''' <param name="Multiple">multiplu la care se rotunjeste</param>
     ''' <returns>valoarea finala rotunjita</returns>
     Public Function MRound(ByVal Number As Double, ByVal Multiple As Double) As Double
-        ' Math.Round rounds halves to even. Example: MRound(2025, 50) is 40.5 × 50, which gives 40
-        ' × 50 = 2000.
-        Return Math.Round(Number / Multiple, 0) * Multiple
+        ' Halves are rounded away from zero. Example: MRound(2025, 50) is 40.5 × 50, which gives 41
+        ' × 50 = 2050.
+        Return Math.Round(Number / Multiple, 0, MidpointRounding.AwayFromZero) * Multiple
     End Function
 
     Private Sub ShowHideColStatPlata()
@@ -303,7 +303,7 @@ Partial Public Class frmFisaStatPlata
         ' toggles.
         GridStat.Columns("CalculStatPlata_aCAScm").Visible = btnShowCMedicale.Checked And btnShowContrA.Checked
         GridStat.Columns("CalculStatPlata_aSOMAJcm").Visible = btnShowCMedicale.Checked And btnShowContrA.Checked
-        GridStat.Columns("CalculStatPlata_sCAScm").Visible = btnShowCMedicale.Checked And btnShowContrA.Checked
+        GridStat.Columns("CalculStatPlata_aCASScm").Visible = btnShowCMedicale.Checked And btnShowContrA.Checked
 
         GridStat.Columns("CalculStatPlata_ZileCP").Visible = btnShowContrA.Checked
         GridStat.Columns("CalculStatPlata_VenitCP").Visible = btnShowContrA.Checked
