@@ -266,7 +266,7 @@ Partial Public Class frmFisaStatPlata
             ' Without a current contract the row gets no totals and is not saved. A checked row
             ' raises a message, and an unchecked one is queued in oListDelete.
             If IsNothing(oRowDatc) Then
-                If oRow("MatrixPontaj_Verificat") = True Then
+                If Not IsDBNull(oRow("MatrixPontaj_Verificat")) AndAlso oRow("MatrixPontaj_Verificat") = True Then
                     MessageBox.Show("Angajatul " & oRow("MatrixPontaj_Nume") & " nu are contract definit." & vbNewLine &
                                     "Scoateti flagul ""Ok"" din linia pontajului")
                 Else
@@ -314,9 +314,9 @@ Partial Public Class frmFisaStatPlata
 
             End If
             ' The days present are the days with numeric hours, minus the SalDiurna days starting
-            ' this month. When the count is zero, ZilePrezent is not written.
+            ' this month. When the count is zero, ZilePrezent is cleared.
             If totZiPontaj = 0 Then
-                oRow("MatrixPontaj_OrePont") = System.DBNull.Value
+                oRow("MatrixPontaj_ZilePrezent") = System.DBNull.Value
             Else
                 Dim dtSalDiurna As New DataTable("SalDiurna")
                 ist.FillTable(dtSalDiurna, "DataIni >='" & ist.GetDateForSQL(intervalStat.PrimaZi, Utile._ReturnDateTime.Data) & _
