@@ -61,11 +61,13 @@ Public Class frmOpApp
         icgSocietate.ispIdInterogare = 4194
 
 
-        btnGetRolKeys = New ToolStripButton(ist.GetImageSql("refresh.ico"))
-        btnAddImages = New ToolStripButton(ist.GetImageSql("down.ico"))
+        If IsNothing(btnGetRolKeys) Then
+            btnGetRolKeys = New ToolStripButton(ist.GetImageSql("refresh.ico"))
+            btnAddImages = New ToolStripButton(ist.GetImageSql("down.ico"))
 
-        icgImagini.bara.Items.Add(btnAddImages)
-        IcgRolKey.bara.Items.Add(btnGetRolKeys)
+            icgImagini.bara.Items.Add(btnAddImages)
+            IcgRolKey.bara.Items.Add(btnGetRolKeys)
+        End If
 
         dgvUserRol = icgRol.Grid
 
@@ -109,7 +111,9 @@ Public Class frmOpApp
     Private Sub btnFont_Click(sender As Object, e As EventArgs) Handles btnFont.Click
         Dim d As New FontDialog()
         d.ShowColor = True
-        d.ShowDialog()
+        If d.ShowDialog() <> DialogResult.OK Then
+            Exit Sub
+        End If
         ISS.FontMediu = d.Font
         lblFont1.Font = ISS.FontMediu
         ' The label reads, for example, "Arial, 9.75, Bold = False".
