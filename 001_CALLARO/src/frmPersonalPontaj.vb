@@ -25,7 +25,7 @@ Public Class frmPersonalPontaj
     ''' Starting from 20, each double click goes 40, 80, then wraps to 5, 10, 20.
     ''' </summary>
     Private Sub dScaler_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dScaler.MouseDoubleClick
-        If zoom = 80 Then
+        If zoom * 2 > 80 Then
             zoom = 5
         Else
             zoom *= 2
