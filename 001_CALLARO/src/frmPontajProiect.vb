@@ -26,6 +26,7 @@ Public Class frmPontajProiect
 
         For Each row As DataGridViewRow In frm.dgvSelectedRows
         Next
+        frm.Dispose()
 
     End Sub
   
