@@ -35,6 +35,12 @@ Public Class icViewer_D112
         icgAsigurat.ispIdInterogare = 2020
         icgAsiguratGrid = icgAsigurat.Grid
 
+        For Each c As Control In pan2.Controls.OfType(Of Control).ToList()
+          Dim lbls = c.Controls.OfType(Of Label).ToList()
+          c.Dispose()
+          For Each l As Label In lbls : l.Font.Dispose() : Next
+          If TypeOf c Is DataGridView Then DirectCast(c, DataGridView).DefaultCellStyle.Font.Dispose()
+        Next
         pan2.Controls.Clear()
         ' Every grid and header panel docks to the top, and later controls stack above earlier
         ' ones. Walking the IDs in descending order therefore shows the tables in ascending order,
@@ -204,7 +210,7 @@ Public Class icViewer_D112
     Dim [of] As New OpenFileDialog
     [of].Multiselect = True
     [of].Filter = "(*.xml)|*.xml;*.XML"
-    If [of].ShowDialog = Windows.Forms.DialogResult.Cancel Then Me.Dispose()
+    If [of].ShowDialog = Windows.Forms.DialogResult.Cancel Then Return
     Dim dtAfiss As New DataTable
     dtAfiss.Columns.AddRange({New DataColumn("data"), New DataColumn("xmlName"), New DataColumn("xmlPath")})
     For Each fName In [of].FileNames
