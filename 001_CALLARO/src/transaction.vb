@@ -11,6 +11,7 @@ Public Class transaction
             "INSERT INTO Courses(CourseName, Duration) VALUES ('Programming', '1 Year')", cnn)
         Dim trans As SqlTransaction
 
+        Try
         ' Open connection.
         cnn.Open()
 
@@ -43,8 +44,10 @@ Public Class transaction
                 trans.Rollback()
         End Select
 
+        Finally
         'Finally, clean-up 
         cnn.Close()
+        End Try
 
     End Sub
 End Class
