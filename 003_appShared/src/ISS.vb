@@ -266,8 +266,11 @@ Public Class ISS
         cmd.CommandText = sqlCmd
 
         cn.Open()
-        cmd.ExecuteNonQuery()
-        cn.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            cn.Close()
+        End Try
     End Sub
     Private Shared Function GetStringForSQL(objValue As Object) As String
         Dim ret As String = ""
