@@ -62,7 +62,7 @@ Public Class Registratura
 
         ' New rows go into the same table that is searched, so repeated codes from the source are
         ' also added only once.
-        Dim drs() As DataRow = dtNewlist.Select("cod='" & dr("cod") & "'")
+        Dim drs() As DataRow = dtNewlist.Select("cod='" & dr("cod").ToString.Replace("'", "''") & "'")
         If drs.Count = 0 Then
 
           Dim newrw As DataRow = dtNewlist.NewRow
@@ -216,7 +216,7 @@ Public Class Registratura
         bar.Increment(1)
         bar.Refresh()
 
-        Dim drs() As DataRow = dtNewlist.Select("cod='" & dr("cod").ToString.Replace("'", " ") & "'")
+        Dim drs() As DataRow = dtNewlist.Select("cod='" & dr("cod").ToString.Replace("'", "''") & "'")
         If drs.Count = 0 Then
 
           Dim newrw As DataRow = dtNewlist.NewRow
