@@ -432,10 +432,12 @@ Public Class Salarii
                     ElseIf arrSalariat.Length > 1 Then
                         numeS = numeS & vbCrLf & "CNP duplicat <<" & rs.Item("cnp").ToString & ">> în tabela Salariati"
                         Debug.Print(numeS)
+                        nonVerificat = True
                         Continue For
                     ElseIf arrSalariat.Length = 0 Then
                         numeS = numeS & vbCrLf & "CNP inexistent <<" & rs.Item("cnp").ToString & ">> în tabela Salariati"
                         Debug.Print(numeS)
+                        nonVerificat = True
                         Continue For
                     End If
 
