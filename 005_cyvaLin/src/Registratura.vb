@@ -32,6 +32,8 @@ Public Class Registratura
         Dim query As String
         Dim idEmp As Integer
 
+        Try
+
         ' The company filter is added only when auxemp has more than one row. With a single
         ' company, every work order is read.
         If CInt(ist.executeScalar("SELECT count(*) FROM [" & appShared.ISS.ServerNameSIGRID & "].[" & appShared.ISS.DataBaseNameSIGRID & "].dbo.auxemp")) > 1 Then
@@ -53,8 +55,6 @@ Public Class Registratura
                 "                                    ON con.ide = obr.ide" & vbCrLf &
                 "                            WHERE        " & vbCrLf &
                 "                                    (con.tip = 42)" & FilterEmp
-
-        Try
 
             Dim dtSigLucrari As DataTable = ist.GetTableFromSelect(query)
             frmBarProgress.Value = 20
@@ -248,7 +248,7 @@ Public Class Registratura
                 frmBarProgress.Increment(1)
                 frmBarProgress.Refresh()
 
-                Dim rwRegFactura() As DataRow = dtRegFacturaVanzare.Select("cod='" & rwSigFactura("cod").ToString.Replace("'", " ") & "'")
+                Dim rwRegFactura() As DataRow = dtRegFacturaVanzare.Select("cod='" & rwSigFactura("cod").ToString.Replace("'", "''") & "'")
 
                 If rwRegFactura.Count = 0 Then
                     Dim NewRw As DataRow
