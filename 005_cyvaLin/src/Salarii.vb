@@ -60,7 +60,7 @@ Public Class Salarii
                 Dim ss As String = "Nr. Linii  =;" & nrViramente.ToString & ";SumaTotala=;" & sumaViramente.ToString
                 sb.AppendLine(ss)
                 ' The file name is built from the current time to the minute.
-                Dim numeFile As String = Format(Now, "yyMMddhhmm").ToString & ".csv"
+                Dim numeFile As String = Format(Now, "yyMMddHHmm").ToString & ".csv"
                 ist.TextSaveInFile(numeFile, sb.ToString, "", True)
             End If
         End If
