@@ -252,7 +252,7 @@ Public Class Salarii
             ' VB array bounds are inclusive, so this gives Rows.Count + 5 slots: 5 fixed credits
             ' plus one per deduction. With 2 deductions that is 7. SetNotaSalarii writes a line
             ' for every slot, so the +4 must stay equal to cCredit.Length - 1.
-            Dim dim1 As Integer = dtRetineri.Rows.Count + 4
+            Dim dim1 As Integer = If(IsNothing(dtRetineri), 0, dtRetineri.Rows.Count) + 4
 
             Dim Credit(dim1) As Integer
             Dim CreditSum(dim1) As Double
@@ -318,7 +318,7 @@ Public Class Salarii
 
             ' Gives Rows.Count + 4 slots: the 4 fixed credits below plus one per deduction. The +3
             ' must track cCredit.Length - 1.
-            Dim dim1 As Integer = dtRetineri.Rows.Count + 3
+            Dim dim1 As Integer = If(IsNothing(dtRetineri), 0, dtRetineri.Rows.Count) + 3
 
             Dim Credit(dim1) As Integer
             Dim CreditSum(dim1) As Double
@@ -408,7 +408,7 @@ Public Class Salarii
 
             drSalariat!Salariat_cnp = cnp
             drSalariat!Salariat_Nume = drSigIpulSal!nume.ToString
-            If drSigIpulSal!prenume2.ToString.Length > 0 Then 'pentru cetatenii straini
+            If drSigIpulSal!prenume2.ToString.Length = 0 Then 'pentru cetatenii straini
                 drSalariat!Salariat_Prenume = drSigIpulSal!prenume.ToString
             Else
                 drSalariat!Salariat_Prenume = drSigIpulSal!prenume.ToString & " " & drSigIpulSal!prenume2.ToString
