@@ -80,6 +80,7 @@ Public Class isDataTable
     End Function
 
     Public Sub ReFill(Optional ByVal strWhere As String = "")
+        If strWhere <> "" Then sWhere = strWhere
         ist.FillTable(dt, sWhere, True)
     End Sub
 
@@ -260,11 +261,11 @@ Public Class isDateTime
         If DataInterval(inceput) = DataInInterval.Anterioara And DataInterval(sfarsit) = DataInInterval.Ulterioara Then
             Return IntervalInInterval.Include
         End If
-        If DataInterval(inceput) = DataInInterval.Inclusa And DataInterval(sfarsit) = DataInInterval.Inclusa Then
-            Return IntervalInInterval.Inclus
-        End If
         If dIni = inceput And dFin = sfarsit Then
             Return IntervalInInterval.Egale
+        End If
+        If DataInterval(inceput) = DataInInterval.Inclusa And DataInterval(sfarsit) = DataInInterval.Inclusa Then
+            Return IntervalInInterval.Inclus
         End If
         Return IntervalInInterval.err
     End Function
