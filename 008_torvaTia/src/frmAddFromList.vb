@@ -64,6 +64,7 @@ Public Class frmAddFromList
 
   Private Sub SetSelectedrows()
     ' The grid column name is the key name with dots made underscores, so "t.id" becomes "t_id".
+    If grid Is Nothing OrElse grid.CurrentRow Is Nothing Then Exit Sub
     codElementDinLista = CInt(grid.CurrentRow.Cells(icgLista.NumePKint.Replace(".", "_")).Value)
     ' Rows.Find needs dtGrid to have a primary key.
     drElementDinLista = icgLista.dtGrid.Rows.Find(codElementDinLista)
