@@ -175,9 +175,9 @@ Public Class frmLogin
     End Sub
 
     Private Sub txtPass_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPass.TextChanged
-        Me.Text = Now.Hour.ToString & ":" & Now.Minute.ToString
+        Dim ora As String = Now.Hour.ToString & ":" & Now.Minute.ToString
         Dim s As String
-        Dim t() As String = Me.Text.Split(":")
+        Dim t() As String = ora.Split(":")
         s = t(0).Substring(0, 1) & t(1).Substring(0, 1)
     End Sub
 
