@@ -280,13 +280,15 @@ Public Class frmMappingColumns
         End Try
         ' Table 0 is TablesMapping, the first table added in INI.
         If dsMapping.Tables.Item(0).Rows.Count = 0 Then MsgBox("Nu am informații de mapare", vbExclamation) : Exit Sub
-        ' Only the Pensionar mapping changes omite. A row is added only while it is False.
+        ' omite is cleared for each source row and set only by the Pensionar mapping. A row is
+        ' added only while it is False.
         Dim omite As Boolean = False
         For Each drT As DataRow In dtTablesMapping.Rows
             Dim dtDB As DataTable = ist.GetFilledTable(drT("db"), "")
             Dim dt As DataTable = dsSursa.Tables(drT("src"))
             For Each drSRC As DataRow In dt.Rows
                 Dim drDB As DataRow = dtDB.NewRow
+                omite = False
                 ' Mappings for this destination table run in DataTable order, and a later mapping
                 ' overwrites an earlier one on the same column. Pensionar reads
                 ' drDB("IdSalariat"), so the IdSalariat mapping must come before it.
@@ -355,7 +357,7 @@ Public Class frmMappingColumns
                                                         End If
                                                 End Select
                                             Next
-                                            drDB("Prenume") = drDB("Prenume").trim
+                                            If Not IsDBNull(drDB("Prenume")) Then drDB("Prenume") = drDB("Prenume").trim
                                         Case "IdSocietate"
                                             drDB(dr("dbCol")) = 4195
                                         Case "..."
