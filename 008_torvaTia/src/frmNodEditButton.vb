@@ -1,6 +1,7 @@
 Public Class frmNodEditButton
     Dim ist As New torvaTia.IST_PUB.Utile
     Dim btn As ToolStripButton
+    Dim imgInitial As System.Drawing.Image
     Public Sub New(btn As ToolStripButton)
 
         InitializeComponent()
@@ -9,6 +10,7 @@ Public Class frmNodEditButton
         ' The button's Name holds the method it calls.
         txtCallMethode.Text = btn.Name
         pBox.Image = btn.Image
+        imgInitial = btn.Image
         ' Tag must hold text with a "#"; the part after the first "#" is the icon key. Without a
         ' "#", index 1 throws.
         txtIcon.Text = btn.Tag.ToString.Split("#"c)(1)
@@ -26,6 +28,7 @@ Public Class frmNodEditButton
     End Sub
 
     Private Sub btnCancel_Click(sender As System.Object, e As System.EventArgs) Handles btnCancel.Click
+        Me.btn.Image = imgInitial
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
 
@@ -35,7 +38,7 @@ Public Class frmNodEditButton
     Private Sub pBox_Click(sender As System.Object, e As System.EventArgs) Handles pBox.DoubleClick
         Dim f As New frmAddFromList(501250)
         If f.ShowDialog = Windows.Forms.DialogResult.OK Then
-            ' The button's image changes here already; Cancel leaves it changed.
+            ' The button's image changes here already; Cancel restores it.
             Me.btn.Image = ist.GetImageSql(f.drElementDinLista("_Icons_Ico"))
             Me.pBox.Image = ist.GetImageSql(f.drElementDinLista("_Icons_Ico"))
             Me.txtIcon.Text = f.drElementDinLista("_Icons_Ico")
