@@ -117,6 +117,7 @@ Public Class frmOnImp
             ' adds to the text. Picking "d" on field A and then ticking source B gives "dA=B;".
             lblString.Text += "d" & rbt.Name & "="
         End If
+        If Not rbt.Checked Then Exit Sub
         For Each pn As Panel In Me.Controls.OfType(Of Panel)()
             ' The loop stops at the first panel with this name. Destination rows are added before
             ' source rows, so a field name found in both lists matches the destination row.
@@ -132,6 +133,7 @@ Public Class frmOnImp
         If rbt.Checked Then
             lblString.Text += "u" & rbt.Name & "="
         End If
+        If Not rbt.Checked Then Exit Sub
         For Each pn As Panel In Me.Controls.OfType(Of Panel)()
             If pn.Name = rbt.Name Then
                 pn.Enabled = False
@@ -142,10 +144,11 @@ Public Class frmOnImp
 
     Private Sub ckbSursa_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim ckb As CheckBox = sender
+        If Not ckb.Checked Then Exit Sub
         ' This ends the pair started by a u or d choice.
         lblString.Text += ckb.Name & ";"
         For Each pn As Panel In Me.Controls.OfType(Of Panel)()
-            If pn.Name = ckb.Name Then
+            If pn Is ckb.Parent Then
                 pn.Enabled = False
                 Exit Sub
             End If
