@@ -64,6 +64,7 @@ Public Class frmSQLBuilder
     Private Sub SalvareCurrentSQL()
         'get the page sql and switch tag
         Dim slt As TabPage = tabSQLBuilder.SelectedTab
+        If slt.Name = "pagGrid" Then Exit Sub
         Dim sltSQl As isSQLBuilder = slt.Tag
         Dim sql As String = sltSQl.QueryBuilder1.SQL
 
@@ -134,10 +135,17 @@ Public Class frmSQLBuilder
     End Sub
     Private Sub tabSQLBuilder_MouseClick(sender As System.Object, e As MouseEventArgs) Handles tabSQLBuilder.MouseClick
         If (e.Button = System.Windows.Forms.MouseButtons.Middle) Then
+            For i As Integer = 0 To tabSQLBuilder.TabPages.Count - 1
+                If tabSQLBuilder.GetTabRect(i).Contains(e.Location) Then
+                    tabSQLBuilder.SelectedIndex = i
+                    Exit For
+                End If
+            Next
             CloseCurrentTabSQL()
         End If
     End Sub
     Private Sub brnSaveAs_Click(sender As System.Object, e As System.EventArgs) Handles btnSaveAs.Click
+        If tabSQLBuilder.SelectedTab.Name = "pagGrid" Then Exit Sub
         tabSQLBuilder.SelectedTab.Text = "NewSQL"
         SalvareCurrentSQL()
     End Sub
@@ -300,11 +308,11 @@ Public Class frmSQLBuilder
                 ' the SQL literals.
                 FullsSearchString = "UPDATE [_FieldProp]" &
                     " SET Id = CAST(REPLACE(CAST(Id AS nvarchar(max)),'" & ISS.frmFindReplace.cmbFind.Text.Replace("'", "''") & "','" & ISS.frmFindReplace.cmbReplace.Text.Replace("'", "''") & "')AS nTEXT)" &
-                    " WHERE Id='" & Convert.ToString(dr.Cells("_FieldProp_Id").Value).Replace("'", "''") & "'"
+                    " WHERE CAST(Id AS nvarchar(max))=N'" & Convert.ToString(dr.Cells("_FieldProp_Id").Value).Replace("'", "''") & "'"
                 ' If the update fails, the row whose Id already equals the replaced value is
                 ' deleted and the update is run again, so the renamed row takes that Id.
                 If Not ist.UpdateSQLTable(FullsSearchString) Then
-                    ist.UpdateSQLTable("DELETE FROM [_FieldProp] WHERE Id='" & dr.Cells("_FieldProp_Id").Value.ToString.Replace(ISS.frmFindReplace.cmbFind.Text, ISS.frmFindReplace.cmbReplace.Text).Replace("'", "''") & "'")
+                    ist.UpdateSQLTable("DELETE FROM [_FieldProp] WHERE CAST(Id AS nvarchar(max))=N'" & dr.Cells("_FieldProp_Id").Value.ToString.Replace(ISS.frmFindReplace.cmbFind.Text, ISS.frmFindReplace.cmbReplace.Text).Replace("'", "''") & "'")
                     ist.UpdateSQLTable(FullsSearchString)
                 End If
             Next
