@@ -126,6 +126,7 @@ Public Class frmUpdateDB
 
 
         'Reluam citirea fisierului si executia lui
+        sr.Close()
         sr = New StreamReader(Application.StartupPath & "\Referinte\Versions\" & v & ".isvrs")
         sqlCmd = ""
         While sr.Peek <> -1
@@ -161,6 +162,7 @@ Public Class frmUpdateDB
                         ' "Call Update120" in a script runs the method of this form with that
                         ' name, which is why the UpdateNNN methods are Public.
                         ist.CallMet(Me, sqlCmd.Replace("Call", "").Trim)
+                        sqlCmd = ""
 
                     Else
 
@@ -169,7 +171,7 @@ Public Class frmUpdateDB
 
                         PrevineInsertDuplicat(sqlCmd)
                         cmd.CommandText = sqlCmd
-                        Dim intRecord As Int16 = cmd.ExecuteNonQuery
+                        Dim intRecord As Integer = cmd.ExecuteNonQuery
                         sqlCmd = ""
                     End If
 
