@@ -335,6 +335,7 @@ Public Class isColumn
                 Else
                     drFieldProp("cmCodImput") = "-1"
                 End If
+                f1.Dispose()
             ElseIf value.Trim = "" Then
                 drFieldProp("cmCodImput") = "-1"
             Else
@@ -369,6 +370,7 @@ Public Class isColumn
                     ' Whatever the dialog label holds when it closes is stored, with no check on
                     ' the dialog result.
                     value = f.lblString.Text
+                    f.Dispose()
                     drFieldProp("cmStrImput") = value
                 End If
 
@@ -492,8 +494,8 @@ Public Class isColumn
     ''' from its table instead.
     ''' </summary>
     Public Sub RejectChangesOnImp() 'popântă la urmăritor setul de proprietăți inițiale
-        SetFieldprop()
         drFieldProp.RejectChanges()
+        If drFieldProp.RowState <> DataRowState.Detached Then SetFieldprop()
     End Sub
 
     ''' <summary>
@@ -511,7 +513,7 @@ Public Class isColumn
                     DefaultCellStyle.BackColor = ISS.ColorImputEditabil
                 Case torvaTia.IST_PUB.Utile._ModImput.NotEditable, _ModImput.Serie
                     DefaultCellStyle.BackColor = ISS.ColorImputNoEditabil
-                    If Not ParentIsGrid.dtGrid.Columns(Name).ReadOnly Then Me.ReadOnly = False
+                    If Not ParentIsGrid.dtGrid.Columns(Name).ReadOnly Then Me.ReadOnly = True
                 Case _ModImput.Lista, _ModImput.Tabel, _ModImput.Ora, _ModImput.DataOra, _ModImput.Bool, _ModImput.DataLuna, _ModImput.Path, _ModImput.Culoare
                     DefaultCellStyle.BackColor = ISS.ColorImputSpecial
                     ' Picker-style modes stay read-only for direct typing in edit mode.
