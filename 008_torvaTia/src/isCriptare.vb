@@ -26,13 +26,15 @@ Public NotInheritable Class isCriptare
 
     Private Function TruncateHash(ByVal key As String, ByVal length As Integer) As Byte()
         'Genereaza un hash SHA1 bazat pe cheia pasata ca string
-        Dim sha1 As New SHA1CryptoServiceProvider
+        Dim hash() As Byte
+        Using sha1 As New SHA1CryptoServiceProvider
 
-        'Cheia e convertita in octeti
-        Dim bytes() As Byte = System.Text.Encoding.Unicode.GetBytes(key)
+            'Cheia e convertita in octeti
+            Dim bytes() As Byte = System.Text.Encoding.Unicode.GetBytes(key)
 
-        ' Hash
-        Dim hash() As Byte = sha1.ComputeHash(bytes)
+            ' Hash
+            hash = sha1.ComputeHash(bytes)
+        End Using
 
         ' Truncate hasul la lungimea dorita
         ReDim Preserve hash(length - 1)
