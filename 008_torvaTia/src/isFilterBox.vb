@@ -153,9 +153,24 @@ Public Class isFilterBox
         If Not IsNothing(isCol) Then
             ' Quotes are doubled to keep the typed text inside the RowFilter literal; empty text
             ' clears the filter.
-            dvCkList.RowFilter = If(txtFind.Text = "", "", isCol.Name & " like '*" & txtFind.Text.Replace("'", "''") & "*'")
+            dvCkList.RowFilter = If(txtFind.Text = "", "", "[" & isCol.Name.Replace("\", "\\").Replace("]", "\]") & "] like '*" & EscapeLike(txtFind.Text) & "*'")
         End If
     End Sub
+
+    Friend Shared Function EscapeLike(ByVal s As String) As String
+        Dim sb As New System.Text.StringBuilder()
+        For Each c As Char In s
+            Select Case c
+                Case "*"c, "%"c, "["c, "]"c
+                    sb.Append("[").Append(c).Append("]")
+                Case "'"c
+                    sb.Append("''")
+                Case Else
+                    sb.Append(c)
+            End Select
+        Next
+        Return sb.ToString()
+    End Function
 
   
     Private Sub txtFind_SizeChanged(sender As Object, e As EventArgs) Handles txtFind.SizeChanged
