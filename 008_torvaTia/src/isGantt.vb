@@ -129,6 +129,7 @@ Public Class isGantt
   Public Sub SetGantt()
     If Not IsNothing(dtNoduri) Then
       Dim colNod As DataColumn
+      GridGantt.Columns.Clear()
       For Each colNod In dtNoduri.Columns
         Dim gCol As New GridColumn
         With gCol
@@ -297,6 +298,7 @@ Public Class isGantt
         ' Uses the coordinates saved by the last hover event, not the press position.
         If Not IsNothing(Gantt.TimeItemFromPoint(MouseX, MouseY)) Then
           showTT = True
+          If Not IsNothing(toolTip) Then toolTip.Dispose()
           toolTip = New ToolTip
           toolTip.SetToolTip(Me.Gantt.TimeItemArea, ist.GetDataText(dMouse, True))
         End If
@@ -323,7 +325,6 @@ Public Class isGantt
 
   Private Sub GanttNave_OnTimeItemAreaPaintForeground(ByVal aOffscreenDraw As OffscreenDraw, ByVal e As OffscreenDrawArgs) Handles Gantt.OnTimeItemAreaPaintBackground, Gantt.OnDateScalerPaintBackground
     If Not IsNothing(crrNode) Then
-      Dim br As New SolidBrush(CrrCell.Layout.SelectedColor)
       e.G.DrawRectangle(Pens.Black, CrrGanttRow.Rect)
     End If
     ' Today's column is one day wide in pixels and as tall as the control. It is painted on both
