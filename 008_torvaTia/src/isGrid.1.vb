@@ -102,7 +102,7 @@ Partial Public Class isGrid
                                             Select Case OperandDelta.Substring(0, 1)
                                                 Case "+"
                                                     ' "+3" on a previous value of 12 gives 15.
-                                                    dr(iCol.Name) = CDec(.Item(iCol.Name)) + CInt(OperandDelta.Replace("+", ""))
+                                                    dr(iCol.Name) = CDec(.Item(iCol.Name)) + CDec(OperandDelta.Replace("+", ""))
                                                 Case "-"
                                                     dr(iCol.Name) = .Item(iCol.Name) - OperandDelta.Replace("-", "")
                                                 Case "*"
@@ -194,6 +194,8 @@ Partial Public Class isGrid
                 ' Tags and highlight colours are reset before the lists are cleared. After Clear
                 ' the changed cells could no longer be found.
                 For Each cell As DataGridViewCell In arrModifCells
+                    ' A cell whose row has left the grid (its table's changes accepted or rejected) has no column.
+                    If IsNothing(cell.DataGridView) Then Continue For
                     cell.Tag = Nothing
                     Dim clm As isColumn = Grid.Columns(cell.ColumnIndex)
                     cell.Style.BackColor = clm.ispBackColor
@@ -224,9 +226,9 @@ Partial Public Class isGrid
             dtGrid.AcceptChanges()
         End If
         idNewAdded.Clear()
+        SetEditare(False)
         arrModifRows.Clear()
         arrModifCells.Clear()
-        SetEditare(False)
         SetOrderForAdd(Nothing)
         dataGridRowAdded = Nothing
         If Grid.Rows.Count > 0 Then
@@ -393,6 +395,7 @@ Partial Public Class isGrid
                     afList.ShowDialog = DialogResult.Cancel Then
                     SetTableImput(elmDinLista, afList.drElementDinLista, True)
                 End If
+                afList.Dispose()
 
             Case _ModImput.Bool
                 ' Every selected cell gets the negation of the current cell's value. An empty
@@ -531,7 +534,7 @@ Partial Public Class isGrid
                 Grid.CurrentCell = prima
                 crrRowIndex = Grid.CurrentCell.RowIndex
             Else
-                crrRowIndex = 0
+                crrRowIndex = If(IsNothing(Grid.CurrentCell), 0, Grid.CurrentCell.RowIndex)
             End If
         Else
             If crrRowIndex > -1 Then
