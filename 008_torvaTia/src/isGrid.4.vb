@@ -129,10 +129,9 @@ Partial Public Class isGrid
                         CancelEdit(True)
                     End If
                     Exit Sub
-                Else
-                    CancelEdit(True)
                 End If
             Next
+            CancelEdit(True)
         End If
     End Sub
 
@@ -478,13 +477,13 @@ finish:
                 End If
             Next
 
+
+            If OnEditare = False Then SetEditare(True)
+
+            arrModifRows.Add(IdLineAdded)
+            idNewAdded.Add(IdLineAdded)
+            Grid.CurrentCell = Grid.Rows(0).Cells(Grid.FirstDisplayedScrollingColumnIndex)
         End If
-
-        If OnEditare = False Then SetEditare(True)
-
-        arrModifRows.Add(IdLineAdded)
-        idNewAdded.Add(IdLineAdded)
-        Grid.CurrentCell = Grid.Rows(0).Cells(Grid.FirstDisplayedScrollingColumnIndex)
 
     End Sub
 
