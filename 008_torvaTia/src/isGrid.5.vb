@@ -318,10 +318,11 @@ Partial Public Class isGrid
         Panel2.Visible = Not Panel2.Visible
         Splitter1.Visible = Panel2.Visible
         panShowColumn.Visible = Panel2.Visible
-        panShowColumn.Controls.Clear()
+        ClearControls(panShowColumn.Controls)
 
         If colVizSet Then
             IST.UpdateDataTable(appShared.ISS.dtFieldProp)
+            colVizSet = False
         End If
 
 
@@ -333,17 +334,17 @@ Partial Public Class isGrid
         For Each col As isColumn In Grid.Columns
             ' Adding 1000 makes the text sort follow the position order while positions stay
             ' between -999 and 8999. Position 5 gives "1005" and 12 gives "1012"; without the
-            ' offset "12" would sort before "5". A label containing '#' would shift the name and
-            ' visibility fields.
+            ' offset "12" would sort before "5". Name and visibility are read from the end, so a
+            ' label may contain '#'.
             arrColumns.Add((1000 + CInt(col.ispPozitie)) & "#" & col.ispLabelText & "#" & col.Name & "#" & col.Visible)
         Next
         arrColumns.Sort()
         For Each item As String In arrColumns
             Dim arrItem() = item.Split("#"c)
             ckbCol = New CheckBox
-            ckbCol.Text = arrItem(1)
-            ckbCol.Name = arrItem(2)
-            ckbCol.Checked = CBool(arrItem(3))
+            ckbCol.Text = String.Join("#", arrItem, 1, arrItem.Length - 3)
+            ckbCol.Name = arrItem(arrItem.Length - 2)
+            ckbCol.Checked = CBool(arrItem(arrItem.Length - 1))
             panShowColumn.Controls.Add(ckbCol)
             ckbCol.Dock = DockStyle.Top
             panShowColumn.Controls.Add(ckbCol)
@@ -390,7 +391,7 @@ Partial Public Class isGrid
             Catch ex As Exception
                 ' Deletes one row of a duplicated PropName at a time, saves, and restarts the scan
                 ' from the first row until PropName can become the primary key.
-                If ex.Message = "These columns don't currently have unique values." Then
+                If dtGridProp.Columns.Contains("PropName") Then
 400:
                     For j = 0 To dtGridProp.Rows.Count - 1
                         Dim drProp() As DataRow = dtGridProp.Select("PropName = '" & dtGridProp.Rows(j)("PropName").ToString & "'")
@@ -403,6 +404,8 @@ Partial Public Class isGrid
 
                     dtGridProp.PrimaryKey = New DataColumn() {dtGridProp.Columns("PropName")}
 
+                Else
+                    Throw
                 End If
             End Try
 
@@ -451,10 +454,10 @@ Partial Public Class isGrid
     Private Sub Add_FilterButtons(ByVal checked As Boolean)
         If Not SuspentEvent Then
             If checked = False Then
-                panFiltreGrid.Controls.Clear()
+                ClearControls(panFiltreGrid.Controls)
                 BuildfiltruCol(True)
             Else
-                panFiltreGrid.Controls.Clear()
+                ClearControls(panFiltreGrid.Controls)
                 For Each col As isColumn In Grid.Columns
                     If col.ispFiltru Then
                         If col.Displayed Then
@@ -487,6 +490,15 @@ Partial Public Class isGrid
         End If
     End Sub
 
+    Private Sub ClearControls(ByVal ctls As Control.ControlCollection)
+        Dim arr(ctls.Count - 1) As Control
+        ctls.CopyTo(arr, 0)
+        ctls.Clear()
+        For Each c As Control In arr
+            c.Dispose()
+        Next
+    End Sub
+
     Private Sub BuildFiltruSearch()
         Dim fltCrr As String = ""
 
@@ -508,9 +520,9 @@ Partial Public Class isGrid
                     End If
                 Else
                     If fltCrr = "" Then
-                        fltCrr = col.Name & " LIKE '%" & valFind.Replace("'", "''") & "%'"
+                        fltCrr = col.Name & " LIKE '%" & isFilterBox.EscapeLike(valFind) & "%'"
                     Else
-                        fltCrr &= " OR " & col.Name & " LIKE '%" & valFind.Replace("'", "''") & "%'"
+                        fltCrr &= " OR " & col.Name & " LIKE '%" & isFilterBox.EscapeLike(valFind) & "%'"
                     End If
                 End If
             End If
@@ -532,9 +544,10 @@ Partial Public Class isGrid
                     col.FilterBox.dvCkList.RowFilter = ""
                 Else
                     ' Different columns are AND-ed, while values within one column are OR-ed.
-                    filtruCol = IIf(filtruCol = "", BuildStrFiltru(col), filtruCol & " AND " & BuildStrFiltru(col))
+                    Dim strFiltru As String = BuildStrFiltru(col)
+                    If strFiltru <> "" Then filtruCol = IIf(filtruCol = "", strFiltru, filtruCol & " AND " & strFiltru)
+                    col.FilterButton.BackColor = Color.LightBlue
                 End If
-                col.FilterButton.BackColor = Color.LightBlue
             Else
                 Try
                     If IsNothing(col.FilterButton) = False Then
@@ -603,10 +616,12 @@ Partial Public Class isGrid
         Dim r As String = ""
 
         For i = 0 To col.FilterBox.lstCheckedItems.Count - 1
+            Dim t As String = GetFiltruColumn(col, col.FilterBox.lstCheckedItems(i))
+            If t = "" Then Continue For
             If r = "" Then
-                r = GetFiltruColumn(col, col.FilterBox.lstCheckedItems(i))
+                r = t
             Else
-                r &= " OR " & GetFiltruColumn(col, col.FilterBox.lstCheckedItems(i))
+                r &= " OR " & t
             End If
         Next
 
@@ -620,7 +635,7 @@ Partial Public Class isGrid
         If f = "System.String" Then
             ' Only string columns produce a condition. Any other type shows a message and returns
             ' "".
-            Return col.Name & "='" & val & "'"
+            Return col.Name & "='" & Convert.ToString(val).Replace("'", "''") & "'"
         Else
             MsgBox(Tabel.Columns(col.Name).DataType.FullName & " nu este tratat in GetFiltru")
             Return ""
