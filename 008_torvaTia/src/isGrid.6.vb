@@ -126,9 +126,9 @@ Partial Public Class isGrid
                 Dim sf As New StringFormat With {.Alignment = StringAlignment.Far, .LineAlignment = StringAlignment.Center}
                 Select Case dgvCol.ispAliniere
                     Case DataGridViewContentAlignment.TopLeft, DataGridViewContentAlignment.MiddleLeft, DataGridViewContentAlignment.BottomLeft
-                        sf.Alignment = StringAlignment.Far
-                    Case DataGridViewContentAlignment.TopRight, DataGridViewContentAlignment.MiddleRight, DataGridViewContentAlignment.BottomRight
                         sf.Alignment = StringAlignment.Near
+                    Case DataGridViewContentAlignment.TopRight, DataGridViewContentAlignment.MiddleRight, DataGridViewContentAlignment.BottomRight
+                        sf.Alignment = StringAlignment.Far
                     Case DataGridViewContentAlignment.TopCenter, DataGridViewContentAlignment.MiddleCenter, DataGridViewContentAlignment.BottomCenter
                         sf.Alignment = StringAlignment.Center
                     Case DataGridViewContentAlignment.NotSet
@@ -139,6 +139,9 @@ Partial Public Class isGrid
                 e.Graphics.DrawString(TextValue, dgvCol.ispFont, newforeBrush, cellArea, sf)
                 e.Paint(e.ClipBounds, DataGridViewPaintParts.Border)
                 e.Handled = True
+                newBackBrush.Dispose()
+                newforeBrush.Dispose()
+                sf.Dispose()
 
             Catch Ex As Exception
                 MsgBox(Ex.Message)
@@ -152,7 +155,9 @@ Partial Public Class isGrid
     End Sub
 
     Private Sub Grid_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles Grid.RowsAdded
-        Grid.Rows(e.RowIndex).Height = RowHeight
+        For r As Integer = e.RowIndex To e.RowIndex + e.RowCount - 1
+            Grid.Rows(r).Height = RowHeight
+        Next
     End Sub
 
     Private Sub Grid_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles Grid.Scroll
@@ -219,15 +224,15 @@ Partial Public Class isGrid
     End Sub
 
     Private Sub btnCopy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOICopy.Click
-        dtFieldPropBuffer.Clear()
+        dtFieldPropBuffer = appShared.ISS.dtFieldProp.Clone()
         Dim dr As DataRow
         For Each icol As isColumn In Grid.SelectedColumns
-            dr = icol.drFieldProp
+            dtFieldPropBuffer.ImportRow(icol.drFieldProp)
+            dr = dtFieldPropBuffer.Rows(dtFieldPropBuffer.Rows.Count - 1)
             Dim colName As String = dr("colName").ToString
             Dim n As Integer = Strings.InStr(colName, "_")
             Dim l As Integer = colName.Length
             dr("colName") = colName.Substring(n, l - n)
-            dtFieldPropBuffer.ImportRow(dr)
         Next
         btnOIPaste.Enabled = True
     End Sub
@@ -356,7 +361,7 @@ Partial Public Class isGrid
 
     Private Sub txtSearch_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSearch.TextChanged
         For Each ct As CheckBox In panShowColumn.Controls.OfType(Of CheckBox)()
-            If ct.Text.ToUpper Like "*" & txtSearch.Text.ToUpper & "*" Then
+            If ct.Text.ToUpper Like "*" & txtSearch.Text.ToUpper.Replace("[", "[[]") & "*" Then
                 ct.Visible = True
             Else
                 ct.Visible = False
@@ -418,7 +423,7 @@ Partial Public Class isGrid
         Next
 
         Dim reportPage As FastReport.ReportPage = report1.Pages(0)
-        zoom = (reportPage.WidthInPixels - 50) / w
+        If w > 0 Then zoom = (reportPage.WidthInPixels - 50) / w
         For Each item As KeyValuePair(Of Integer, String) In DictCol.OrderBy(Function(x) x.Key)
             Dim index As Integer = CInt(item.Value)
             Dim gdgCol As isColumn = Grid.Columns(index)
@@ -462,6 +467,9 @@ Partial Public Class isGrid
             repForm.ShowDialog()
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            report1.Dispose()
+            repForm.Dispose()
         End Try
 
 
