@@ -28,6 +28,7 @@ Public Class isImput
     Private WithEvents lbl As TextBox = Nothing
     Private EditabilOnStart As Boolean = False
     Private AutoUpdate As Boolean = False
+    Private AutoUpdateInCurs As Boolean = False
 
     ''' <summary>
     ''' True only while setup mode is active; it gates the guide lines, the lasso and the larger
@@ -107,6 +108,7 @@ Public Class isImput
             ' The key filter is put in front of any existing condition. For example, "SELECT *
             ' FROM T where A=1" with key Id and id 7 becomes "SELECT * FROM T WHERE Id=7 AND A=1".
             ' ToUpper lets a lower-case where be found too.
+            StringInterogare = Interogare.ispStringInterogare
             Dim br As Integer = StringInterogare.ToUpper.IndexOf("WHERE")
             If br > -1 Then
                 StringInterogare = StringInterogare.Replace(StringInterogare.Substring(br), " WHERE " & IdDataRowName & "=" & IdDataRow.ToString & " AND" & StringInterogare.Substring(br + 5))
@@ -292,7 +294,7 @@ Description("Buton CancelEdit vizibil")> _
                 Ctr.ispWidth = 350
                 adauga = True
             Else
-                If Ctr.Visible Then
+                If Ctr.ispVizibil Then
                     Dim pozitii() As String = Ctr.ispPozitie.Split
                     If CInt(pozitii(1)) > Y Then
                         Y = CInt(pozitii(1))
@@ -563,9 +565,14 @@ Description("Buton CancelEdit vizibil")> _
             End If
         End If
     End Sub
-    Private Sub dtImput_RowChanged(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs)
-
-        Call UpdateImput(True)
+    Private Sub dtImput_RowChanged(ByVal sender As Object, ByVal e As System.Data.DataRowChangeEventArgs) Handles dtImput.RowChanged
+        If Not AutoUpdate OrElse AutoUpdateInCurs OrElse e.Action <> DataRowAction.Change Then Exit Sub
+        AutoUpdateInCurs = True
+        Try
+            Call UpdateImput(True)
+        Finally
+            AutoUpdateInCurs = False
+        End Try
     End Sub
 
     Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
@@ -726,7 +733,8 @@ Description("Buton CancelEdit vizibil")> _
         Me.alignPanel(TabAlignment.Top)
     End Sub
     Public Sub alignPanel(ByVal align As TabAlignment)
-        ' The first selected panel is the reference. An empty selection throws here.
+        ' The first selected panel is the reference. Nothing is done when no panel is selected.
+        If CurrentPans.Count = 0 Then Exit Sub
         Dim pt As Point = CurrentPans(0).Location
         For Each pan As isTextPanel In CurrentPans
             Select Case align
@@ -770,6 +778,8 @@ Description("Buton CancelEdit vizibil")> _
         sH2.X = 0 : fH2.X = Me.Width
         sH2.Y = pan.Top + pan.Height - 3 : fH2.Y = pan.Top + pan.Height - 3
         surface.DrawLine(pen, sH2, fH2)
+        surface.Dispose()
+        pen.Dispose()
 
     End Sub
 
@@ -800,11 +810,13 @@ Description("Buton CancelEdit vizibil")> _
             penLasso.Width = 1
             ' The previous rectangle is erased in white before the new one is drawn.
             penLasso.Color = Color.White
-            CreateGraphics.DrawRectangle(penLasso, startLasso.X, startLasso.Y, wLasso, hLasso)
+            Dim g As Graphics = CreateGraphics()
+            g.DrawRectangle(penLasso, startLasso.X, startLasso.Y, wLasso, hLasso)
             hLasso = e.Y - startLasso.Y
             wLasso = e.X - startLasso.X
             penLasso.Color = Color.Blue
-            CreateGraphics.DrawRectangle(penLasso, startLasso.X, startLasso.Y, wLasso, hLasso)
+            g.DrawRectangle(penLasso, startLasso.X, startLasso.Y, wLasso, hLasso)
+            g.Dispose()
         End If
     End Sub
     Private Sub icImput_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
