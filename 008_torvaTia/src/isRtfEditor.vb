@@ -71,7 +71,7 @@ Public Class isRtfEditor
     Private Function PrelucrareLinks(ByVal value As String) As String
         Dim y As Integer = 0
         Dim list As New ArrayList
-        While y > -1
+        While y > -1 AndAlso y <= value.Length
             y = value.IndexOf("\v #", y)
             If y > -1 Then
                 list.Add(y)
@@ -178,7 +178,7 @@ Public Class isRtfEditor
         If txtRTF.SelectionFont Is Nothing Then Exit Sub
         ' CInt rounds the size, so 9.75 becomes 10 and the next size is 11. Sizes stop at 30.
         Dim a As Integer = txtRTF.SelectionFont.Size
-        If a = 30 Then Exit Sub
+        If a >= 30 Then Exit Sub
         txtRTF.SelectionFont = New Font(txtRTF.SelectionFont.FontFamily, a + 1, txtRTF.SelectionFont.Style)
         btnFontMic.Text = txtRTF.SelectionFont.Size
     End Sub
@@ -296,6 +296,7 @@ Public Class isRtfEditor
                 stop_ += 1
                 carac_ = txtRTF.Text(stop_)
             End While
+            If stopSpell.Contains(carac_) = False Then stop_ += 1
 
 
             ' Example with "ab cd ef" and a click on "d" (index 4): start stops at 2, stop_ at 5,
@@ -350,6 +351,7 @@ Public Class isRtfEditor
         Dim baseDir As String = System.IO.Path.GetFullPath(Application.StartupPath & "\ImgCapture\")
         ' The part after the first "#" of the link text is the file name, taken relative to
         ' ImgCapture.
+        If Not e.LinkText.Contains("#") Then Exit Sub
         Dim target As String = System.IO.Path.GetFullPath(baseDir & e.LinkText.Split("#")(1))
         ' A name that resolves outside ImgCapture, such as "..\x.bmp", is not opened.
         If Not target.StartsWith(baseDir, StringComparison.OrdinalIgnoreCase) Then Exit Sub
@@ -376,10 +378,11 @@ Public Class isRtfEditor
                 Dim zz As System.Drawing.Image = z1.GetData(System.Windows.Forms.DataFormats.Bitmap, True)
                 ' ":" cannot appear in a Windows file name. Two captures in the same second get
                 ' the same name, and the second file replaces the first.
-                Dim name1 As String = Now.ToString.Replace(":", ".") & ".bmp"
+                Dim name1 As String = Now.ToString.Replace(":", ".").Replace("/", ".") & ".bmp"
                 ' The ImgCapture folder under the startup path must already exist for Save to
                 ' succeed.
                 zz.Save(Application.StartupPath & "\ImgCapture\" & name1, System.Drawing.Imaging.ImageFormat.Bmp)
+                zz.Dispose()
                 If txtRTF.SelectedText.Length = 0 Then
                     InsertLinckImagine("Imagine", name1)
                 Else
