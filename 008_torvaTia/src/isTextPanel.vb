@@ -398,6 +398,7 @@ Public Property ispIdFieldProp() As String
                 fCodImput.Text = Me.Name
                 If fCodImput.ShowDialog = Windows.Forms.DialogResult.Cancel Then
                     CodImput = "-1"
+                    fCodImput.Dispose()
                     Exit Property
                 End If
                 If Not IsNothing(fCodImput.drElementDinLista(0)) Then
@@ -405,6 +406,7 @@ Public Property ispIdFieldProp() As String
                 Else
                     CodImput = "-1"
                 End If
+                fCodImput.Dispose()
             Else
                 CodImput = Value
             End If
@@ -439,6 +441,7 @@ Public Property ispIdFieldProp() As String
                 Dim frmString As New frmOnImp(IdStringInterogare, CodImputCentral)
                 frmString.ShowDialog()
                 Value = frmString.lblString.Text
+                frmString.Dispose()
                 drFieldProp("cmStrImput") = Value
                 StrImput = drFieldProp("cmStrImput")
             Else
@@ -561,9 +564,7 @@ Public Property ispIdFieldProp() As String
     Public Sub AcceptChanges()
         ' A DBNull value leaves both the text and the original value unchanged.
         If Not IsDBNull(drImput(ColumnName)) Then
-            If Me.ispFormatare <> "" Then
-                Me.ispValoareaOriginala = Format(drImput(ColumnName), ispFormatare)
-            End If
+            Me.ispValoareaOriginala = Format(drImput(ColumnName), ispFormatare)
             Me.SuspendTxtEvent = True
             txt.Text = Format(drImput(ColumnName), ispFormatare)
             Me.SuspendTxtEvent = False
@@ -673,13 +674,14 @@ Public Property ispIdFieldProp() As String
 
 
             Case _ModImput.Tabel
-                ' CodImput must convert to an integer here.
-                Dim fAddFLst As New frmAddFromList(CInt(Me.ispCodImput))
+                ' The first number of CodImput must convert to an integer here.
+                Dim fAddFLst As New frmAddFromList(CInt(Me.ispCodImput.Split(";"c)(0)))
                 Dim sStrImput As String = Me.ispStrImput
 
                 Select Case sStrImput
                     Case ""
                         MsgBox("caseta de imput nu are definitie pentru Update (ispStrImput). Luati legatura cu implementatorul.")
+                        fAddFLst.Dispose()
                         Exit Sub
                     Case Else
                         If fAddFLst.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
@@ -728,6 +730,7 @@ Public Property ispIdFieldProp() As String
                             Next
                         End If
                 End Select
+                fAddFLst.Dispose()
 
             Case _ModImput.Lista
 
@@ -767,7 +770,7 @@ Public Property ispIdFieldProp() As String
             drImput(ColumnName) = txt.Text
         Catch ex As Exception
             MsgBox(ex.Message)
-            txt.Text = Format(CStr(drImput(ColumnName)), ispFormatare)
+            txt.Text = Format(drImput(ColumnName).ToString, ispFormatare)
         End Try
 
         ' The row value's plain ToString is compared with the formatted original, so the edited
