@@ -939,6 +939,7 @@ cellLayoutPosturi, cellLayoutNaveSelected, TiTxtLy_Nave})
         If e.Button = Windows.Forms.MouseButtons.Left Then
             If Not GanttNave.TimeItemFromPoint(MouseX, MouseY) Is Nothing Then
                 showTT = True
+                If Not IsNothing(toolTip) Then toolTip.Dispose()
                 toolTip = New ToolTip
                 toolTip.SetToolTip(GanttNave.TimeItemArea, ist.GetDataText(dMouse, True))
             End If
@@ -1036,7 +1037,6 @@ cellLayoutPosturi, cellLayoutNaveSelected, TiTxtLy_Nave})
     ''' </summary>
     Private Sub GanttNave_OnTimeItemAreaPaintForeground(aOffscreenDraw As OffscreenDraw, e As OffscreenDrawArgs) Handles GanttNave.OnTimeItemAreaPaintBackground, GanttNave.OnDateScalerPaintBackground
         If Not IsNothing(crrNode_Nave) Then
-            Dim brush = New SolidBrush(crrCell.Layout.SelectedColor)
             e.G.DrawRectangle(Pens.Black, crrRow_Nave.Rect)
         End If
 
