@@ -117,6 +117,8 @@ Public Class Registratura
         Dim query As String
         Dim idEmp As Integer
 
+        Try
+
         If CInt(ist.executeScalar("SELECT count(*) FROM [" & appShared.ISS.ServerNameSIGRID & "].[" & appShared.ISS.DataBaseNameSIGRID & "].dbo.auxemp")) > 1 Then
             idEmp = CInt(ist.executeScalar("SELECT emp FROM [" & appShared.ISS.ServerNameSIGRID & "].[" & appShared.ISS.DataBaseNameSIGRID & "].dbo.cab WHERE cod='dirfis_cif' AND dat = '" & IIf(appShared.ISS.CIF.ToUpper.StartsWith("RO"), appShared.ISS.CIF, "RO" & appShared.ISS.CIF).ToString.Replace("'", "''") & "'"))
             FilterEmp = " AND con.emp=" & CStr(idEmp)
@@ -143,8 +145,6 @@ Public Class Registratura
                 "                                    [" & appShared.ISS.ServerNameSIGRID & "].[" & appShared.ISS.DataBaseNameSIGRID & "].dbo.cli AS cli" & vbCrLf &
                 "                            WHERE" & vbCrLf &
                 "                                        con.ide = cli.ide AND con.tip = 4" & FilterEmp
-
-        Try
 
             Dim dtSigParteneri As DataTable = ist.GetTableFromSelect(query)
             frmBarProgress.Value = 20
@@ -201,6 +201,8 @@ Public Class Registratura
         Dim query As String
         Dim idEmp As Integer
 
+        Try
+
         If CInt(ist.executeScalar("SELECT count(*) FROM [" & appShared.ISS.ServerNameSIGRID & "].[" & appShared.ISS.DataBaseNameSIGRID & "].dbo.auxemp")) > 1 Then
             idEmp = CInt(ist.executeScalar("SELECT emp FROM [" & appShared.ISS.ServerNameSIGRID & "].[" & appShared.ISS.DataBaseNameSIGRID & "].dbo.cab WHERE cod='dirfis_cif' AND dat = '" & IIf(appShared.ISS.CIF.ToUpper.StartsWith("RO"), appShared.ISS.CIF, "RO" & appShared.ISS.CIF).ToString.Replace("'", "''") & "'"))
             FilterEmp = " AND con.emp=" & CStr(idEmp)
@@ -227,8 +229,6 @@ Public Class Registratura
                 "                                    [" & appShared.ISS.ServerNameSIGRID & "].[" & appShared.ISS.DataBaseNameSIGRID & "].dbo.dvf AS dvf" & vbCrLf &
                 "                                                ON con.ide = dvf.ide" & vbCrLf &
                 "                            WHERE ( con.tip = 11)" & FilterEmp
-
-        Try
 
             Dim dtSig As DataTable = ist.GetTableFromSelect(query)
             frmBarProgress.Value = 20
