@@ -2477,8 +2477,11 @@ Public Class Utile
         sqlCmd.CommandText = sqlString
 
         thisConnection.Open()
-        sqlCmd.ExecuteNonQuery()
-        thisConnection.Close()
+        Try
+            sqlCmd.ExecuteNonQuery()
+        Finally
+            thisConnection.Close()
+        End Try
 
     End Sub
 
