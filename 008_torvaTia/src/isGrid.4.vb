@@ -171,7 +171,7 @@ Partial Public Class isGrid
         Panel2.Visible = False
         Splitter1.Visible = Panel2.Visible
         panShowColumn.Visible = Panel2.Visible
-        panShowColumn.Controls.Clear()
+        ClearControls(panShowColumn.Controls)
     End Sub
 
 #End Region
