@@ -312,7 +312,7 @@ Description("Buton CancelEdit vizibil")> _
         ' again and stacked below all the others.
         If reset Then
             For Each Ctr As isTextPanel In Me.Controls.OfType(Of isTextPanel)
-                If Not Ctr.Visible Or Ctr.ispPozitie.Contains("-") Then
+                If Not Ctr.ispVizibil Or Ctr.ispPozitie.Contains("-") Then
                     Y = Y + HPan + intY
                     Ctr.ispPozitie = 0 & " " & Y
                     Ctr.ispVizibil = True
