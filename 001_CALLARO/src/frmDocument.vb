@@ -11,6 +11,7 @@ Public Class frmDocument
 
     Public Sub New()
         MyBase.New()
+        InitializeComponent()
     End Sub
     Public Sub New(ByVal IdLinie As Integer, ByVal icgParent As torvaTia.isGrid)
         MyBase.New(649856, IdLinie, icgParent)

@@ -8,6 +8,7 @@ Public Class frmFisaContractM
 
     Public Sub New()
         MyBase.New()
+        InitializeComponent()
     End Sub
     Public Sub New(ByVal IdLinie As Integer, ByVal icgParent As torvaTia.isGrid)
         MyBase.New(2005, IdLinie, icgParent)

@@ -39,6 +39,7 @@ Public Class frmFisaSalariat
 
     Public Sub New()
         MyBase.New()
+        InitializeComponent()
     End Sub
     Public Sub New(ByVal IdLinie As Integer, ByVal icgParent As torvaTia.isGrid)
         MyBase.New(2020, IdLinie, icgParent)
