@@ -566,7 +566,7 @@ Public Class D112_2020_04
         dtaa = iscom.GetCMBazaActual(dataStat, IdSalariat)("DataIni")
 
         Dim df As DateTime
-        Dim sql = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " AND data <= '" & ist.GetDateForSQL(dataStat) & "' " & " AND data >= '" & ist.GetDateForSQL(dtaa) & "'"
+        Dim sql = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " AND data <= '" & ist.GetDateForSQL(dataStat) & "' " & " AND data >= '" & ist.GetDateForSQL(dtaa) & "'" & " ORDER BY data"
         Dim dt As DataTable = ist.GetTableFromSelect(sql)
         Dim isAsigurat As Boolean = True
         ' The scan relies on the rows arriving in ascending date order.
@@ -614,11 +614,11 @@ Public Class D112_2020_04
                         Return False
                 End Select
                 ' Runs of spaces are collapsed first. The first word becomes nume and the second
-                ' prenume; further words are dropped, and a one-word name throws.
+                ' prenume; further words are dropped, and a one-word name leaves prenume empty.
                 Dim arrNumePreNume() As String = drPI("Denumire").ToString.Replace("   ", " ").Replace("  ", " ").Split(" ")
                 drD112New("cnp") = drPI("CNP")
                 drD112New("nume") = arrNumePreNume(0)
-                drD112New("prenume") = arrNumePreNume(1)
+                drD112New("prenume") = If(arrNumePreNume.Length > 1, arrNumePreNume(1), "")
                 drD112New("asigurat_Id") = nrcrt
                 dsD112.Tables("coAsigurati").Rows.Add(drD112New)
                 Return True
@@ -1213,8 +1213,8 @@ Public Class D112_2020_04
             ' Dates are cut to the first ten characters of the culture's date text. This only
             ' works while the date part is exactly ten characters; a shorter format would take in
             ' part of the time.
-            drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)
-            If IsDBNull(drD112New("D_3")) OrElse IsDBNull(drD112New("D_4")) Then
+            If Not IsDBNull(drCM("CMInitial_DataStart")) Then drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)
+            If drD112New("D_3").ToString = "" OrElse drD112New("D_4").ToString = "" Then
                 mesaj &= vbNewLine & NumePrenume & vbNewLine & "Certificate medicale inițiale nedefinite. Completați și/sau recalculați certificatele."
             End If
 

@@ -280,10 +280,9 @@ Public Class D112_2020_10
             End If
 
             If TipRect > 0 Then
-                ' Example: month 3 with type 2 gives "<year>.03_REC _2_" followed by the first ten
-                ' characters of today's date as text in the current culture. A first declaration
-                ' gives just "<year>.03".
-                unicD112 = DataStat.Year & "." & lun & DataStat.Month & "_REC" & " _" & CStr(TipRect) & "_" & Today.ToString.Substring(0, 10)
+                ' Example: month 3 with type 2 gives "<year>.03_REC _2_" followed by today's date
+                ' as dd.MM.yyyy. A first declaration gives just "<year>.03".
+                unicD112 = DataStat.Year & "." & lun & DataStat.Month & "_REC" & " _" & CStr(TipRect) & "_" & Today.ToString("dd.MM.yyyy", Globalization.CultureInfo.InvariantCulture)
             Else
                 unicD112 = DataStat.Year & "." & lun & DataStat.Month
             End If
@@ -880,7 +879,7 @@ Public Class D112_2020_10
     Private Sub SetAsiguratCASS(ByRef drD112New As DataRow, ByVal IdSalariat As Integer, ByVal dataCalcul As Date)
         Dim DataCMB As Date = iscom.GetCMBazaActual(dataCalcul, IdSalariat)("DataIni")
         Dim dataStop As Date
-        Dim strSelect As String = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " AND data <= '" & ist.GetDateForSQL(dataCalcul) & "'  AND data >= '" & ist.GetDateForSQL(DataCMB) & "'"
+        Dim strSelect As String = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " AND data <= '" & ist.GetDateForSQL(dataCalcul) & "'  AND data >= '" & ist.GetDateForSQL(DataCMB) & "'" & " ORDER BY data"
         Dim dtMC As DataTable = ist.GetTableFromSelect(strSelect)
         Dim DataInceput As Boolean = True
         For Each drMc As DataRow In dtMC.Rows
@@ -934,11 +933,11 @@ Public Class D112_2020_10
             End Select
             ' Triple and double spaces collapse to one before the split. The first word is nume
             ' and the second prenume; words after the second are dropped, and a one-word Denumire
-            ' throws. "AAA  BBB CCC" gives "AAA" and "BBB".
+            ' leaves prenume empty. "AAA  BBB CCC" gives "AAA" and "BBB".
             Dim arrNumePrenume As String() = drPI("Denumire").ToString.Replace("   ", " ").Replace("  ", " ").Split(" "c)
             drD112New("cnp") = drPI("CNP")
             drD112New("nume") = arrNumePrenume(0)
-            drD112New("prenume") = arrNumePrenume(1)
+            drD112New("prenume") = If(arrNumePrenume.Length > 1, arrNumePrenume(1), "")
             drD112New("asigurat_Id") = nrcrt
 
             dsD112.Tables("coAsigurati").Rows.Add(drD112New)
@@ -1497,7 +1496,7 @@ Public Class D112_2020_10
                 drAsiguratB4("B4_7") = drD112New("B4_7i") + drD112New("B4_7f")
 
                 drAsiguratB4("B4_29") = drAsiguratB4("B4_7") - drAsiguratB4("B4_21") - drAsiguratB4("B4_23")
-                drD112New("B4_8i") = 0 + ist.getIntegerValue(drCSPant("CalculStatPlata_aCASstc")) + CInt(drCSP("CalculStatPlata_aCASlsc"))
+                drD112New("B4_8i") = 0 + ist.getIntegerValue(drCSPant("CalculStatPlata_aCASstc")) + ist.getIntegerValue(drCSP("CalculStatPlata_aCASlsc"))
                 drD112New("B4_8f") = CInt(drCSP("CalculStatPlata_aCAS"))
                 drAsiguratB4("B4_8") = drD112New("B4_8i") + drD112New("B4_8f")
                 drAsiguratB4("B4_30") = drAsiguratB4("B4_8") - drAsiguratB4("B4_25") - drAsiguratB4("B4_27")
@@ -1607,8 +1606,8 @@ Public Class D112_2020_10
         Else
             drD112New("D_3") = Trim(drCM("CMInitial_Serie").ToString)
             drD112New("D_4") = drCM("CMInitial_Numar").ToString
-            drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)
-            If IsDBNull(drD112New("D_3")) OrElse IsDBNull(drD112New("D_4")) Then
+            If Not IsDBNull(drCM("CMInitial_DataStart")) Then drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)
+            If drD112New("D_3").ToString = "" OrElse drD112New("D_4").ToString = "" Then
                 msgC &= vbCrLf & NumePrenume & vbCrLf & "Certificate medicale inițiale nedefinite. Completați și/sau recalculați certificatele."
             End If
         End If

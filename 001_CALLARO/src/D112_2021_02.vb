@@ -280,10 +280,9 @@ Public Class D112_2021_02
         End If
         If tipRectificativa > 0 Then
             ' For an initial filing the file stem is the payroll year, a dot and the two-digit
-            ' month. Corrective filings add "_REC _", the type and the first ten characters of
-            ' today's culture-formatted date, so files from different days do not overwrite
-            ' each other.
-            unicD112 = DataStat.Year & "." & sLuna & DataStat.Month & "_REC _" & CStr(tipRectificativa) & "_" & Today.ToString.Substring(0, 10)
+            ' month. Corrective filings add "_REC _", the type and today's date as dd.MM.yyyy,
+            ' so files from different days do not overwrite each other.
+            unicD112 = DataStat.Year & "." & sLuna & DataStat.Month & "_REC _" & CStr(tipRectificativa) & "_" & Today.ToString("dd.MM.yyyy", Globalization.CultureInfo.InvariantCulture)
         Else
             unicD112 = DataStat.Year & "." & sLuna & DataStat.Month
         End If
@@ -870,7 +869,7 @@ Public Class D112_2021_02
     ''' row that does not match turns imAct back to True, moves dataAng to that row's first day
     ''' whose code is not CC, CFS or empty, and clears the end date. A row with OreNorm 0 and no
     ''' CCC/CFS hours also matches, since 0 = 0. The result depends on row order, and rows are
-    ''' taken in the order the query returns them. Example: months 1, 2, 3 where month 2 is all
+    ''' read in date order. Example: months 1, 2, 3 where month 2 is all
     ''' CCC/CFS hours and month 3 has CC on days 1 and 2 and a work code on day 3. After month
     ''' 2, dataSf is month 2's Data. After month 3, dataAng is day 3 of month 3 and dataSf is
     ''' empty.
@@ -879,7 +878,7 @@ Public Class D112_2021_02
         'Return: Proces(codConcediu = 9), dataAngajareSC(Asig Cass), dtMatrixPontajData(data sfarsit serv sau data inceput zile CM/CO)
         Dim dataAngajSC As Date = iscom.GetCMBazaActual(dataStatCalcul, IdSalariat)("DataIni")
         Dim dtMatrixPontajData As Date
-        Dim sql As String = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " AND data <= '" & ist.GetDateForSQL(dataStatCalcul) & "'  AND data >= '" & ist.GetDateForSQL(dataAngajSC) & "'"
+        Dim sql As String = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " AND data <= '" & ist.GetDateForSQL(dataStatCalcul) & "'  AND data >= '" & ist.GetDateForSQL(dataAngajSC) & "'" & " ORDER BY data"
         Dim dtMPList As DataTable = ist.GetTableFromSelect(sql)
         Dim imAct As Boolean = True
 
@@ -953,12 +952,12 @@ Public Class D112_2021_02
             End Select
 
             ' Runs of up to four spaces collapse to one. Only the first two words are used: "A
-            ' B C" gives nume A and prenume B. A one-word name throws at drDen(1). A leading
+            ' B C" gives nume A and prenume B. A one-word name leaves prenume empty. A leading
             ' space or a longer run of spaces leaves an empty word.
             Dim drDen() As String = drPI("Denumire").ToString.Replace("   ", " ").Replace("  ", " ").Split(" ")
             drD112New("cnp") = drPI("CNP")
             drD112New("nume") = drDen(0)
-            drD112New("prenume") = drDen(1)
+            drD112New("prenume") = If(drDen.Length > 1, drDen(1), "")
             drD112New("asigurat_Id") = nrcrt
             dsD112.Tables("coAsigurati").Rows.Add(drD112New)
             Return True
@@ -1522,7 +1521,7 @@ Public Class D112_2021_02
                 drD112New("B4_7f") = CInt(drCSP("CalculStatPlata_VenitTotalRealizat")) + CInt(drCSP("CalculStatPlata_BazaCAScm"))
                 drAsiguratB4("B4_7") = drD112New("B4_7i") + drD112New("B4_7f")
                 drAsiguratB4("B4_29") = drAsiguratB4("B4_7") - drAsiguratB4("B4_21") - drAsiguratB4("B4_23")
-                drD112New("B4_8i") = 0 + ist.getIntegerValue(drCSPant("CalculStatPlata_aCASstc")) + CInt(drCSP("CalculStatPlata_aCASlsc"))
+                drD112New("B4_8i") = 0 + ist.getIntegerValue(drCSPant("CalculStatPlata_aCASstc")) + ist.getIntegerValue(drCSP("CalculStatPlata_aCASlsc"))
                 drD112New("B4_8f") = CInt(drCSP("CalculStatPlata_aCAS"))
                 drAsiguratB4("B4_8") = drD112New("B4_8i") + drD112New("B4_8f")
                 drAsiguratB4("B4_30") = drAsiguratB4("B4_8") - drAsiguratB4("B4_25") - drAsiguratB4("B4_27")
@@ -1641,8 +1640,8 @@ Public Class D112_2021_02
         Else
             drD112New("D_3") = Trim(drCM("CMInitial_Serie").ToString)
             drD112New("D_4") = drCM("CMInitial_Numar").ToString
-            drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)
-            If IsDBNull(drD112New("D_3")) OrElse IsDBNull(drD112New("D_4")) Then
+            If Not IsDBNull(drCM("CMInitial_DataStart")) Then drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)
+            If drD112New("D_3").ToString = "" OrElse drD112New("D_4").ToString = "" Then
                 m &= vbNewLine & NumePrenume & vbNewLine & "Certificate medicale inițiale nedefinite. Completați și/sau recalculați certificatele."
             End If
         End If

@@ -310,10 +310,9 @@ Public Class D112_2022_07
             ' Pads one-digit months with a zero: month 3 gives "03", month 11 gives "11".
             If DataStat.Month < 10 Then ZiCurentaLuna = "0"
             If tipRect > 0 Then
-                ' A corrective declaration adds "_REC _", the type digit and the first 10
-                ' characters of Today.ToString, whose layout follows the current culture's date
-                ' format. An initial declaration for month 7 ends in "<year>.07".
-                unicD112 = DataStat.Year & "." & ZiCurentaLuna & DataStat.Month & "_REC " & "_" & tipRect & "_" & Today.ToString.Substring(0, 10)
+                ' A corrective declaration adds "_REC _", the type digit and today's date as
+                ' dd.MM.yyyy. An initial declaration for month 7 ends in "<year>.07".
+                unicD112 = DataStat.Year & "." & ZiCurentaLuna & DataStat.Month & "_REC " & "_" & tipRect & "_" & Today.ToString("dd.MM.yyyy", Globalization.CultureInfo.InvariantCulture)
             Else
                 unicD112 = DataStat.Year & "." & ZiCurentaLuna & DataStat.Month
             End If
@@ -1061,7 +1060,7 @@ Public Class D112_2022_07
         Dim dataAng As Date = iscom.GetCMBazaActual(dataStat, IdSalariat).Item("DataIni")
         Dim dataSfAng As Date
 
-        Dim strSql As String = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " AND data <= '" & ist.GetDateForSQL(dataStat) & "'  AND data >= '" & ist.GetDateForSQL(dataAng) & "'"
+        Dim strSql As String = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " AND data <= '" & ist.GetDateForSQL(dataStat) & "'  AND data >= '" & ist.GetDateForSQL(dataAng) & "'" & " ORDER BY data"
 
         Dim dtplaja As DataTable = ist.GetTableFromSelect(strSql)
         Dim first As Boolean = True
@@ -1131,10 +1130,10 @@ Public Class D112_2022_07
             End Select
 
             ' Runs of blanks are collapsed; the first word becomes nume and the second prenume, so
-            ' "X  Y Z" gives "X" and "Y". A one-word name makes asigNume(1) fail.
+            ' "X  Y Z" gives "X" and "Y". A one-word name leaves prenume empty.
             Dim asigNume = drPI("Denumire").ToString.Replace("   ", " ").Replace("  ", " ").Split(" ")
             Dim nume As String = asigNume(0)
-            Dim prenume As String = asigNume(1)
+            Dim prenume As String = If(asigNume.Length > 1, asigNume(1), "")
 
             drD112New("cnp") = drPI("CNP")
             drD112New("nume") = nume
@@ -1678,7 +1677,7 @@ Public Class D112_2022_07
             ' run first.
             drAsiguratB4("B4_29") = drAsiguratB4("B4_7") - drAsiguratB4("B4_21") - drAsiguratB4("B4_23")
 
-            drD112New("B4_8i") = ist.getIntegerValue(drCSP("CalculStatPlata_aCAS")) + ist.getIntegerValue(drCSPant("CalculStatPlata_aCASstc")) + CInt(drCSP("CalculStatPlata_aCASlsc"))
+            drD112New("B4_8i") = ist.getIntegerValue(drCSP("CalculStatPlata_aCAS")) + ist.getIntegerValue(drCSPant("CalculStatPlata_aCASstc")) + ist.getIntegerValue(drCSP("CalculStatPlata_aCASlsc"))
             drD112New("B4_8f") = ist.getIntegerValue(drCSP("CalculStatPlata_aCAScons"))
             drAsiguratB4("B4_8") = drD112New("B4_8i") + drD112New("B4_8f")
 
@@ -1768,9 +1767,9 @@ Public Class D112_2022_07
         Else
             drD112New("D_3") = Trim(drCM("CMInitial_Serie").ToString)
             drD112New("D_4") = drCM("CMInitial_Numar").ToString
-            drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)
+            If Not IsDBNull(drCM("CMInitial_DataStart")) Then drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)
 
-            If IsDBNull(drD112New("D_3")) OrElse IsDBNull(drD112New("D_4")) Then
+            If drD112New("D_3").ToString = "" OrElse drD112New("D_4").ToString = "" Then
                 raspunsSalvat &= vbCrLf & NumePrenume & vbCrLf & "Certificate medicale inițiale nedefinite. Completați și/sau recalculați certificatele."
             End If
 
@@ -1976,7 +1975,7 @@ Public Class D112_2022_07
             drD112New("E3_10") = DBNull.Value
             drD112New("E3_43") = 0
             drD112New("E3_44") = 0
-            drD112New("E3_14") = CInt(drCSP("CalculStatPlata_VenitBazaCalculScutit"))
+            drD112New("E3_14") = CInt(drCSP("CalculStatPlata_VenitBazaCalcul")) + CInt(drCSP("CalculStatPlata_VenitBazaCalculScutit"))
             If drD112New("E3_3") = 1 Then
                 drAsE1("E1_6") = drAsE1("E1_6") + drD112New("E3_14")
             ElseIf drD112New("E3_3") = 2 Then

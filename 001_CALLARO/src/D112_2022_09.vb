@@ -314,11 +314,10 @@ Public Class D112_2022_09
                     mn = ""
                 End If
                 ' For a September payroll, an original is named "2022.09". A type 2 correction
-                ' becomes "2022.09_REC _2_" followed by the first ten characters of today's date
-                ' text.
+                ' becomes "2022.09_REC _2_" followed by today's date as dd.MM.yyyy.
                 If TipRectificativaD > 0 Then
                     unicD112 = DataStat.Year & "." & mn & DataStat.Month & "_REC _" &
-                          TipRectificativaD & "_" & Today.ToString.Substring(0, 10)
+                          TipRectificativaD & "_" & Today.ToString("dd.MM.yyyy", Globalization.CultureInfo.InvariantCulture)
                 Else
                     unicD112 = DataStat.Year & "." & mn & DataStat.Month
                 End If
@@ -995,7 +994,7 @@ Public Class D112_2022_09
         Dim CMBAZAACT = iscom.GetCMBazaActual(dataStat, IdSalariat)
         Dim dataAng, dataSf As Date
         dataAng = CDate(CMBAZAACT("DataIni"))
-        Dim sql As String = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " AND data <= '" & ist.GetDateForSQL(dataStat) & "'  AND data >= '" & ist.GetDateForSQL(dataAng) & "'"
+        Dim sql As String = "SELECT * FROM MatrixPontaj WHERE Idsalariat = " & IdSalariat & " AND data <= '" & ist.GetDateForSQL(dataStat) & "'  AND data >= '" & ist.GetDateForSQL(dataAng) & "'" & " ORDER BY data"
         Dim dtPontaj = ist.GetTableFromSelect(sql)
         ' regula is True while the employee is active. A month whose CCC plus CFS hours equal the
         ' normal hours suspends the employee, and dataSf becomes that row's Data value. The next
@@ -1056,12 +1055,12 @@ Public Class D112_2022_09
                     Return esteCauta
             End Select
             ' Triple and double spaces are collapsed before the split. The first word becomes the
-            ' surname and the second the first name. A one-word Denumire makes index 1 fail, and
+            ' surname and the second the first name. A one-word Denumire leaves prenume empty, and
             ' words after the second are dropped.
             Dim numePrenume As String() = drPI("Denumire").ToString.Replace("   ", " ").Replace("  ", " ").Split(" ")
             drD112New("cnp") = drPI("CNP")
             drD112New("nume") = numePrenume(0)
-            drD112New("prenume") = numePrenume(1)
+            drD112New("prenume") = If(numePrenume.Length > 1, numePrenume(1), "")
             drD112New("asigurat_Id") = nrcrt
 
             dsD112.Tables("coAsigurati").Rows.Add(drD112New)
@@ -1565,7 +1564,7 @@ Public Class D112_2022_09
             drD112New("B4_6P") = ist.RotRON(drD112New("B4_5P") * iscom.paCASS / 100)
         End If
         If drD112New("B4_8P") > 0 Then
-            drD112New("B4_8D") = ist.RotRON(drD112New("B4_8P") - drD112New("B4_8") + (drD112New("B3_7") * iscom.paCAS / 100))
+            drD112New("B4_8D") = ist.RotRON(drD112New("B4_8P") - drD112New("B4_8") + (CInt(drCSP("CalculStatPlata_BazaCAScm")) * iscom.paCAS / 100))
         Else
             drD112New("B4_8D") = 0
         End If

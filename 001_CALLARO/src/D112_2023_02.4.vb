@@ -303,7 +303,7 @@ Partial Public Class D112_2023_02
             drD112New("B2_5S") = CInt(drCSP("CalculStatPlata_VenitFaraTaxe"))
             ' The C column is the declared base plus the exempt amount. For example, 2000 + 200 =
             ' 2200.
-            drD112New("B2_5C") = drD112New("B2_5") + drD112New("B2_5S")
+            drD112New("B2_5C") = If(IsDBNull(drD112New("B2_5")), 0, CInt(drD112New("B2_5"))) + CInt(drD112New("B2_5S"))
             drD112New("B2_6S") = 0
             drD112New("B2_6C") = 0
             drD112New("B2_7S") = 0

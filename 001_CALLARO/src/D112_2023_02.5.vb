@@ -15,7 +15,7 @@ Partial Public Class D112_2023_02
     ''' <summary>
     ''' Adds one row to asiguratB41 only for construction-sector employees; otherwise nothing is
     ''' written. It also writes totals into drAsiguratB4, which must already hold the current
-    ''' employee's B4 row, including B4_21, B4_23, B4_25 and B4_27.
+    ''' employee's B4 row, including B4_21 and B4_25.
     ''' </summary>
     Private Sub Secţiunea_Asigurat_B41(drCSP As DataRow, drCSPant As DataRow)
         If Constructii = True Then
@@ -60,20 +60,20 @@ Partial Public Class D112_2023_02
             drD112New("B4_7f") = CInt(drCSP("CalculStatPlata_VenitTotalRealizatScutit")) + IIf(CInt(drCSP("CalculStatPlata_VenitTotalRealizatScutit")) > 0 AndAlso CInt(drCSP("CalculStatPlata_VenitTotalRealizat")) > 0, 0, IIf(CInt(drCSP("CalculStatPlata_VenitTotalRealizatScutit")) > 0 AndAlso Not (CInt(drCSP("CalculStatPlata_VenitTotalRealizat")) > 0), CInt(drCSP("CalculStatPlata_BazaCAScm")), IIf(CInt(drCSP("CalculStatPlata_VenitTotalRealizatScutit")) <= 0 AndAlso CInt(drCSP("CalculStatPlata_VenitTotalRealizat")) > 0, 0, IIf(CInt(drCSP("CalculStatPlata_VenitTotalRealizatScutit")) <= 0 AndAlso Not (CInt(drCSP("CalculStatPlata_VenitTotalRealizat")) > 0), CInt(drCSP("CalculStatPlata_BazaCAScm")), 0))))
             ' Each total is the sum of its two sub-columns, for example 4000 + 500 = 4500.
             drAsiguratB4("B4_7") = drD112New("B4_7i") + drD112New("B4_7f")
-            ' Relies on B4_21 and B4_23 already being set on drAsiguratB4. For example, 4500 - 300
-            ' - 200 = 1200.
-            drAsiguratB4("B4_29") = drAsiguratB4("B4_7") - drAsiguratB4("B4_21") - drAsiguratB4("B4_23")
+            ' Relies on B4_21 already being set on drAsiguratB4 and on bazaCASB4_23. For example,
+            ' 4500 - 300 - 200 = 1200.
+            drAsiguratB4("B4_29") = drAsiguratB4("B4_7") - drAsiguratB4("B4_21") - bazaCASB4_23
 
             '1.	Contribuţia individuală de asigurări sociale calculată la baza de calcul din coloana 1
-            drD112New("B4_8i") = ist.getIntegerValue(drCSP("CalculStatPlata_aCAS")) + aCASstc + CInt(drCSP("CalculStatPlata_aCASlsc"))
+            drD112New("B4_8i") = ist.getIntegerValue(drCSP("CalculStatPlata_aCAS")) + aCASstc + ist.getIntegerValue(drCSP("CalculStatPlata_aCASlsc"))
             '2.	Contribuţia individuală de asigurări sociale pentru veniturile scutite
             drD112New("B4_8f") = ist.getIntegerValue(drCSP("CalculStatPlata_aCAScons"))
 
             '3.	Contribuţia individuală de asigurări sociale datorată, stabilită
 
             drAsiguratB4("B4_8") = drD112New("B4_8i") + drD112New("B4_8f")
-            ' Same rule as B4_29: B4_25 and B4_27 must already be filled before this runs.
-            drAsiguratB4("B4_30") = drAsiguratB4("B4_8") - drAsiguratB4("B4_25") - drAsiguratB4("B4_27")
+            ' Same rule as B4_29: B4_25 and CASB4_27 must already be filled before this runs.
+            drAsiguratB4("B4_30") = drAsiguratB4("B4_8") - drAsiguratB4("B4_25") - CASB4_27
 
             drD112New("SalBrut_B") = CInt(drCSP("CalculStatPlata_SalariuIncadrare"))
 
@@ -228,9 +228,9 @@ Partial Public Class D112_2023_02
         Else
             drD112New("D_3") = Trim(drCM("CMInitial_Serie").ToString) 'serieInitial
             drD112New("D_4") = drCM("CMInitial_Numar").ToString 'numarInitial
-            drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)  'DataStartCMi
+            If Not IsDBNull(drCM("CMInitial_DataStart")) Then drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)  'DataStartCMi
 
-            If IsDBNull(drD112New("D_3")) OrElse IsDBNull(drD112New("D_4")) Then
+            If drD112New("D_3").ToString = "" OrElse drD112New("D_4").ToString = "" Then
                 fMsg = fMsg & vbCrLf & NumePrenume & vbCrLf & "Certificate medicale inițiale nedefinite. Completați și/sau recalculați certificatele."
             End If
 

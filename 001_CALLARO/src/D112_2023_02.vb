@@ -342,7 +342,7 @@ Partial Public Class D112_2023_02
 
             If rectif > 0 Then
                 'Înregistrarea contine si câmpul: tip_rec.
-                unicD112 = DataStat.Year & "." & strLuna & DataStat.Month & "_REC " & "_" & rectif & "_" & Today.ToString.Substring(0, 10)
+                unicD112 = DataStat.Year & "." & strLuna & DataStat.Month & "_REC " & "_" & rectif & "_" & Today.ToString("dd.MM.yyyy", Globalization.CultureInfo.InvariantCulture)
             Else
                 unicD112 = DataStat.Year & "." & strLuna & DataStat.Month
             End If

@@ -119,7 +119,7 @@ Partial Public Class D112_2023_11
         End If
 
         If drD112New("B4_8P") > 0 Then       ''B4_8D    1	Diferență de calculat pentru CAS – pensionari pilon II
-            drD112New("B4_8D") = ist.RotRON((drD112New("B4_8P") - drD112New("B4_8")) + drD112New("B3_7") * iscom.paCAS / 100)
+            drD112New("B4_8D") = ist.RotRON((drD112New("B4_8P") - drD112New("B4_8")) + drAsiguratB3("B3_7") * iscom.paCAS / 100)
         Else
             drD112New("B4_8D") = 0
         End If
@@ -186,7 +186,7 @@ Partial Public Class D112_2023_11
             drAsiguratB4("B4_7") = drD112New("B4_7i") + drD112New("B4_7f")
 
             drAsiguratB4("B4_29") = drAsiguratB4("B4_7") - drAsiguratB4("B4_21") - drAsiguratB4("B4_23")
-            drD112New("B4_8i") = ist.getIntegerValue(drCSP("CalculStatPlata_aCAS")) + CASstc + CInt(drCSP("CalculStatPlata_aCASlsc"))
+            drD112New("B4_8i") = ist.getIntegerValue(drCSP("CalculStatPlata_aCAS")) + CASstc + ist.getIntegerValue(drCSP("CalculStatPlata_aCASlsc"))
             drD112New("B4_8f") = ist.getIntegerValue(drCSP("CalculStatPlata_aCAScons"))
             drAsiguratB4("B4_8") = drD112New("B4_8i") + drD112New("B4_8f")
 

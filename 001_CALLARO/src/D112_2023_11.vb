@@ -344,7 +344,7 @@ Partial Public Class D112_2023_11
             If rectif > 0 Then
                 ' Rectifications also carry the type and today's date as dd.MM.yyyy text,
                 ' so a later rectification does not overwrite the initial file.
-                unicD112 = DataStat.Year & "." & _luna & DataStat.Month & "_REC _" & rectif & "_" & Today.ToString("dd.MM.yyyy")
+                unicD112 = DataStat.Year & "." & _luna & DataStat.Month & "_REC _" & rectif & "_" & Today.ToString("dd.MM.yyyy", Globalization.CultureInfo.InvariantCulture)
             Else
                 unicD112 = DataStat.Year & "." & _luna & DataStat.Month
             End If

@@ -252,8 +252,8 @@ Partial Public Class D112_2024_01
         Else
             drD112New.Item("D_3") = Trim(drCM.Item("CMInitial_Serie").ToString)
             drD112New.Item("D_4") = drCM.Item("CMInitial_Numar").ToString
-            drD112New.Item("Data_CMI") = CDate(drCM.Item("CMInitial_DataStart")).ToString.Substring(0, 10)
-            If IsDBNull(drD112New.Item("D_3")) OrElse IsDBNull(drD112New.Item("D_4")) Then
+            If Not IsDBNull(drCM.Item("CMInitial_DataStart")) Then drD112New.Item("Data_CMI") = CDate(drCM.Item("CMInitial_DataStart")).ToString.Substring(0, 10)
+            If drD112New.Item("D_3").ToString = "" OrElse drD112New.Item("D_4").ToString = "" Then
                 mesajeCMInitiale = mesajeCMInitiale & vbNewLine & NumePrenume & vbNewLine & "Certificate medicale inițiale nedefinite. Completați și/sau recalculați certificatele."
             End If
 

@@ -311,7 +311,7 @@ Partial Public Class D112_2024_01
             End If
 
             If Rectificativa > 0 Then
-                unicD112 = DataStat.Year & "." & luna & DataStat.Month & "_REC _" & Rectificativa & "_" & Today.ToString.Substring(0, 10)
+                unicD112 = DataStat.Year & "." & luna & DataStat.Month & "_REC _" & Rectificativa & "_" & Today.ToString("dd.MM.yyyy", Globalization.CultureInfo.InvariantCulture)
             Else
                 unicD112 = DataStat.Year & "." & luna & DataStat.Month
             End If
@@ -339,7 +339,7 @@ Partial Public Class D112_2024_01
                 ElseIf linie Like "*<declaratieUnica luna_r=*" Then
                     linieXml = linie.Trim().Replace(">", " " + "xmlns=" + Chr(34) + "mfp:anaf:dgti:declaratie_unica:declaratie:v6" + Chr(34) + ">")
                 ElseIf linie Like "*asiguratD*" Then
-                    arrDR.Add(linie)
+                    arrDR.Add(linie.Replace("D_4=" + Chr(34) + Chr(34), "").Replace("D_3=" + Chr(34) + Chr(34), ""))
                 ElseIf linie Like "*asiguratE*" And arrDR.Count > 0 Then
                     For i As Integer = 0 To arrDR.Count - 1
                         linieXml = linieXml + arrDR(i)

@@ -192,11 +192,11 @@ Partial Public Class D112_2024_04
                     Return False
             End Select
             ' Runs of two or three spaces collapse to one before splitting. d(0) is taken as
-            ' surname and d(1) as first name, so Denumire needs at least two words.
+            ' surname and d(1) as first name; a one-word Denumire leaves the first name empty.
             Dim d() As String = drPI("Denumire").ToString.Replace("   ", " ").Replace("  ", " ").Split(" ")
             drD112New("cnp") = drPI("CNP")
             drD112New("nume") = d(0)
-            drD112New("prenume") = d(1)
+            drD112New("prenume") = If(d.Length > 1, d(1), "")
             drD112New("asigurat_Id") = nrcrt
             dsD112.Tables("coAsigurati").Rows.Add(drD112New)
             Return True

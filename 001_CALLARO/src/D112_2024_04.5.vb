@@ -332,9 +332,9 @@ Partial Public Class D112_2024_04
         Else
             drD112New("D_3") = Trim(drCM("CMInitial_Serie").ToString)
             drD112New("D_4") = drCM("CMInitial_Numar").ToString
-            drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)
+            If Not IsDBNull(drCM("CMInitial_DataStart")) Then drD112New("Data_CMI") = CDate(drCM("CMInitial_DataStart")).ToString.Substring(0, 10)
 
-            If IsDBNull(drD112New("D_3")) OrElse IsDBNull(drD112New("D_4")) Then
+            If drD112New("D_3").ToString = "" OrElse drD112New("D_4").ToString = "" Then
                 erori = erori & vbCrLf & NumePrenume & vbCrLf & "Certificate medicale inițiale nedefinite. Completați și/sau recalculați certificatele."
             End If
         End If

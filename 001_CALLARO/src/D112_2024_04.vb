@@ -386,7 +386,7 @@ Partial Public Class D112_2024_04
                 ' opening tag standing alone on its line.
                 linie = x.Trim.Replace(">", " xmlns=""mfp:anaf:dgti:declaratie_unica:declaratie:v6"">")
             ElseIf x Like "*asiguratD*" Then
-                lstAsigD.Add(x)
+                lstAsigD.Add(x.Replace("D_4=""""", "").Replace("D_3=""""", ""))
             Else
                 If x Like "*asiguratE*" And lstAsigD.Count > 0 Then
                     'scum coasigur

@@ -326,8 +326,6 @@ Partial Public Class D112_2025_02
             drD112New("E3_83") = DBNull.Value
             drD112New("E3_92") = DBNull.Value
             drD112New("E3_93") = DBNull.Value
-            drD112New("E3_94") = DBNull.Value
-            drD112New("E3_95") = DBNull.Value
             ' The row is added to the table only after every field is set.
             drD112New("asigurat_Id") = nrcrt
             dsD112.Tables("asiguratE3").Rows.Add(drD112New)
@@ -543,8 +541,6 @@ Partial Public Class D112_2025_02
                 drD112New("E3_83") = DBNull.Value
                 drD112New("E3_92") = DBNull.Value
                 drD112New("E3_93") = DBNull.Value
-                drD112New("E3_94") = DBNull.Value
-                drD112New("E3_95") = DBNull.Value
                 drD112New("asigurat_Id") = nrcrt
                 dsD112.Tables("asiguratE3").Rows.Add(drD112New)
             End If

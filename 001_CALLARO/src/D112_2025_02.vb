@@ -360,9 +360,8 @@ Partial Public Class D112_2025_02
             End If
 
             If rectif > 0 Then
-                ' The date part is the first 10 characters of Today.ToString, so its format
-                ' follows the current culture.
-                unicD112 = DataStat.Year & "." & luna & DataStat.Month & "_REC " & "_" & rectif & "_" & Today.ToString.Substring(0, 10)
+                ' The date part is today's date as dd.MM.yyyy.
+                unicD112 = DataStat.Year & "." & luna & DataStat.Month & "_REC " & "_" & rectif & "_" & Today.ToString("dd.MM.yyyy", Globalization.CultureInfo.InvariantCulture)
             Else
                 unicD112 = DataStat.Year & "." & luna & DataStat.Month
             End If
