@@ -131,6 +131,8 @@ Public Class DeclaratiiTests
         Assert.Equal("2820202400074", ion.SelectSingleNode("d:coAsigurati", ns).Attributes("cnp").Value)
         ' His income tax (CalculStatPlata_IPV).
         Assert.Equal("360", ion.Attributes("Timp_E3").Value)
+        ' His taxable base (CalculStatPlata_VenitBazaCalcul).
+        Assert.Equal("6000", ion.SelectSingleNode("d:asiguratE3", ns).Attributes("E3_14").Value)
         Dim ana = doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='2870505400052']", ns)
         Assert.Equal("264", ana.Attributes("Timp_E3").Value)
         If certificat <> "" Then Assert.Equal(certificat, ana.SelectSingleNode("d:asiguratD", ns).Attributes("D_2").Value)
@@ -185,6 +187,26 @@ Public Class DeclaratiiTests
             Assert.DoesNotContain(vbNewLine & "1" & vbNewLine, m & vbNewLine)
         Finally
             ist.ExecuteNQ("UPDATE ConcediiMedicale SET PrimaZiCM = '2024-02-05' WHERE Id = 12071")
+        End Try
+    End Sub
+
+    ' An employee on medical leave with no hours worked that month but with untaxed income: the
+    ' declaration is written, her B2 section with that income as its CASS base.
+    <Fact>
+    Public Sub D112_VenitFaraTaxeFaraZileLucrate()
+        Pornire.Porneste()
+        ist.ExecuteNQ("UPDATE CalculStatPlata SET OreRealizate = 0, VenitFaraTaxe = 300 WHERE Id = 12029")
+        Try
+            Dim mesaje As List(Of String) = Nothing
+            Dim fisier = D112DinStat(12010, "", DialogResult.No, mesaje)
+            Assert.True(fisier IsNot Nothing, "no file; messages: " & String.Join(" / ", mesaje))
+            Dim doc = Citeste(fisier)
+            Dim ns As New XmlNamespaceManager(doc.NameTable)
+            ns.AddNamespace("d", "mfp:anaf:dgti:declaratie_unica:declaratie:v6")
+            Dim ana = doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='2870505400052']", ns)
+            Assert.Equal("300", ana.SelectSingleNode("d:asiguratB2", ns).Attributes("B2_5C").Value)
+        Finally
+            ist.ExecuteNQ("UPDATE CalculStatPlata SET OreRealizate = 128, VenitFaraTaxe = 0 WHERE Id = 12029")
         End Try
     End Sub
 

@@ -513,6 +513,9 @@ Public Class EcranTests
                 ' The search box: title or description containing the text.
                 Camp(Of ToolStripTextBox)(grila, "txtFind").Text = "inventar"
                 Assert.Equal({8005, 8006}, grila.dvGrid.Cast(Of DataRowView).Select(Function(d) CInt(d("Taskuri_Id"))).OrderBy(Function(i) i))
+                ' A bracket is searched as plain text.
+                Camp(Of ToolStripTextBox)(grila, "txtFind").Text = "["
+                Assert.Equal(0, grila.dvGrid.Count)
                 Camp(Of ToolStripButton)(grila, "btnCancelFind").PerformClick()
                 Assert.Equal(3, grila.dvGrid.Count)
                 ' The grid's own order: due time, then title.
@@ -818,6 +821,9 @@ Public Class EcranTests
                 Assert.Equal({8022}, grila.dvGrid.Cast(Of DataRowView).Select(Function(d) CInt(d("Registratura_Id"))))
                 lista.cklLista.SetItemChecked(0, True)
                 Assert.Equal(3, grila.dvGrid.Count)
+                ' The list's own search box also takes a bracket as plain text.
+                lista.txtFind.Text = "["
+                Assert.Equal(0, lista.dvCkList.Count)
             End Using
         Finally
             Executa("DELETE FROM Registratura WHERE Id IN (8021, 8022, 8023)")

@@ -119,11 +119,18 @@ Public Class SigridTests
         ConecteazaSigrid()
         PontajeIanuarie()
         ist.ExecuteNQ("UPDATE MatrixPontaj SET Verificat = 0 WHERE Id = 11002")
-        Dim msg As String = Nothing
-        Dim mesaje = Dialoguri.Raspunde(Sub() msg = New isClient.Salarii(12345678).SincroPontaj(Ianuarie(), New ToolStripProgressBar, "RO12345678"))
-        Assert.Single(mesaje)
-        Assert.Contains("CNP inexistent <<2950505400010>>", msg)
-        Assert.Equal({"/8.00//8.00/6.50", "/8.00//6.00/"}, Valori("SELECT coalesce(z02,''), z06, coalesce(z07,''), z08, coalesce(z09,'') FROM MatrixPontaj WHERE Data = '2025-01-01' ORDER BY Id"))
+        ' A second day of the employee missing from Salariat.
+        Dim hmores = "[" & ISS.ServerNameSIGRID & "].[" & ISS.DataBaseNameSIGRID & "].dbo.hmores"
+        ist.ExecuteNQ("INSERT INTO " & hmores & " (ide, reside, horide, hmoide, fec, can) VALUES (98, 104, 1, 702, '20250110', 5)")
+        Try
+            Dim msg As String = Nothing
+            Dim mesaje = Dialoguri.Raspunde(Sub() msg = New isClient.Salarii(12345678).SincroPontaj(Ianuarie(), New ToolStripProgressBar, "RO12345678"))
+            Assert.Single(mesaje)
+            Assert.Contains("CNP inexistent <<2950505400010>>", msg)
+            Assert.Equal({"/8.00//8.00/6.50/", "/8.00//6.00//"}, Valori("SELECT coalesce(z02,''), z06, coalesce(z07,''), z08, coalesce(z09,''), coalesce(z10,'') FROM MatrixPontaj WHERE Data = '2025-01-01' ORDER BY Id"))
+        Finally
+            ist.ExecuteNQ("DELETE FROM " & hmores & " WHERE ide = 98")
+        End Try
     End Sub
 
     <Fact>
