@@ -1,4 +1,4 @@
--- Issue 8: the main window's panes and rights.
+-- The main window's panes and rights.
 -- A node of the employees (query 2020, the three shipped ones) with the detail pane of the current
 -- employee's contracts (query 2005) and a pivot of the employees per company and surname
 -- (TabelPivot = function;pivot column;source column;splitter;colours;captions;fonts).

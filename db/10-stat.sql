@@ -1,4 +1,4 @@
--- Pay statements and payroll (issue 10): the tables, rows and queries that the statement's jobs
+-- Pay statements and payroll: the tables, rows and queries that the statement's jobs
 -- read and write (frmFisaStatPlata, the client variants' accounting note, the statement reports).
 -- Loaded after schema.sql and data.sql. Rows added to shared tables use ids 10000..10999.
 

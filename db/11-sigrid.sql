@@ -1,4 +1,4 @@
--- The SIGRID jobs (issue 11): the local tables the sync jobs write (payment orders, work orders,
+-- The SIGRID jobs: the local tables the sync jobs write (payment orders, work orders,
 -- partners, sales invoices), their queries, the employee concept and its Activ state that the
 -- employee sync gives new employees, the role new users from SIGRID get (IdRol 0), and the tree
 -- nodes that show the lists with the toolbar button that fills them (isClient.Registratura.FillSig).

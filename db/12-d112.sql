@@ -1,4 +1,4 @@
--- Issue 12 (declarations D112 / D205): the queries, lookup rows and sample pay statements the
+-- Declarations D112 and D205: the queries, lookup rows and sample pay statements the
 -- declarations read. Ids 12000-12999 in shared tables. Rows that another file may also define
 -- are added only when missing.
 

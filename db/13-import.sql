@@ -1,4 +1,4 @@
--- Import and export, documents and icons (issue 13): the tables, queries, tree nodes and rows that
+-- Import and export, documents and icons: the tables, queries, tree nodes and rows that
 -- the import wizard (frmImportExport), the column-mapping import, the attached documents and the
 -- document register reach. Rows in shared tables use ids 13000-13999, except those whose id the
 -- code names (clause types 61/62, queries): those are added only where no other file added them.

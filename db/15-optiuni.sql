@@ -1,4 +1,4 @@
--- Options, database administration and the implementation-mode jobs (issue 15): the queries of the
+-- Options, database administration and the implementation-mode jobs: the queries of the
 -- options window (users, roles, rights, states, processes, options, annex lists), the lists that
 -- the node and query editors pick from, the query that lists a folder's nodes, and a few annex lists to try the jobs on.
 -- Ids of rows in shared tables: 15000-15999, except the ids the code names (queries 4, 5,

@@ -1,4 +1,4 @@
--- The shipped grids' look and search (issues 31, 32). Loaded after the other files: it completes
+-- The shipped grids' look and search. Loaded after the other files: it completes
 -- their _GridProp and _FieldProp rows. Rows added to shared tables use ids 16000..16999.
 
 -- The toolbars of the grids the shipped screens show, as a first opening as admin on a visible page

@@ -5,7 +5,7 @@ Imports appShared
 Imports torvaTia.IST_PUB
 Imports Xunit
 
-' Options, database administration and the implementation-mode jobs (issue 15). Needs the SQL Server
+' Options, database administration and the implementation-mode jobs. Needs the SQL Server
 ' stand-in (stubs/sqlserver/start) with the shipped database.
 Public Class OptiuniTests
     Private Shared Sub Apasa(obj As Object, handler As String)
