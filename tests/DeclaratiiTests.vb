@@ -210,6 +210,26 @@ Public Class DeclaratiiTests
         End Try
     End Sub
 
+    ' Days of unpaid leave with health insurance (LSC) in February 2024: their own B1 row, with the
+    ' code that applies since October 2020.
+    <Fact>
+    Public Sub D112_ZileLSC_RandB1CuCodul39()
+        Pornire.Porneste()
+        ist.ExecuteNQ("UPDATE CalculStatPlata SET NrZileLSC = 2, VenitLSC = 500 WHERE Id = 12023")
+        Try
+            Dim mesaje As List(Of String) = Nothing
+            Dim fisier = D112DinStat(12008, "", DialogResult.No, mesaje)
+            Assert.True(fisier IsNot Nothing, "no file; messages: " & String.Join(" / ", mesaje))
+            Dim doc = Citeste(fisier)
+            Dim ns As New XmlNamespaceManager(doc.NameTable)
+            ns.AddNamespace("d", "mfp:anaf:dgti:declaratie_unica:declaratie:v6")
+            Dim ana = doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='2870505400052']", ns)
+            Assert.Contains("39", ana.SelectNodes("d:asiguratB1", ns).Cast(Of XmlNode).Select(Function(n) n.Attributes("B1_1").Value))
+        Finally
+            ist.ExecuteNQ("UPDATE CalculStatPlata SET NrZileLSC = 0, VenitLSC = 0 WHERE Id = 12023")
+        End Try
+    End Sub
+
     ' The comparison (toolbar "D112 comparativ"): two declarations picked in its file dialog and
     ' loaded, the second employee chosen on the left; her sections show one row per month.
     <Fact>

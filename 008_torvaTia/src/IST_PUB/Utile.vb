@@ -17,13 +17,13 @@ Public Enum Liste
     Acces = 501251
 End Enum
 ''' <summary>Codurile de incadrare B1_1 din D112.</summary>
-Public Enum cod_incasare
-    pensionar_scutit_constructii = 25
-    platit_ZLSC = 31
-    ziarist = 32
-    platit_ZLSC_ANAF = 39
-    pensionar_art_104 = 52
-End Enum
+Public Class cod_incasare
+    Public Const pensionar_scutit_constructii As Integer = 25
+    Public Const platit_ZLSC As Integer = 31
+    Public Const ziarist As Integer = 32
+    Public Const platit_ZLSC_ANAF As Integer = 39
+    Public Const pensionar_art_104 As Integer = 52
+End Class
 Public Class Utile
 
     Private dv As New DataView()
