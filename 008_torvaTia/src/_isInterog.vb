@@ -358,7 +358,7 @@ Public Class isSetConcept
 
             For Each drprocese As DataRow In appShared.ISS.dtProcese.Select(conditieSql, "StariFinal_Pozitie ASC")
 
-                Dim MnProces As New torvaTiatripButtonProcese
+                Dim MnProces As New ToolStripButtonProcese
 
                 MnProces.Tag = drprocese
                 MnProces.ControlParinte = ControlParinte
