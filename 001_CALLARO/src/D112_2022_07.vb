@@ -1158,11 +1158,11 @@ Public Class D112_2022_07
         drAsiguratA = drD112New
 
         If CBool(drCSP("CalculStatPlata_AsigScutConstr")) = True Then
-            ' Construction-exempt employees get code 25 and a dataAng no earlier than dataafness.
+            ' Construction-exempt employees get code 25 and a dataAng no earlier than dataScutireConstructii.
             drD112New("A_1") = 25
-            Dim dataafness As Date = #1/1/2019#
-            If CDate(drD112SectAng("dataAng")) < dataafness Then
-                drD112SectAng("dataAng") = dataafness.ToShortDateString
+            Dim dataScutireConstructii As Date = #1/1/2019#
+            If CDate(drD112SectAng("dataAng")) < dataScutireConstructii Then
+                drD112SectAng("dataAng") = dataScutireConstructii.ToShortDateString
             End If
         Else
             ' Uses the second blank-separated word of codTipAsigurat; a value with a single word
@@ -1286,7 +1286,7 @@ Public Class D112_2022_07
     End Sub
 
     Private Sub Secţiunea_Asigurat_B1(ByVal drCSP As DataRow, ByVal drCSPant As DataRow)
-        Dim asigFaraEciacisSAU As Boolean = False
+        Dim nuEstePensionar As Boolean = False
 
         If IsDBNull(drCSP("CalculStatPlata_NrZileS")) Then drCSP("CalculStatPlata_NrZileS") = 0
         If IsDBNull(drCSP("CalculStatPlata_NrZileF")) Then drCSP("CalculStatPlata_NrZileF") = 0
@@ -1340,10 +1340,10 @@ Public Class D112_2022_07
 
             If CBool(drCSP("CalculStatPlata_Pensionar")) = True Then
                 drD112New("B1_2") = 1
-                asigFaraEciacisSAU = False
+                nuEstePensionar = False
             Else
                 drD112New("B1_2") = 0
-                asigFaraEciacisSAU = True
+                nuEstePensionar = True
             End If
 
             Select Case CInt(drCSP("CalculStatPlata_NormaOre"))
@@ -1364,7 +1364,7 @@ Public Class D112_2022_07
             drD112New("B1_9") = 0
 
             ' Only non-pensioners carry a B1_10 amount, and it is summed into bazaSomajB4_3.
-            If asigFaraEciacisSAU = True Then
+            If nuEstePensionar = True Then
                 drD112New("B1_10") = CInt(drCSP("CalculStatPlata_VenitTotalRealizat")) + CInt(drCSP("CalculStatPlata_VenitTotalRealizatScutit")) + CInt(drCSP("CalculStatPlata_IndS"))
                 bazaSomajB4_3 += drD112New("B1_10")
             Else
@@ -1380,13 +1380,13 @@ Public Class D112_2022_07
         End If
 
 
-        asigFaraEciacisSAU = False
+        nuEstePensionar = False
 
         ' An extra row with code 32 for suspension days in the previous month, carrying that
         ' month's suspension income.
         If ist.getIntegerValue(drCSPant("CalculStatPlata_NrZileSTC")) > 0 Then
             'Perioade trecute de STC pentru luna precedenta - cod 32
-            asigFaraEciacisSAU = False
+            nuEstePensionar = False
 
             drD112New = dsD112.Tables("asiguratB1").NewRow
             ist.setDataRowNonNull(drD112New)
@@ -1394,10 +1394,10 @@ Public Class D112_2022_07
             drD112New("B1_1") = 32
             If CBool(drCSP("CalculStatPlata_Pensionar")) = True Then
                 drD112New("B1_2") = 1
-                asigFaraEciacisSAU = False
+                nuEstePensionar = False
             Else
                 drD112New("B1_2") = 0
-                asigFaraEciacisSAU = True
+                nuEstePensionar = True
             End If
 
             Select Case CInt(drCSP("CalculStatPlata_NormaOre"))
@@ -1413,7 +1413,7 @@ Public Class D112_2022_07
             drD112New("B1_7") = 0
             drD112New("B1_8") = 0
             drD112New("B1_9") = 0
-            If asigFaraEciacisSAU = True Then
+            If nuEstePensionar = True Then
                 drD112New("B1_10") = ist.getIntegerValue(drCSPant("CalculStatPlata_VenitSTC"))
                 bazaSomajB4_3 += drD112New("B1_10")
             Else
@@ -1430,10 +1430,10 @@ Public Class D112_2022_07
             dsD112.Tables("asiguratB1").Rows.Add(drD112New)
         End If
 
-        asigFaraEciacisSAU = False
+        nuEstePensionar = False
         If ist.getIntegerValue(drCSP("CalculStatPlata_NrZileLSC")) > 0 Then
 
-            asigFaraEciacisSAU = False
+            nuEstePensionar = False
 
             'rand pentru concediul de crestere copil (LSC)
             drD112New = dsD112.Tables("asiguratB1").NewRow
@@ -1448,10 +1448,10 @@ Public Class D112_2022_07
             End If
             If CBool(drCSP("CalculStatPlata_Pensionar")) = True Then
                 drD112New("B1_2") = 1
-                asigFaraEciacisSAU = False
+                nuEstePensionar = False
             Else
                 drD112New("B1_2") = 0
-                asigFaraEciacisSAU = True
+                nuEstePensionar = True
             End If
 
             Select Case CInt(drCSP("CalculStatPlata_NormaOre"))
@@ -1470,7 +1470,7 @@ Public Class D112_2022_07
             ' B1_9 holds days, while B1_7 and B1_8 hold hours.
             B4_2 += drD112New("B1_9")
 
-            If asigFaraEciacisSAU = True Then
+            If nuEstePensionar = True Then
                 drD112New("B1_10") = ist.getIntegerValue(drCSP("CalculStatPlata_VenitLSC"))
                 bazaSomajB4_3 += drD112New("B1_10")
             Else

@@ -64,7 +64,7 @@ Partial Public Class D112_2023_02
 
 
     Private Sub Secţiunea_Angajator_A()
-        Dim totalPlataΑ As Integer = 0
+        Dim totalPlataA As Integer = 0
         drD112New = dsD112.Tables("angajatorA").NewRow
         ist.setDataRowNonNull(drD112New)
         drD112New("A_codOblig") = "602"
@@ -92,7 +92,7 @@ Partial Public Class D112_2023_02
         drD112New("A_deductibil") = 0
         drD112New("A_scutit") = CInt(drStatPlata("StatePlata_IPVscutit"))
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil")) - drD112New("A_scutit")
-        totalPlataΑ += CInt(drD112New("A_plata"))
+        totalPlataA += CInt(drD112New("A_plata"))
         dsD112.Tables("angajatorA").Rows.Add(drD112New)
 
         drD112New = dsD112.Tables("angajatorA").NewRow
@@ -108,7 +108,7 @@ Partial Public Class D112_2023_02
         drD112New("A_deductibil") = 0
         ' This code subtracts no exempt amount, unlike 602 and 432.
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil"))
-        totalPlataΑ += CInt(drD112New("A_plata"))
+        totalPlataA += CInt(drD112New("A_plata"))
         dsD112.Tables("angajatorA").Rows.Add(drD112New)
 
         drD112New = dsD112.Tables("angajatorA").NewRow
@@ -125,7 +125,7 @@ Partial Public Class D112_2023_02
         ' A_deductibil is never set for this row. CInt needs setDataRowNonNull to have left a
         ' value there that converts; on DBNull it throws InvalidCastException.
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil")) - drD112New("A_scutit")
-        totalPlataΑ += CInt(drD112New("A_plata"))
+        totalPlataA += CInt(drD112New("A_plata"))
         dsD112.Tables("angajatorA").Rows.Add(drD112New)
 
         drD112New = dsD112.Tables("angajatorA").NewRow
@@ -141,7 +141,7 @@ Partial Public Class D112_2023_02
         drD112New("A_datorat") = 0
         drD112New("A_deductibil") = 0
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil"))
-        totalPlataΑ += CInt(drD112New("A_plata"))
+        totalPlataA += CInt(drD112New("A_plata"))
         dsD112.Tables("angajatorA").Rows.Add(drD112New)
 
         drD112New = dsD112.Tables("angajatorA").NewRow
@@ -156,7 +156,7 @@ Partial Public Class D112_2023_02
         drD112New("A_datorat") = 0
         drD112New("A_deductibil") = 0
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil"))
-        totalPlataΑ += CInt(drD112New("A_plata"))
+        totalPlataA += CInt(drD112New("A_plata"))
         dsD112.Tables("angajatorA").Rows.Add(drD112New)
 
 
@@ -170,7 +170,7 @@ Partial Public Class D112_2023_02
             drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCAScons"))
             drD112New("A_deductibil") = 0
             drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil"))
-            totalPlataΑ += CInt(drD112New("A_plata"))
+            totalPlataA += CInt(drD112New("A_plata"))
             dsD112.Tables("angajatorA").Rows.Add(drD112New)
         End If
 
@@ -187,7 +187,7 @@ Partial Public Class D112_2023_02
         drD112New("A_datorat") = CInt(drStatPlata("StatePlata_sCAM")) + CInt(drStatPlata("StatePlata_sCAMconstr"))
         drD112New("A_deductibil") = 0
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil"))
-        totalPlataΑ += CInt(drD112New("A_plata"))
+        totalPlataA += CInt(drD112New("A_plata"))
         dsD112.Tables("angajatorA").Rows.Add(drD112New)
 
         drD112New = dsD112.Tables("angajatorA").NewRow
@@ -198,7 +198,7 @@ Partial Public Class D112_2023_02
         drD112New("A_datorat") = 0
         drD112New("A_deductibil") = 0
         drD112New("A_plata") = 0
-        totalPlataΑ += CInt(drD112New("A_plata"))
+        totalPlataA += CInt(drD112New("A_plata"))
         dsD112.Tables("angajatorA").Rows.Add(drD112New)
 
 
@@ -209,13 +209,13 @@ Partial Public Class D112_2023_02
         drD112New("A_datorat") = 0
         drD112New("A_deductibil") = 0
         drD112New("A_plata") = 0
-        totalPlataΑ += CInt(drD112New("A_plata"))
+        totalPlataA += CInt(drD112New("A_plata"))
         dsD112.Tables("angajatorA").Rows.Add(drD112New)
 
         ' Secţiunea_Angajator must run before this method, because the total is written back into
         ' drSecţiunea_Angajator, which is already in the angajator table. If it has not run, the
         ' reference is Nothing and this line throws.
-        drSecţiunea_Angajator("totalPlata_A") = totalPlataΑ
+        drSecţiunea_Angajator("totalPlata_A") = totalPlataA
     End Sub
 
 #End Region

@@ -11,11 +11,11 @@ Partial Public Class D112_2023_02
     ''' </summary>
     Private Sub Secţiunea_Asigurat_E123(ByVal drCSP As DataRow, ByVal drCSPant As DataRow)
         '1.e1,e2
-        Dim lotrow As DataRow = Nothing
-        ' Only one of lotrow and lprest_serv is ever set, depending on
+        Dim drAsiguratE1 As DataRow = Nothing
+        ' Only one of drAsiguratE1 and drAsiguratE2 is ever set, depending on
         ' CalculStatPlata_FunctiaDeBaza. The other stays Nothing, so every later update must go
         ' through the E3_3 check.
-        Dim lprest_serv As DataRow = Nothing
+        Dim drAsiguratE2 As DataRow = Nothing
         '2
         If drCSP("CalculStatPlata_FunctiaDeBaza") Then
             ' Main job: the totals start at 0 so the E3 lines can add into them with +=. E1_3 is
@@ -25,7 +25,7 @@ Partial Public Class D112_2023_02
 
             ' The reference is kept after Rows.Add. Later += edits change the same row object that
             ' sits in the table, so adding the row before the totals are known is fine.
-            lotrow = drD112New
+            drAsiguratE1 = drD112New
             drD112New("E1_1") = 0
             drD112New("E1_2") = 0
             drD112New("E1_3") = CInt(drCSP("CalculStatPlata_PersoaneIntretinere"))
@@ -48,7 +48,7 @@ Partial Public Class D112_2023_02
 
             ' Secondary job: E2_1..E2_4 take the same totals that E1_1, E1_2, E1_6 and E1_7 take
             ' for a main job.
-            lprest_serv = drD112New
+            drAsiguratE2 = drD112New
             drD112New("E2_1") = 0
             drD112New("E2_2") = 0
             drD112New("E2_3") = 0
@@ -137,7 +137,7 @@ Partial Public Class D112_2023_02
 
                 ' E1_41 collects the deductions of the main-job lines. It feeds E1_4 at the end of
                 ' the method.
-                lotrow("E1_41") += drD112New("E3_12")
+                drAsiguratE1("E1_41") += drD112New("E3_12")
 
                 drD112New("E3_13") = 0
             Else
@@ -170,18 +170,18 @@ Partial Public Class D112_2023_02
             ' E3_3 is 1 exactly when FunctiaDeBaza is set and 2 otherwise. So each of these checks
             ' touches only the summary row that exists.
             If drD112New("E3_3") = 1 Then
-                lotrow("E1_1") += drD112New("E3_8")
+                drAsiguratE1("E1_1") += drD112New("E3_8")
             ElseIf drD112New("E3_3") = 2 Then
-                lprest_serv("E2_1") += drD112New("E3_8")
+                drAsiguratE2("E2_1") += drD112New("E3_8")
             End If
 
             ' Contributions are the sum of CAS, CAS cons, CASS, exempt CASS and SOMAJ.
             drD112New("E3_9") = CInt(drCSP("CalculStatPlata_aCAS")) + CInt(drCSP("CalculStatPlata_aCAScons")) + CInt(drCSP("CalculStatPlata_aCASS")) + CInt(drCSP("CalculStatPlata_aCASSscutit")) + CInt(drCSP("CalculStatPlata_aSOMAJ"))
 
             If drD112New("E3_3") = 1 Then
-                lotrow("E1_2") += drD112New("E3_9")
+                drAsiguratE1("E1_2") += drD112New("E3_9")
             ElseIf drD112New("E3_3") = 2 Then
-                lprest_serv("E2_2") += drD112New("E3_9")
+                drAsiguratE2("E2_2") += drD112New("E3_9")
             End If
             '8.2
             tipVen = Nothing
@@ -290,9 +290,9 @@ Partial Public Class D112_2023_02
             drD112New("E3_14") = CInt(drCSP("CalculStatPlata_VenitBazaCalcul")) + CInt(drCSP("CalculStatPlata_VenitBazaCalculScutit"))
 
             If drD112New("E3_3") = 1 Then
-                lotrow("E1_6") += drD112New("E3_14")
+                drAsiguratE1("E1_6") += drD112New("E3_14")
             ElseIf drD112New("E3_3") = 2 Then
-                lprest_serv("E2_3") += drD112New("E3_14")
+                drAsiguratE2("E2_3") += drD112New("E3_14")
             End If
 
             drD112New("E3_15") = CInt(drCSP("CalculStatPlata_IPV"))
@@ -304,9 +304,9 @@ Partial Public Class D112_2023_02
             ' only E3 line.
             drAsigurat("Timp_E3") = drD112New("E3_15")
             If drD112New("E3_3") = 1 Then
-                lotrow("E1_7") += drD112New("E3_15")
+                drAsiguratE1("E1_7") += drD112New("E3_15")
             ElseIf drD112New("E3_3") = 2 Then
-                lprest_serv("E2_4") += drD112New("E3_15")
+                drAsiguratE2("E2_4") += drD112New("E3_15")
             End If
 
             ' E3_19 is always 0 on every line this method writes.
@@ -368,7 +368,7 @@ Partial Public Class D112_2023_02
                     drD112New("E3_122") = CInt(drCSP("CalculStatPlata_DeducereSuplimentara"))
                     drD112New("E3_12") = drD112New("E3_121") + drD112New("E3_122")
 
-                    lotrow("E1_41") += drD112New("E3_12")
+                    drAsiguratE1("E1_41") += drD112New("E3_12")
 
                     drD112New("E3_13") = 0
                 Else
@@ -397,17 +397,17 @@ Partial Public Class D112_2023_02
     CInt(drCSP("CalculStatPlata_IndS")) + CInt(drCSP("CalculStatPlata_IndF"))
 
                 If drD112New("E3_3") = 1 Then
-                    lotrow("E1_1") += drD112New("E3_8")
+                    drAsiguratE1("E1_1") += drD112New("E3_8")
                 ElseIf drD112New("E3_3") = 2 Then
-                    lprest_serv("E2_1") += drD112New("E3_8")
+                    drAsiguratE2("E2_1") += drD112New("E3_8")
                 End If
 
                 drD112New("E3_9") = CInt(drCSP("CalculStatPlata_aCAS")) + CInt(drCSP("CalculStatPlata_aCAScons")) + CInt(drCSP("CalculStatPlata_aCASS")) + CInt(drCSP("CalculStatPlata_aCASSscutit")) + CInt(drCSP("CalculStatPlata_aSOMAJ"))
 
                 If drD112New("E3_3") = 1 Then
-                    lotrow("E1_2") += drD112New("E3_9")
+                    drAsiguratE1("E1_2") += drD112New("E3_9")
                 ElseIf drD112New("E3_3") = 2 Then
-                    lprest_serv("E2_2") += drD112New("E3_9")
+                    drAsiguratE2("E2_2") += drD112New("E3_9")
                 End If
                 '8.2
                 tipVen = Nothing
@@ -507,9 +507,9 @@ Partial Public Class D112_2023_02
                 drD112New("E3_14") = CInt(drCSP("CalculStatPlata_VenitBazaCalcul")) + CInt(drCSP("CalculStatPlata_VenitBazaCalculScutit"))
 
                 If drD112New("E3_3") = 1 Then
-                    lotrow("E1_6") += drD112New("E3_14")
+                    drAsiguratE1("E1_6") += drD112New("E3_14")
                 ElseIf drD112New("E3_3") = 2 Then
-                    lprest_serv("E2_3") += drD112New("E3_14")
+                    drAsiguratE2("E2_3") += drD112New("E3_14")
                 End If
 
                 drD112New("E3_15") = CInt(drCSP("CalculStatPlata_IPV"))
@@ -522,9 +522,9 @@ Partial Public Class D112_2023_02
                 drAsigurat("Timp_E3") += drD112New("E3_15")
 
                 If drD112New("E3_3") = 1 Then
-                    lotrow("E1_7") += drD112New("E3_15")
+                    drAsiguratE1("E1_7") += drD112New("E3_15")
                 ElseIf drD112New("E3_3") = 2 Then
-                    lprest_serv("E2_4") += drD112New("E3_15")
+                    drAsiguratE2("E2_4") += drD112New("E3_15")
                 End If
 
                 drD112New("E3_19") = 0
@@ -599,16 +599,16 @@ Partial Public Class D112_2023_02
                 drD112New("E3_8") = ist.getIntegerValue(drCSP("CalculStatPlata_VenitLSC"))
 
                 If drD112New("E3_3") = 1 Then
-                    lotrow("E1_1") += drD112New("E3_8")
+                    drAsiguratE1("E1_1") += drD112New("E3_8")
                 ElseIf drD112New("E3_3") = 2 Then
-                    lprest_serv("E2_1") += drD112New("E3_8")
+                    drAsiguratE2("E2_1") += drD112New("E3_8")
                 End If
 
                 drD112New("E3_9") = ist.getIntegerValue(drCSP("CalculStatPlata_aCASlsc")) + ist.getIntegerValue(drCSP("CalculStatPlata_aCASSlsc"))
                 If drD112New("E3_3") = 1 Then
-                    lotrow("E1_2") += drD112New("E3_9")
+                    drAsiguratE1("E1_2") += drD112New("E3_9")
                 ElseIf drD112New("E3_3") = 2 Then
-                    lprest_serv("E2_2") += drD112New("E3_9")
+                    drAsiguratE2("E2_2") += drD112New("E3_9")
                 End If
 
                 'd3
@@ -620,9 +620,9 @@ Partial Public Class D112_2023_02
                 drD112New("E3_14") = ist.getIntegerValue(drCSP("CalculStatPlata_VenitLSC")) - ist.getIntegerValue(drCSP("CalculStatPlata_aCASlsc")) - ist.getIntegerValue(drCSP("CalculStatPlata_aCASSlsc"))
 
                 If drD112New("E3_3") = 1 Then
-                    lotrow("E1_6") += drD112New("E3_14")
+                    drAsiguratE1("E1_6") += drD112New("E3_14")
                 ElseIf drD112New("E3_3") = 2 Then
-                    lprest_serv("E2_3") += drD112New("E3_14")
+                    drAsiguratE2("E2_3") += drD112New("E3_14")
                 End If
 
                 ' Read with CInt rather than getIntegerValue, so a DBNull IPVlsc throws even when
@@ -632,9 +632,9 @@ Partial Public Class D112_2023_02
                 drAsigurat("Timp_E3") += drD112New("E3_15")
 
                 If drD112New("E3_3") = 1 Then
-                    lotrow("E1_7") += drD112New("E3_15")
+                    drAsiguratE1("E1_7") += drD112New("E3_15")
                 ElseIf drD112New("E3_3") = 2 Then
-                    lprest_serv("E2_4") += drD112New("E3_15")
+                    drAsiguratE2("E2_4") += drD112New("E3_15")
                 End If
 
                 ' Net pay is the tax base minus the tax. Example: 650 - 65 = 585.
@@ -735,17 +735,17 @@ Partial Public Class D112_2023_02
                 drD112New("E3_8") = ist.getIntegerValue(drCSPant("CalculStatPlata_VenitSTC"))
 
                 If drD112New("E3_3") = 1 Then
-                    lotrow("E1_1") += drD112New("E3_8")
+                    drAsiguratE1("E1_1") += drD112New("E3_8")
                 ElseIf drD112New("E3_3") = 2 Then
-                    lprest_serv("E2_1") += drD112New("E3_8")
+                    drAsiguratE2("E2_1") += drD112New("E3_8")
                 End If
 
                 drD112New("E3_9") = ist.getIntegerValue(drCSPant("CalculStatPlata_aCASstc")) + ist.getIntegerValue(drCSPant("CalculStatPlata_aCASSstc"))
 
                 If drD112New("E3_3") = 1 Then
-                    lotrow("E1_2") += drD112New("E3_9")
+                    drAsiguratE1("E1_2") += drD112New("E3_9")
                 ElseIf drD112New("E3_3") = 2 Then
-                    lprest_serv("E2_2") += drD112New("E3_9")
+                    drAsiguratE2("E2_2") += drD112New("E3_9")
                 End If
 
                 drD112New("E3_10") = DBNull.Value
@@ -756,18 +756,18 @@ Partial Public Class D112_2023_02
                 drD112New("E3_14") = ist.getIntegerValue(drCSPant("CalculStatPlata_VenitSTC")) - ist.getIntegerValue(drCSPant("CalculStatPlata_aCASstc")) - ist.getIntegerValue(drCSPant("CalculStatPlata_aCASSstc"))
 
                 If drD112New("E3_3") = 1 Then
-                    lotrow("E1_6") += drD112New("E3_14")
+                    drAsiguratE1("E1_6") += drD112New("E3_14")
                 ElseIf drD112New("E3_3") = 2 Then
-                    lprest_serv("E2_3") += drD112New("E3_14")
+                    drAsiguratE2("E2_3") += drD112New("E3_14")
                 End If
 
                 drD112New("E3_15") = ist.getIntegerValue(drCSPant("CalculStatPlata_IPVstc"))
                 drAsigurat("Timp_E3") += drD112New("E3_15")
 
                 If drD112New("E3_3") = 1 Then
-                    lotrow("E1_7") += drD112New("E3_15")
+                    drAsiguratE1("E1_7") += drD112New("E3_15")
                 ElseIf drD112New("E3_3") = 2 Then
-                    lprest_serv("E2_4") += drD112New("E3_15")
+                    drAsiguratE2("E2_4") += drD112New("E3_15")
                 End If
 
                 ' Unlike the unpaid-leave line, net pay is derived from fields already written:
@@ -827,9 +827,9 @@ Partial Public Class D112_2023_02
         End If
 
         ' E1_4 is computed only after every E3 line has added into E1_41. It is set only for a
-        ' main job, because lotrow is Nothing otherwise.
+        ' main job, because drAsiguratE1 is Nothing otherwise.
         If drCSP("CalculStatPlata_FunctiaDeBaza") Then
-            lotrow("E1_4") = lotrow("E1_41") + lotrow("E1_42")
+            drAsiguratE1("E1_4") = drAsiguratE1("E1_41") + drAsiguratE1("E1_42")
         End If
 
     End Sub

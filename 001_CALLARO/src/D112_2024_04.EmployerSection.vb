@@ -258,17 +258,17 @@ Partial Public Class D112_2024_04
 
         drD112New("B_pensie") = nrPensie
 
-        Dim venMarGhidSTC = 0
+        Dim venitSTCLunaAnt = 0
 
         ' Without a previous-month statement, no stc income is carried into gross pay.
         If Not drStatPlataAnt Is Nothing Then
-            venMarGhidSTC = ist.getIntegerValue(drStatPlataAnt("StatePlata_VenitSTC"))
+            venitSTCLunaAnt = ist.getIntegerValue(drStatPlataAnt("StatePlata_VenitSTC"))
         End If
 
 
         ' Gross pay is realised income plus IndS, plus the previous month's stc income, plus lsc
         ' income.
-        drD112New("B_brutSalarii") = CInt(drStatPlata("StatePlata_VenitTotalRealizat")) + CInt(drStatPlata("StatePlata_IndS")) + venMarGhidSTC + ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
+        drD112New("B_brutSalarii") = CInt(drStatPlata("StatePlata_VenitTotalRealizat")) + CInt(drStatPlata("StatePlata_IndS")) + venitSTCLunaAnt + ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
         drD112New("B_sal") = CInt(drStatPlata("StatePlata_NrSalariati"))
 
         drD112New("nrSal1_111") = 0

@@ -292,9 +292,9 @@ Partial Public Class D112_2024_04
             ' Minimum-wage base for construction type 25, prorated by days worked and hours per
             ' day. For example (3700 - 200) * 10 / 20 * (4 / 8) = 875. When the reported base A_13
             ' or A_11 is below it, this value becomes the top-up base.
-            Dim conam As Integer = ist.RotRON((iscom.pSalMin - iscom.pVenitFaraTaxe) * CInt(drD112New("A_8")) / intervalStat.NrZileLucratoare * (CInt(drCSP("CalculStatPlata_NormaOre")) / 8))
-            If drD112New("A_13") < conam Then
-                drD112New("A_13P") = conam
+            Dim SalMinP As Integer = ist.RotRON((iscom.pSalMin - iscom.pVenitFaraTaxe) * CInt(drD112New("A_8")) / intervalStat.NrZileLucratoare * (CInt(drCSP("CalculStatPlata_NormaOre")) / 8))
+            If drD112New("A_13") < SalMinP Then
+                drD112New("A_13P") = SalMinP
             Else
                 drD112New("A_13P") = 0
             End If
@@ -306,8 +306,8 @@ Partial Public Class D112_2024_04
             Else
                 drD112New("A_14P") = ist.RotRON(drD112New("A_13P") * iscom.paCAS / 100)
             End If
-            If drD112New("A_11") < conam Then
-                drD112New("A_11P") = conam
+            If drD112New("A_11") < SalMinP Then
+                drD112New("A_11P") = SalMinP
             Else
                 drD112New("A_11P") = 0
             End If
@@ -326,21 +326,21 @@ Partial Public Class D112_2024_04
                 drD112New("A_12D") = 0
             End If
         Else
-            Dim conam As Integer = ist.RotRON((iscom.pSalMin - iscom.pVenitFaraTaxe) * CInt(drD112New("A_8")) / intervalStat.NrZileLucratoare * (CInt(drCSP("CalculStatPlata_NormaOre")) / 8))
+            Dim SalMinP As Integer = ist.RotRON((iscom.pSalMin - iscom.pVenitFaraTaxe) * CInt(drD112New("A_8")) / intervalStat.NrZileLucratoare * (CInt(drCSP("CalculStatPlata_NormaOre")) / 8))
             If drD112New("A_1") = 52 AndAlso CInt(drCSP("CalculStatPlata_VenitFaraTaxe")) < iscom.pVenitFaraTaxe Then
                 ' Type 52 with tax-free income below pVenitFaraTaxe uses the full minimum wage,
                 ' with no tax-free part taken off.
-                conam = ist.RotRON(iscom.pSalMin * CInt(drD112New("A_8")) / intervalStat.NrZileLucratoare * (CInt(drCSP("CalculStatPlata_NormaOre")) / 8))
+                SalMinP = ist.RotRON(iscom.pSalMin * CInt(drD112New("A_8")) / intervalStat.NrZileLucratoare * (CInt(drCSP("CalculStatPlata_NormaOre")) / 8))
             End If
-            If drD112New("A_13") < conam Then
-                drD112New("A_13P") = conam
+            If drD112New("A_13") < SalMinP Then
+                drD112New("A_13P") = SalMinP
             Else
                 drD112New("A_13P") = 0
             End If
 
             drD112New("A_14P") = ist.RotRON(drD112New("A_13P") * iscom.paCAS / 100)
-            If drD112New("A_11") < conam Then
-                drD112New("A_11P") = conam
+            If drD112New("A_11") < SalMinP Then
+                drD112New("A_11P") = SalMinP
             Else
                 drD112New("A_11P") = 0
             End If

@@ -140,14 +140,14 @@ Partial Public Class D112_2025_02
         End Select
         ' Denumire must hold surname and first name separated by spaces. Runs of two or three
         ' spaces are collapsed first, and words after the second are ignored.
-        Dim somn() As String = drPI("Denumire").ToString.Replace("   ", " ").Replace("  ", " ").Split(" ")
-        If somn.Length < 2 Then
+        Dim partiDenumire() As String = drPI("Denumire").ToString.Replace("   ", " ").Replace("  ", " ").Split(" ")
+        If partiDenumire.Length < 2 Then
             m &= vbCrLf & "Coasiguratul " & drPI("Denumire").ToString & " nu are numele si prenumele separate prin spatiu"
             Return False
         End If
         drD112New("cnp") = drPI("CNP")
-        drD112New("nume") = somn(0)
-        drD112New("prenume") = somn(1)
+        drD112New("nume") = partiDenumire(0)
+        drD112New("prenume") = partiDenumire(1)
         drD112New("asigurat_Id") = nrcrt
         dsD112.Tables("coAsigurati").Rows.Add(drD112New)
         Return True

@@ -322,8 +322,8 @@ Partial Public Class frmFisaStatPlata
                 ist.FillTable(dtSalDiurna, "DataIni >='" & ist.GetDateForSQL(intervalStat.PrimaZi, Utile._ReturnDateTime.Data) & _
                                       "' AND DataIni <='" & ist.GetDateForSQL(intervalStat.UltimaZi, Utile._ReturnDateTime.Data) & _
                                       "' AND IdSalariat=" & ist.getIntegerValue(oRow("MatrixPontaj_IdSalariat")), True)
-                Dim NrachizSauConcediu As Integer = ist.getIntegerValue(dtSalDiurna.Compute("SUM(NrZile)", ""))
-                totZiPontaj = totZiPontaj - NrachizSauConcediu
+                Dim nrZileDiurna As Integer = ist.getIntegerValue(dtSalDiurna.Compute("SUM(NrZile)", ""))
+                totZiPontaj = totZiPontaj - nrZileDiurna
                 oRow("MatrixPontaj_ZilePrezent") = totZiPontaj
             End If
             ' Zero totals are stored as DBNull so the grid shows blanks.

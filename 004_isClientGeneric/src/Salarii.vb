@@ -204,33 +204,33 @@ Public Class Salarii
     ''' </summary>
     Public Sub SetNotaSalarii(ByVal DataStat As Date, ByRef subnota As Integer, ByVal cDebit As Integer, _
                                ByVal cCredit() As Integer, ByVal credit() As Double, ByVal denumire() As String) Implements ISalarii.SetNotaSalarii
-        Dim Dante As New DataTable("SalNotaContabila")
-        ist.GetSchema(Dante)
+        Dim dtNotaContabila As New DataTable("SalNotaContabila")
+        ist.GetSchema(dtNotaContabila)
         Dim drNou As DataRow
         Dim SumaD As Integer = 0
         ' subnota is ByRef so numbering runs on across calls. Each call is one subnote even when
         ' every amount is zero. In CalculNotaContabila the 19 calls produce subnotes 1 to 19.
         subnota = subnota + 1
         For II = 0 To credit.Length - 1
-            drNou = Dante.NewRow
+            drNou = dtNotaContabila.NewRow
             drNou("Id") = ist.GetNewId("SalNotaContabila")
             drNou("Data") = DataStat
             drNou("SubNota") = subnota
             drNou("Cont") = cCredit(II)
             drNou("Credit") = ist.RotRON(credit(II))
             drNou("Denumire") = denumire(II)
-            Dante.Rows.Add(drNou)
+            dtNotaContabila.Rows.Add(drNou)
             SumaD = SumaD + ist.RotRON(credit(II))
         Next
-        drNou = Dante.NewRow
+        drNou = dtNotaContabila.NewRow
         drNou("Id") = ist.GetNewId("SalNotaContabila")
         drNou("Data") = DataStat
         drNou("SubNota") = subnota
         drNou("Cont") = cDebit
         drNou("Debit") = SumaD
         drNou("Denumire") = ""
-        Dante.Rows.Add(drNou)
-        ist.UpdateDataTable(Dante)
+        dtNotaContabila.Rows.Add(drNou)
+        ist.UpdateDataTable(dtNotaContabila)
     End Sub
 #End Region
 
@@ -347,20 +347,20 @@ Public Class Salarii
         Dim dtSigPontajPET As New DataTable("SigPontajPET")
         Dim dtSalariati As New DataTable("Salariat")
         Dim dtPontaj As New DataTable("MatrixPontaj")
-        Dim Zi1 As String = intervalStat.PrimaZi.Year.ToString
+        Dim an As String = intervalStat.PrimaZi.Year.ToString
         Dim luna1 As String = intervalStat.PrimaZi.Month.ToString
-        Dim zzi As String = intervalStat.PrimaZi.Day.ToString
+        Dim zi As String = intervalStat.PrimaZi.Day.ToString
         If luna1.Length = 1 Then luna1 = "0" & luna1
-        If zzi.Length = 1 Then zzi = "0" & zzi
-        Dim inizioPeriodo As String = Zi1 & luna1 & zzi
-        ' Zi1 and luna1 now hold the last day's year and month, and the query's LIKE 'yyyyMM%'
+        If zi.Length = 1 Then zi = "0" & zi
+        Dim inizioPeriodo As String = an & luna1 & zi
+        ' an and luna1 now hold the last day's year and month, and the query's LIKE 'yyyyMM%'
         ' filter is built from them.
-        Zi1 = intervalStat.UltimaZi.Year.ToString
+        an = intervalStat.UltimaZi.Year.ToString
         luna1 = intervalStat.UltimaZi.Month.ToString
-        zzi = intervalStat.UltimaZi.Day.ToString
+        zi = intervalStat.UltimaZi.Day.ToString
         If luna1.Length = 1 Then luna1 = "0" & luna1
-        If zzi.Length = 1 Then zzi = "0" & zzi
-        Dim finePeriodo As String = Zi1 & luna1 & zzi
+        If zi.Length = 1 Then zi = "0" & zi
+        Dim finePeriodo As String = an & luna1 & zi
         stripSigrid = "SELECT 
                                 conemp.res As nume, 
                                 emp.dni As cnp, 
@@ -377,7 +377,7 @@ Public Class Salarii
                            WHERE
                                 (conemp.fecbaj Is NULL Or conemp.fecbaj = 0) And    
                                 (auxmed.cod In ('ora', 'ore')) AND
-                                (hmores.fec like '" & Zi1 & luna1 & "%')
+                                (hmores.fec like '" & an & luna1 & "%')
                            GROUP BY conemp.cod, conemp.res, emp.dni, hmores.fec"
 
         dtSigPontajPET = ist.FillTableSIGRID(stripSigrid)

@@ -570,8 +570,8 @@ Public Class Salarii
                 If IsDBNull(drPontaj.Item("Verificat")) OrElse Not CBool(drPontaj.Item("Verificat")) Then 'apartine statiei neprobate 
                     ' hmores.fec is a yyyyMMdd string. Characters 6–7 give the day column, so
                     ' "20240315" writes into "z15".
-                    Dim SigNumeCPoanta As String = "z" & drSigOreLucrate.Item("data").ToString.Substring(6, 2)
-                    drPontaj.Item(SigNumeCPoanta) = drSigOreLucrate.Item("ore")
+                    Dim numeColoanaZi As String = "z" & drSigOreLucrate.Item("data").ToString.Substring(6, 2)
+                    drPontaj.Item(numeColoanaZi) = drSigOreLucrate.Item("ore")
                 End If
             End If
         Next
