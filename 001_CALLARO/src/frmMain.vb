@@ -1547,7 +1547,7 @@ Partial Public Class frmMain
             ' The alert icon is evaluated once, then again only after tasks are reloaded.
             If ckTaskAlert Then
 
-                strWhere = "Taskuri_Scadent <= '" & ist.GetDateForSQL(Now, torvaTia.IST_PUB.Utile._ReturnDateTime.DataToTextFrom00) & _
+                strWhere = "Taskuri_Scadent <= '" & ist.GetDateForSQL(Now, torvaTia.IST_PUB.Utile._ReturnDateTime.Data) & _
                                     "' AND Taskuri_Deschis=1 AND (Taskuri_idUserOwner =" & ISS.idUser & " OR Taskuri_idUserOwner =-1)"
 
 
@@ -1561,7 +1561,7 @@ Partial Public Class frmMain
             End If
 
             '//Deschide fomul de taskuri
-            strWhere = "Taskuri_Scadent <= '" & ist.GetDateForSQL(Now, torvaTia.IST_PUB.Utile._ReturnDateTime.DataToTextFrom033) & _
+            strWhere = "Taskuri_Scadent <= '" & ist.GetDateForSQL(Now, torvaTia.IST_PUB.Utile._ReturnDateTime.DataOra) & _
                                 "' AND Taskuri_Deschis=1 AND (Taskuri_idUserOwner =" & ISS.idUser & " OR Taskuri_idUserOwner =-1)"
             If ISS.dtTaskuri.Select(strWhere).Length > 0 Then
                 Dim frm As New torvaTia.frmTask(strWhere)

@@ -123,9 +123,6 @@ Public Class Utile
         DataHandPunct = Data
         ZiCurentaFormatUniversal = Data
         _pDataSistem = Data
-        DataToTextFrom00 = Data
-        ' The task form's filter (frmMain.CkTask): due by the date and time now, as tasks are postponed by minutes and hours.
-        DataToTextFrom033 = DataOra
         DataSiOraSQL = DataOra
     End Enum
 
