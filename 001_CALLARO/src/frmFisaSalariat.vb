@@ -379,7 +379,6 @@ Public Class frmFisaSalariat
         End If
     End Sub
     Private Function GetSatgiulegal(ByVal PrimaZiCM As Date, ByVal idTipCMed As Integer) As Integer
-        Dim OpereazaSatgiuri As Boolean = True
         Dim NZLReturnCM As Integer
         ' Select Case True takes the first branch that holds. From 1 Oct 2018 the listed types
         ' return -1 and the others get the working days of the six months before the leave's
@@ -389,7 +388,7 @@ Public Class frmFisaSalariat
 
             Case PrimaZiCM >= ist.GetData(1, 10, 2018)
                 PrimaZiConcediu = PrimaZiCM
-                If OpereazaSatgiuri = (((idTipCMed = 5) Or (idTipCMed = 51) Or (idTipCMed = 6) Or (idTipCMed = 7) Or _
+                If (((idTipCMed = 5) Or (idTipCMed = 51) Or (idTipCMed = 6) Or (idTipCMed = 7) Or _
                     (idTipCMed = 12) Or (idTipCMed = 14) Or (idTipCMed = 15))) Then
                     NZLReturnCM = -1
                 Else
@@ -398,7 +397,7 @@ Public Class frmFisaSalariat
                 End If
 
             Case (PrimaZiCM >= ist.GetData(1, 7, 2018)) And (PrimaZiCM < ist.GetData(1, 10, 2018))
-                If OpereazaSatgiuri = ((PrimaZiCM < ist.GetData(1, 7, 2018)) Or (idTipCMed = 8) Or (idTipCMed = 9) Or (idTipCMed = 15)) Then
+                If ((PrimaZiCM < ist.GetData(1, 7, 2018)) Or (idTipCMed = 8) Or (idTipCMed = 9) Or (idTipCMed = 15)) Then
                     NZLReturnCM = 22
                 Else
                     NZLReturnCM = 132
@@ -522,8 +521,7 @@ Public Class frmFisaSalariat
 
         ' Select Case on True runs the first branch whose date test holds. Certificates starting
         ' before 2018, from 2018 to 2023, or from 2024 each get a different contribution set.
-        Dim venBNoianeCAS As Boolean = True
-        Select Case venBNoianeCAS
+        Select Case True
             Case PrimaZiCerificat >= ist.GetData(1, 1, 2024)
                 BazaCAScm = IndS + IndF
                 BazaCASScm = IndS + IndF

@@ -1012,7 +1012,6 @@ Public Class isComune
     ''' check which of these they got.
     ''' </summary>
     Public Function GetCMedical(ByRef drNewStat As DataRow, ByVal intervalStat As isDateTime)
-        Dim cgs_noiuni As Boolean = True
         'calculul Statului de plată pentru a gasi toate modificările /concetările pentru luna
         'Pontaj coduri ore in baza SalTipOre si la calculul statului de plata
         Dim listZileCM As New List(Of Integer)
@@ -1096,10 +1095,9 @@ Public Class isComune
                         Dim dataInceput As Date = drCM.Item("DataStart")
                         Dim idConceiMedical As Integer = drCM.Item("IdTipConcediuMedical")
 
-                        ' cgs_noiuni is always True, so this tests whether the type is 8, 9 or 15.
-                        ' Those types use the later cut-off; every other type uses the earlier
+                        ' Types 8, 9 and 15 use the later cut-off; every other type uses the earlier
                         ' one.
-                        If cgs_noiuni = {8, 9, 15}.Contains(idConceiMedical) Then
+                        If {8, 9, 15}.Contains(idConceiMedical) Then
                             If (dataInceput >= ist.GetData(1, 1, 2018) And dataInceput <= ist.GetData(30, 9, 2018)) Or
                             (sDataInceput < ist.GetData(1, 10, 2018)) Then
                                 drNewStat("CalculStatPlata_exceptieOUG8") = True
