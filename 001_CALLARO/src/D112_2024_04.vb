@@ -365,13 +365,13 @@ Partial Public Class D112_2024_04
 
         ' The result has the form fo\D112_<first word>_2024.04.XML.
         Dim denumireFisXML As String = fo & "\D112_" & soc & "_" & unicD112 & ".XML"
-        Dim ds As String = Me.dsD112.GetXmlSchema
-        ds = Me.dsD112.GetXml.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
+        Dim xml As String = Me.dsD112.GetXmlSchema
+        xml = Me.dsD112.GetXml.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
 
         Dim x, linie As String
         Dim lstAsigD As New List(Of String)
 
-        Dim linii() As String = ds.Split(Chr(13))
+        Dim linii() As String = xml.Split(Chr(13))
         linie = ""
         For Each x In linii
 
