@@ -538,7 +538,7 @@ Partial Public Class D112_2023_11
             drD112New("E3_18") = 0
             drD112New("E3_21") = 0
 
-            drD112New("E3_19") = CInt(0)
+            drD112New("E3_19") = 0
 
             drD112New("E3_31") = DBNull.Value
             drD112New("E3_20") = DBNull.Value
@@ -653,7 +653,7 @@ Partial Public Class D112_2023_11
             drD112New("E3_18") = 0
             drD112New("E3_21") = 0
 
-            drD112New("E3_19") = CInt(0)
+            drD112New("E3_19") = 0
 
             drD112New("E3_31") = DBNull.Value
             drD112New("E3_20") = DBNull.Value

@@ -1101,7 +1101,7 @@ Public Class frmFisaSalariat
                         ' The Id counter advances only on insert, so ids stay consecutive within
                         ' one run.
                         IdSalAvansOrez = IdSalAvansOrez + 1
-                        strCOLinii.Append(" - " & nrzillucr & " zile incepand cu " & Format(dataAvans, "dd/MM/yyyy").ToString & Environment.NewLine)
+                        strCOLinii.Append(" - " & nrzillucr & " zile incepand cu " & Format(dataAvans, "dd/MM/yyyy") & Environment.NewLine)
                     End If
                 Next
 

@@ -216,12 +216,12 @@ Public Class icViewer_D112
     For Each fName In [of].FileNames
       Dim drx As DataRow = dtAfiss.NewRow
       ' The name without its folder, whatever the system's separator.
-      Dim ss() = {IO.Path.GetFileName(fName)}
+      Dim numeFisier As String = IO.Path.GetFileName(fName)
       ' The month the file is for, as the declarations name their files: D112_<company>_2024.05.XML,
       ' D112_2020.03.XML (a rectifying one goes on with _REC ...) give 2024-05, 2020-03.
-      Dim luna = System.Text.RegularExpressions.Regex.Match(ss(ss.Length - 1), "(\d{4})\.?(\d{2})")
+      Dim luna = System.Text.RegularExpressions.Regex.Match(numeFisier, "(\d{4})\.?(\d{2})")
       drx("data") = luna.Groups(1).Value & "-" & luna.Groups(2).Value
-      drx("xmlName") = ss(ss.Length - 1)
+      drx("xmlName") = numeFisier
       drx("xmlPath") = fName
       dtAfiss.Rows.Add(drx)
     Next

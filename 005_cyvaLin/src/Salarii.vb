@@ -49,7 +49,7 @@ Public Class Salarii
                         Dim rwSalariati As DataRow = dt.Rows.Find(CType(rw.Item("CalculStatPlata_IdSalariat"), Integer))
                         ' Fields must stay in the order of the header above.
                         Dim s As String = ibanClientPlatitor & ";" & rw.Item("Salariat_ContBancar").ToString & ";" & rw.Item("CalculStatPlata_Denumire").ToString _
-                                    & ";" & rw.Item("CalculStatPlata_RestPlata").ToString & ";RON;" & Format(dtExecut, "yyyyMMdd").ToString & ";" & nrBen.ToString _
+                                    & ";" & rw.Item("CalculStatPlata_RestPlata").ToString & ";RON;" & Format(dtExecut, "yyyyMMdd") & ";" & nrBen.ToString _
                                     & ";" & IIf(lichidare, "salarii - lichidare", "salarii - avans").ToString & " " & rw.Item("StatePlata_LunaStatPlata").ToString _
                                     & "; ;" & rwSalariati.Item("Salariat_CNP").ToString & "; ; ;D"
                         sb.AppendLine(s)
@@ -60,7 +60,7 @@ Public Class Salarii
                 Dim ss As String = "Nr. Linii  =;" & nrViramente.ToString & ";SumaTotala=;" & sumaViramente.ToString
                 sb.AppendLine(ss)
                 ' The file name is built from the current time to the minute.
-                Dim numeFile As String = Format(Now, "yyMMddHHmm").ToString & ".csv"
+                Dim numeFile As String = Format(Now, "yyMMddHHmm") & ".csv"
                 ist.TextSaveInFile(numeFile, sb.ToString, "", True)
             End If
         End If
