@@ -36,7 +36,7 @@ Public Class frmNodEditButton
     ''' Runs on double-click.
     ''' </summary>
     Private Sub pBox_Click(sender As System.Object, e As System.EventArgs) Handles pBox.DoubleClick
-        Dim f As New frmAddFromList(501250)
+        Dim f As New frmAddFromList(IST_PUB.Liste.Icons)
         If f.ShowDialog = Windows.Forms.DialogResult.OK Then
             ' The button's image changes here already; Cancel restores it.
             Me.btn.Image = ist.GetImageSql(f.drElementDinLista("_Icons_Ico"))

@@ -120,7 +120,7 @@ Public Class frmSQLBuilder
         CreateNewSQL()
     End Sub
     Private Sub btnOpenFile_Click(sender As System.Object, e As System.EventArgs) Handles btnOpenFile.Click
-        Dim frmDIp As New frmAddFromList(4)
+        Dim frmDIp As New frmAddFromList(IST_PUB.Liste.Interogari)
 
         If frmDIp.ShowDialog() = DialogResult.OK Then
             'cod elem din lista

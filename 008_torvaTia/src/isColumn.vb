@@ -324,7 +324,7 @@ Public Class isColumn
             ' The value "*" opens the picker. A cancelled dialog, an empty pick or a blank value
             ' all store "-1", the marker ispStrImput checks for.
             If value = "*" Then
-                Dim f1 = New frmAddFromList(4)
+                Dim f1 = New frmAddFromList(IST_PUB.Liste.Interogari)
                 f1.Text = Me.Name
                 If f1.ShowDialog = DialogResult.OK Then 'selectia lui Id e setata in pachetul preluat de la frm
                     If Not IsNothing(f1.drElementDinLista(0)) Then

@@ -394,7 +394,7 @@ Public Property ispIdFieldProp() As String
 
             '6. Definire CodImput pentru ModImput = Tabel sau Lista
             If Value = "*" Then
-                Dim fCodImput As New frmAddFromList(4)
+                Dim fCodImput As New frmAddFromList(IST_PUB.Liste.Interogari)
                 fCodImput.Text = Me.Name
                 If fCodImput.ShowDialog = Windows.Forms.DialogResult.Cancel Then
                     CodImput = "-1"
