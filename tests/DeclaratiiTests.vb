@@ -190,6 +190,20 @@ Public Class DeclaratiiTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The initial declaration of statement idStat, written as D112DinStat does: Georgescu Ana's
+    ''' section, with ns its namespaces.
+    ''' </summary>
+    Private Shared Function AnaDinD112(idStat As Integer, ByRef ns As XmlNamespaceManager) As XmlNode
+        Dim mesaje As List(Of String) = Nothing
+        Dim fisier = D112DinStat(idStat, "", DialogResult.No, mesaje)
+        Assert.True(fisier IsNot Nothing, "no file; messages: " & String.Join(" / ", mesaje))
+        Dim doc = Citeste(fisier)
+        ns = New XmlNamespaceManager(doc.NameTable)
+        ns.AddNamespace("d", "mfp:anaf:dgti:declaratie_unica:declaratie:v6")
+        Return doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='2870505400052']", ns)
+    End Function
+
     ' An employee on medical leave with no hours worked that month but with untaxed income: the
     ' declaration is written, her B2 section with that income as its CASS base.
     <Fact>
@@ -197,13 +211,8 @@ Public Class DeclaratiiTests
         Pornire.Porneste()
         ist.ExecuteNQ("UPDATE CalculStatPlata SET OreRealizate = 0, VenitFaraTaxe = 300 WHERE Id = 12029")
         Try
-            Dim mesaje As List(Of String) = Nothing
-            Dim fisier = D112DinStat(12010, "", DialogResult.No, mesaje)
-            Assert.True(fisier IsNot Nothing, "no file; messages: " & String.Join(" / ", mesaje))
-            Dim doc = Citeste(fisier)
-            Dim ns As New XmlNamespaceManager(doc.NameTable)
-            ns.AddNamespace("d", "mfp:anaf:dgti:declaratie_unica:declaratie:v6")
-            Dim ana = doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='2870505400052']", ns)
+            Dim ns As XmlNamespaceManager = Nothing
+            Dim ana = AnaDinD112(12010, ns)
             Assert.Equal("300", ana.SelectSingleNode("d:asiguratB2", ns).Attributes("B2_5C").Value)
         Finally
             ist.ExecuteNQ("UPDATE CalculStatPlata SET OreRealizate = 128, VenitFaraTaxe = 0 WHERE Id = 12029")
@@ -217,13 +226,8 @@ Public Class DeclaratiiTests
         Pornire.Porneste()
         ist.ExecuteNQ("UPDATE CalculStatPlata SET NrZileLSC = 2, VenitLSC = 500 WHERE Id = 12023")
         Try
-            Dim mesaje As List(Of String) = Nothing
-            Dim fisier = D112DinStat(12008, "", DialogResult.No, mesaje)
-            Assert.True(fisier IsNot Nothing, "no file; messages: " & String.Join(" / ", mesaje))
-            Dim doc = Citeste(fisier)
-            Dim ns As New XmlNamespaceManager(doc.NameTable)
-            ns.AddNamespace("d", "mfp:anaf:dgti:declaratie_unica:declaratie:v6")
-            Dim ana = doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='2870505400052']", ns)
+            Dim ns As XmlNamespaceManager = Nothing
+            Dim ana = AnaDinD112(12008, ns)
             Assert.Contains("39", ana.SelectNodes("d:asiguratB1", ns).Cast(Of XmlNode).Select(Function(n) n.Attributes("B1_1").Value))
         Finally
             ist.ExecuteNQ("UPDATE CalculStatPlata SET NrZileLSC = 0, VenitLSC = 0 WHERE Id = 12023")
