@@ -29,7 +29,9 @@ Public Class SalariatTests
         gazda.Dispose()
     End Sub
 
+    ' Each test clears rows before it opens a file: the program's state (the test stand-in's server) comes first.
     Private Shared Sub Sterge(tabel As String, idSalariat As Integer)
+        Pornire.Porneste()
         ist.executeScalar("DELETE FROM " & tabel & " WHERE IdSalariat=" & idSalariat)
     End Sub
 
@@ -219,8 +221,8 @@ Public Class SalariatTests
 
     <Fact>
     Public Sub FisaContractuluiSalvezaUnActAditional()
-        ist.executeScalar("DELETE FROM oCMaa WHERE idContractM=3")
         Pornire.Porneste()
+        ist.executeScalar("DELETE FROM oCMaa WHERE idContractM=3")
         ' The contracts' grid of the main window (query 2005) and the form of its contract 3.
         Dim icgMain As New torvaTia.isGrid With {.Name = "icgMain"}
         Dim gazda As New Form
