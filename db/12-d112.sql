@@ -58,14 +58,6 @@ INSERT INTO StatePlata (Id, Denumire, DataStat, LunaStatPlata, ZileLuna, Editabi
  (12008, 'Stat 2024-02', '2024-02-01', '2024-02', 31, false, 0, false, 14564, 14564, 3640, 1456, 857, 328, 14564, 3, 0, '14564 0 0 0', '1 0 0 0 0 0 0 0', '2 0 0 0 0 0 0 0', '3 0 0 0 0 0 0 0', '343 0 0 0 0 0 0 0', '514 0 0 0 0 0 0 0'),
  (12009, 'Stat 2024-05', '2024-05-01', '2024-05', 31, false, 0, false, 14564, 14564, 3640, 1456, 857, 328, 14564, 3, 0, '14564 0 0 0', '1 0 0 0 0 0 0 0', '2 0 0 0 0 0 0 0', '3 0 0 0 0 0 0 0', '343 0 0 0 0 0 0 0', '514 0 0 0 0 0 0 0'),
  (12010, 'Stat 2025-02', '2025-02-01', '2025-02', 31, false, 0, false, 14564, 14564, 3640, 1456, 857, 328, 14564, 3, 0, '14564 0 0 0', '1 0 0 0 0 0 0 0', '2 0 0 0 0 0 0 0', '3 0 0 0 0 0 0 0', '343 0 0 0 0 0 0 0', '514 0 0 0 0 0 0 0');
--- The month before each of the older periods: their classes read the previous statement's header
--- (STC amounts) and count on it being there.
-INSERT INTO StatePlata (Id, Denumire, DataStat, LunaStatPlata, ZileLuna, Editabil, IdAvans, Constructii, VenitTotal, VenitTotalRealizat, aCAS, aCASS, IPV, sCAM, BazaCAM, NrSalariati, NrPensionari) VALUES
- (12011, 'Stat 2020-02', '2020-02-01', '2020-02', 29, false, 0, false, 0, 0, 0, 0, 0, 0, 0, 0, 0),
- (12012, 'Stat 2020-10', '2020-10-01', '2020-10', 31, false, 0, false, 0, 0, 0, 0, 0, 0, 0, 0, 0),
- (12013, 'Stat 2021-02', '2021-02-01', '2021-02', 28, false, 0, false, 0, 0, 0, 0, 0, 0, 0, 0, 0),
- (12014, 'Stat 2022-06', '2022-06-01', '2022-06', 30, false, 0, false, 0, 0, 0, 0, 0, 0, 0, 0, 0),
- (12015, 'Stat 2022-09', '2022-09-01', '2022-09', 30, false, 0, false, 0, 0, 0, 0, 0, 0, 0, 0, 0);
 INSERT INTO CalculStatPlata (Id, IdStatPlata, IdSalariat, IdCMunca, Denumire, Functia, FunctiaDeBaza, PlataIPV, NormaOre, OreRealizate, OreSupZL, OreSupZN, SalariuIncadrare, SalariuRealizat, VenitBrut, VenitTotal, VenitTotalRealizat, VenitBazaCalcul, VenitBazaCalculScutit, VenitTotalRealizatScutit, aCAS, aCASS, aSOMAJ, IPV, SalariuNet, Deduceri, DeducereSuplimentara, PersoaneIntretinere, CopiiEleviIntretinere, Tichete, ZileCM, NrZileS, IndF, IndS, BazaCAScm, NrZileF, NrZileCCC, NrZileCFS, NrZileLSC, NrZileSTC, ZileDetasareD1, ZileDetasareD2, ZileCO, VenitFaraTaxe, ZileCMunca, sCAM, codTipAsigurat, Pensionar, Pilon2, ScutireOUG0417, VarstaSub26, AsigScutConstr) VALUES
  (12001, 12001, 12001, 12001, 'Vasilescu Ion', 'Operator', true, 0, 8, 168, 0, 0, 6000, 6000, 6000, 6000, 6000, 6000, 0, 0, 1500, 600, 0, 360, 3540, 300, 0, 1, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0, 21, 135, 'AB 1', false, false, false, false, false),
  (12002, 12001, 12002, 12002, 'Georgescu Ana', 'Operator', false, 0, 8, 128, 0, 0, 4800, 3657, 4514, 4514, 4514, 4514, 0, 0, 1128, 451, 0, 264, 2671, 300, 0, 0, 1, 0, 5, 5, 514, 343, 4514, 0, 0, 0, 0, 0, 0, 0, 0, 0, 16, 102, 'AB 1', false, false, false, false, false),

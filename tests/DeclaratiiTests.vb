@@ -100,7 +100,7 @@ Public Class DeclaratiiTests
     ' One statement per period class (each class its own code), written from the statement's
     ' window and read back: the employer, the three employees with their CNP and their own
     ' sections, the co-insured spouse; from 2023 on the second employee's medical leave certificate
-    ' (section D).
+    ' (section D). No statement has one the month before, as in a first month of use.
     <Theory>
     <InlineData(12001, "2020.03", "")>
     <InlineData(12002, "2020.11", "")>

@@ -125,8 +125,8 @@ Public Class D112_2020_10
         ' simply find no previous row.
         dtCalculStatAnt = ist.GetTableFromSelect(strSelect & strParam)
         Dim dtStatPlataAnt As DataTable = Nothing
-        ' drStatPlataAnt is set only here. Secţiunea_Angajator_A and Secţiunea_Angajator_B index
-        ' it directly, so they depend on a previous payroll existing. Select("")(0) throws if the
+        ' drStatPlataAnt is set only here. Secţiunea_Angajator_A and Secţiunea_Angajator_B count
+        ' its amounts as 0 when there is no previous payroll. Select("")(0) throws if the
         ' query returns no row.
         If idStatPlataAnt > 0 Then
             strSelect = dtInterogari.Select("Id=3869")(0)("Valoare")
@@ -458,7 +458,7 @@ Public Class D112_2020_10
         End Select
         ' The stock part comes from the previous payroll row; the LSC part comes from the current
         ' one.
-        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_IPV")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_IPVstc")) + ist.getIntegerValue(drStatPlata("StatePlata_IPVlsc"))
+        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_IPV")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_IPVstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_IPVlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_scutit") = CInt(drStatPlata("StatePlata_IPVscutit"))
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil")) - drD112New("A_scutit")
@@ -474,7 +474,7 @@ Public Class D112_2020_10
             Case DataStat <= ist.GetData(1, 6, 2018)
                 drD112New("A_codBugetar") = "5502XXXXXX"
         End Select
-        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCAS")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASstc")) + ist.getIntegerValue(drStatPlata("StatePlata_aCASlsc"))
+        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCAS")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_aCASlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil"))
         totalPlataA += CInt(drD112New("A_plata"))
@@ -489,7 +489,7 @@ Public Class D112_2020_10
             Case DataStat <= ist.GetData(1, 6, 2018)
                 drD112New("A_codBugetar") = "5502XXXXXX"
         End Select
-        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCASS")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASSstc")) + ist.getIntegerValue(drStatPlata("StatePlata_aCASSlsc"))
+        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCASS")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASSstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_aCASSlsc"))
         drD112New("A_scutit") = CInt(drStatPlata("StatePlata_aCASSscutit"))
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil")) - drD112New("A_scutit")
         totalPlataA += CInt(drD112New("A_plata"))
@@ -579,7 +579,7 @@ Public Class D112_2020_10
         Next
         drD112New("B_pensie") = nrPers
         ' Gross total = realized income + IndS + previous-month stock income + LSC income.
-        drD112New("B_brutSalarii") = CInt(drStatPlata("StatePlata_VenitTotalRealizat")) + CInt(drStatPlata("StatePlata_IndS")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_VenitSTC")) + ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
+        drD112New("B_brutSalarii") = CInt(drStatPlata("StatePlata_VenitTotalRealizat")) + CInt(drStatPlata("StatePlata_IndS")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_VenitSTC"))) + ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
         drD112New("B_sal") = CInt(drStatPlata("StatePlata_NrSalariati"))
 
         dsD112.Tables("angajatorB").Rows.Add(drD112New)
@@ -1520,7 +1520,7 @@ Public Class D112_2020_10
                 drD112New("B4_6f") = 0
                 drAsiguratB4("B4_6") = drD112New("B4_6i") + drD112New("B4_6f")
 
-                drD112New("B4_7i") = CInt(drCSP("CalculStatPlata_VenitTotalRealizat")) + CInt(drCSP("CalculStatPlata_BazaCAScm")) + ist.getIntegerValue(drCSPant("CalculStatPlata_VenitSTC")) + CInt(drCSP("CalculStatPlata_VenitLSC"))
+                drD112New("B4_7i") = CInt(drCSP("CalculStatPlata_VenitTotalRealizat")) + CInt(drCSP("CalculStatPlata_BazaCAScm")) + ist.getIntegerValue(drCSPant("CalculStatPlata_VenitSTC")) + ist.getIntegerValue(drCSP("CalculStatPlata_VenitLSC"))
                 drD112New("B4_7f") = 0
                 drAsiguratB4("B4_7") = drD112New("B4_7i") + drD112New("B4_7f")
 
@@ -1529,6 +1529,7 @@ Public Class D112_2020_10
                 drD112New("B4_8i") = CInt(drCSP("CalculStatPlata_aCAS")) + ist.getIntegerValue(drCSPant("CalculStatPlata_aCASstc")) + ist.getIntegerValue(drCSP("CalculStatPlata_aCASlsc"))
                 drD112New("B4_8f") = 0
                 drAsiguratB4("B4_8") = drD112New("B4_8i") + drD112New("B4_8f")
+                drAsiguratB4("B4_30") = drAsiguratB4("B4_8") - drAsiguratB4("B4_25") - drAsiguratB4("B4_27")
 
                 drD112New("B4_14i") = CInt(drCSP("CalculStatPlata_VenitTotalRealizat")) + CInt(drCSP("CalculStatPlata_BazaCAMcm")) + ist.getIntegerValue(drCSP("CalculStatPlata_VenitLSC"))
                 drD112New("B4_14f") = 0

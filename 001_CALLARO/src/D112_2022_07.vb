@@ -100,7 +100,7 @@ Public Class D112_2022_07
         ' The previous statement is matched exactly on DataStat.AddMonths(-1), which clamps to the
         ' shorter month's last day: day 31 becomes day 30 when the month before has 30 days. If
         ' several statements match, Max takes the highest Id.
-        idStatPlataAnt = ist.ExecuteScalarSQL("StatePlata", torvaTia.IST_PUB.Utile._SelectScalar.Max, "Id", "dataStat='" & ist.GetDateForSQL(DataStatLunaAnt, torvaTia.IST_PUB.Utile._ReturnDateTime.Date) & "'")
+        idStatPlataAnt = ist.getIntegerValue(ist.ExecuteScalarSQL("StatePlata", torvaTia.IST_PUB.Utile._SelectScalar.Max, "Id", "dataStat='" & ist.GetDateForSQL(DataStatLunaAnt, torvaTia.IST_PUB.Utile._ReturnDateTime.Date) & "'"))
 
         Dim dtSocietati As DataTable = New torvaTia.isInterog(4194).ispDataTable 'toate societatiile (inclusiv sediul secundar)
         ' The main office is the company row with Societati_IdObiectTipuri 20. Indexing the Select
@@ -129,7 +129,7 @@ Public Class D112_2022_07
         ' drStatPlataAnt
         Dim dtStatPlataAnt As DataTable = Nothing
         ' drStatPlataAnt is assigned only when a previous statement was found.
-        ' Secţiunea_Angajator_A and B read from it, so a previous statement is a precondition.
+        ' Secţiunea_Angajator_A and B count its amounts as 0 without one.
         If idStatPlataAnt > 0 Then
             Dim sqlStatPlataAnt As String = appShared.ISS.dtInterogari.Select("Id=3869")(0)("Valoare")
             Dim wStatPlataAnt As String = " WHERE StatePlata.Id=" & idStatPlataAnt
@@ -526,7 +526,7 @@ Public Class D112_2022_07
 
         ' Last month's suspension tax comes from drStatPlataAnt; this month's childcare tax comes
         ' from drStatPlata.
-        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_IPV")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_IPVstc")) + ist.getIntegerValue(drStatPlata("StatePlata_IPVlsc"))
+        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_IPV")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_IPVstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_IPVlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_scutit") = CInt(drStatPlata("StatePlata_IPVscutit"))
         ' Example: IPV 1000, previous STC 50, LSC 0 and exempt 200 give datorat 1050 and plata
@@ -555,7 +555,7 @@ Public Class D112_2022_07
                 drD112New("A_codBugetar") = "5502XXXXXX"
         End Select
 
-        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCAS")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASstc")) + ist.getIntegerValue(drStatPlata("StatePlata_aCASlsc"))
+        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCAS")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_aCASlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil"))
 
@@ -579,7 +579,7 @@ Public Class D112_2022_07
                 drD112New("A_codBugetar") = "5502XXXXXX"
         End Select
 
-        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCASS")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASSstc")) + ist.getIntegerValue(drStatPlata("StatePlata_aCASSlsc"))
+        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCASS")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASSstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_aCASSlsc"))
         drD112New("A_scutit") = CInt(drStatPlata("StatePlata_aCASSscutit"))
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil")) - drD112New("A_scutit")
 
@@ -718,7 +718,7 @@ Public Class D112_2022_07
 
         ' Adds this month's realised income, employer-paid medical leave, last month's suspension
         ' income and this month's childcare income.
-        drD112New("B_brutSalarii") = CInt(drStatPlata("StatePlata_VenitTotalRealizat")) + CInt(drStatPlata("StatePlata_IndS")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_VenitSTC")) + ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
+        drD112New("B_brutSalarii") = CInt(drStatPlata("StatePlata_VenitTotalRealizat")) + CInt(drStatPlata("StatePlata_IndS")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_VenitSTC"))) + ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
 
         drD112New("B_sal") = CInt(drStatPlata("StatePlata_NrSalariati")) 'B16 - Nr de asigurati
 

@@ -87,7 +87,7 @@ Public Class D112_2022_09
         DataStatLunaAnt = DataStat.AddMonths(-1)
         ' This takes the highest payroll Id dated exactly one month before the current payroll
         ' date.
-        idStatPlataAnt = ist.ExecuteScalarSQL("StatePlata", Utile._SelectScalar.MaxValue, "Id", "dataStat='" & ist.GetDateForSQL(DataStatLunaAnt, Utile._ReturnDateTime.DateOnly) & "'")
+        idStatPlataAnt = ist.getIntegerValue(ist.ExecuteScalarSQL("StatePlata", Utile._SelectScalar.MaxValue, "Id", "dataStat='" & ist.GetDateForSQL(DataStatLunaAnt, Utile._ReturnDateTime.DateOnly) & "'"))
 
         Dim dtSocietati = (New isInterog(4194)).ispDataTable
         ' The declaring company is the first company of type 20. With none, indexing (0) throws.
@@ -114,8 +114,8 @@ Public Class D112_2022_09
         dtCalculStatAnt = ist.GetTableFromSelect(sql_id & NewOrderBy)
 
         Dim dtStatiiPlataAnt As DataTable = Nothing
-        ' drStatPlataAnt is set only when a previous payroll exists, yet sections A and B read it
-        ' without a check. A previous month's payroll is therefore a precondition.
+        ' drStatPlataAnt is set only when a previous payroll exists, sections A and B count
+        ' its amounts as 0 without one.
         If idStatPlataAnt > 0 Then
             sql_id = dtInterogari.Select("Id=3869")(0)("Valoare")
             NewOrderBy = " WHERE StatePlata.Id=" & idStatPlataAnt
@@ -516,7 +516,7 @@ Public Class D112_2022_09
         ' Tax owed combines this month's tax, the tax on last month's STC and this month's LSC
         ' tax. Example: 1000 + 50 + 30 = 1080, and with 100 exempt, A_plata is 980.
         drD112New("A_datorat") = CInt(drStatPlata("StatePlata_IPV")) +
-                                ist.getIntegerValue(drStatPlataAnt("StatePlata_IPVstc")) +
+                                ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_IPVstc"))) +
                                 ist.getIntegerValue(drStatPlata("StatePlata_IPVlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_scutit") = CInt(drStatPlata("StatePlata_IPVscutit"))
@@ -533,7 +533,7 @@ Public Class D112_2022_09
             drD112New("A_codBugetar") = "5502XXXXXX"
         End If
         drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCAS")) +
-                                ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASstc")) +
+                                ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASstc"))) +
                                 ist.getIntegerValue(drStatPlata("StatePlata_aCASlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil"))
@@ -549,7 +549,7 @@ Public Class D112_2022_09
             drD112New("A_codBugetar") = "5502XXXXXX"
         End If
         drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCASS")) +
-                                ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASSstc")) +
+                                ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASSstc"))) +
                                 ist.getIntegerValue(drStatPlata("StatePlata_aCASSlsc"))
         drD112New("A_scutit") = CInt(drStatPlata("StatePlata_aCASSscutit"))
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil")) - drD112New("A_scutit")
@@ -665,7 +665,7 @@ Public Class D112_2022_09
         ' Gross pay includes last month's STC income, which is declared in this month.
         drD112New("B_brutSalarii") = CInt(drStatPlata("StatePlata_VenitTotalRealizat")) +
                                      CInt(drStatPlata("StatePlata_IndS")) +
-                                    ist.getIntegerValue(drStatPlataAnt("StatePlata_VenitSTC")) +
+                                    ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_VenitSTC"))) +
                                     ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
         drD112New("B_sal") = CInt(drStatPlata("StatePlata_NrSalariati"))
 
