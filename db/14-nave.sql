@@ -36,13 +36,13 @@ CREATE TABLE navGanttProperty (Id int PRIMARY KEY, Denumire varchar(200), Valoar
 -- A category of tugs with three states and three posts; the functions of its crew.
 INSERT INTO navCatNav (Id, Denumire) VALUES (1, 'Remorcher');
 INSERT INTO navxFunctiiNavigatori (Id, Denumire, NrOrdine) VALUES
- (101, 'Capitan', 1), (102, 'Mecanic', 2), (103, 'Marinar', 3);
+ (1, 'Capitan', 1), (2, 'Mecanic', 2), (3, 'Marinar', 3);
 INSERT INTO navCatNavStari (Id, IdCatNav, Denumire, Simbol, NrOrd, Color) VALUES
  (11, 1, 'In mars', 'M', 1, -16744448),
  (12, 1, 'In port', 'P', 2, -5383962),
  (13, 1, 'Reparatii', 'R', 3, -23296);
 INSERT INTO navCatNavPosturi (Id, IdCatNav, Post, NrOrdine, IdFunctieNavigator) VALUES
- (21, 1, 'Comandant', 1, 101), (22, 1, 'Mecanic sef', 2, 102), (23, 1, 'Marinar', 3, 103);
+ (21, 1, 'Comandant', 1, 1), (22, 1, 'Mecanic sef', 2, 2), (23, 1, 'Marinar', 3, 3);
 INSERT INTO navLinkCatNavStareCatNavPost (Id, IdCatNavStare, IdCatNavPost, Valoare) VALUES
  (31, 11, 21, 1), (32, 11, 22, 1), (33, 11, 23, 2),
  (34, 12, 21, 1), (35, 12, 22, 0), (36, 12, 23, 1),
@@ -51,9 +51,9 @@ INSERT INTO navGanttNaveTimeItemsLayout (Id, IdCorespondent, Style, Color) VALUE
  (11, 11, 2, -16744448), (12, 12, 2, -5383962), (13, 13, 2, -23296);
 INSERT INTO navNave (Id, Denumire, IdCatNav, NrInmatriculare, PortInmatriculare) VALUES
  (1, 'Delta 1', 1, 'GL-101', 'Galati');
-INSERT INTO navLinkSalariatiFunctii (Id, IdSalariat, IdFunctie) VALUES (41, 1, 101), (42, 2, 102), (43, 3, 103);
+INSERT INTO navLinkSalariatiFunctii (Id, IdSalariat, IdFunctie) VALUES (41, 1, 1), (42, 2, 2), (43, 3, 3);
 INSERT INTO navLinkNaveAngajati (Id, IdNava, IdSalariat, IdFunctie, DataImbarcare, DataDebarcare) VALUES
- (51, 1, 1, 101, '2026-01-05', '2026-03-31'), (52, 1, 3, 103, '2026-01-05', NULL);
+ (51, 1, 1, 1, '2026-01-05', '2026-03-31'), (52, 1, 3, 3, '2026-01-05', NULL);
 
 -- Queries of the module's grids (647249 and 647277 are the ids the code names; the others are
 -- found by name).

@@ -76,7 +76,8 @@ Public Class NaveTests
         Assert.Equal(manned.Rows.Count, posturi.Rows.Count)
     End Sub
 
-    ''' <summary>frmPersonalPontaj: the crew by function, each member with the vessels he serves on.</summary>
+    ''' <summary>frmPersonalPontaj: the crew by function, each member with the vessels he serves on
+    ''' (the functions' ids are the same numbers as their members').</summary>
     <Fact>
     Public Sub GanttPersonalArataEchipajulPeFunctii()
         Pornire.Porneste()

@@ -62,6 +62,7 @@ Public Class frmNavePontaj
     Dim TiLyPost, TiLyPostOcupat, TiLyPostAlocare As TimeItemLayout
     Dim TiTxtLy_Nave As TimeItemTextLayout
     Dim cellLayoutPosturi, cellLayoutNave, cellLayoutPosturiSelected, cellLayoutNaveSelected As CellLayout
+    Dim cellLayoutNavigatori, cellLayoutPosturiNavigatori As CellLayout
     Dim TodayBrush As New SolidBrush(Color.Black)
     Dim calWeekLine As New Calendar
     Dim calWeekEntr As New CalendarEntry
@@ -686,9 +687,9 @@ cellLayoutPosturi, cellLayoutNaveSelected, TiTxtLy_Nave})
             suspendOnTimeItem_StartChange = True
             Dim ti1 As DataRow = ti.UserReference
             Dim ds As Date = ti1("DataStop")
-            ' Merge finds the sibling piece whose start equals this piece's stop, which is how
+            ' Merge finds the post's sibling piece whose start equals this piece's stop, which is how
             ' Split leaves them.
-            Dim dr() = dtGanttNaveTimeItems.Select("IdParentItem=" & ti1("IdParentItem") & " AND DataStart='" & ist.GetDateForSQL(ds) & "'")
+            Dim dr() = dtGanttNaveTimeItems.Select("IdNod=" & ti1("IdNod") & " AND IdParentItem=" & ti1("IdParentItem") & " AND DataStart='" & ist.GetDateForSQL(ds) & "'")
             If dr.Count = 0 Then
                 MsgBox("Nu există succesor")
                 Exit Sub
@@ -1168,9 +1169,9 @@ cellLayoutPosturi, cellLayoutNaveSelected, TiTxtLy_Nave})
                 .CellLayouts.Item(0).FontColorSelected = Color.White
             End With
 
-            cellLayoutNave = New CellLayout
-            cellLayoutPosturi = New CellLayout
-            With cellLayoutNave
+            cellLayoutNavigatori = New CellLayout
+            cellLayoutPosturiNavigatori = New CellLayout
+            With cellLayoutNavigatori
                 .Font = New Font("Calibri", 16, FontStyle.Bold)
                 .FontColor = Color.LightBlue
                 .FontColorSelected = Color.LightBlue
@@ -1181,7 +1182,7 @@ cellLayoutPosturi, cellLayoutNaveSelected, TiTxtLy_Nave})
                 .MinHeight = 25
             End With
 
-            With cellLayoutPosturi
+            With cellLayoutPosturiNavigatori
                 .Font = New Font("Calibri", 12, FontStyle.Regular)
                 .FontColor = Color.Black
                 .FontColorSelected = Color.White
@@ -1208,7 +1209,8 @@ cellLayoutPosturi, cellLayoutNaveSelected, TiTxtLy_Nave})
 
     ''' <summary>
     ''' Rows come sorted by function order, then by member. A function header is added each time the
-    ''' function Id differs from the previous row's. Members already in the table are skipped.
+    ''' function Id differs from the previous row's, with the function id negated as its Id so that it
+    ''' never equals a member's. Members already in the table are skipped.
     ''' </summary>
     Private Sub FillGantNavigatoriNodes()
         Dim egal As Integer
@@ -1226,13 +1228,13 @@ cellLayoutPosturi, cellLayoutNaveSelected, TiTxtLy_Nave})
                 If idf <> egal Then
                     egal = idf
                     drN = dtGanttNavigatoriNoduri.NewRow
-                    drN("Id") = idf
+                    drN("Id") = -idf
                     drN("Denumire") = numeFunctiuNavigator
                     dtGanttNavigatoriNoduri.Rows.Add(drN)
                 End If
                 Dim drP As DataRow = dtGanttNavigatoriNoduri.NewRow
                 drP("Id") = idp
-                drP("IdParent") = idf
+                drP("IdParent") = -idf
                 drP("Denumire") = numeNavigator
                 dtGanttNavigatoriNoduri.Rows.Add(drP)
             End If
@@ -1261,7 +1263,7 @@ cellLayoutPosturi, cellLayoutNaveSelected, TiTxtLy_Nave})
             gc.ReadOnly = True
             gc.Width = 200
             gc.Tree = True
-            GridGanttNave.Columns.Add(gc)
+            GridGanttNavigatori.Columns.Add(gc)
         Next
 
         dvNoduriNavigatori = New DataView(dtGanttNavigatoriNoduri)
@@ -1277,12 +1279,12 @@ cellLayoutPosturi, cellLayoutNaveSelected, TiTxtLy_Nave})
             Node.SubNodes_DataSource = CType(Node.ListItemWhenDataBound, DataRowView).CreateChildView("LinkNoduriNavigatori")
             If Node.SubLevel = 0 Then
                 For Each gcn As GridColumn In GanttNavigatori.Grid.Columns
-                    Node.GetCell(gcn.Index).Layout = cellLayoutNave
+                    Node.GetCell(gcn.Index).Layout = cellLayoutNavigatori
                 Next
                 Node.Expanded = True
             Else
                 For Each gcn As GridColumn In GanttNavigatori.Grid.Columns
-                    Node.GetCell(gcn.Index).Layout = cellLayoutPosturi
+                    Node.GetCell(gcn.Index).Layout = cellLayoutPosturiNavigatori
                 Next
             End If
 

@@ -216,7 +216,7 @@ Public Class frmPersonalPontaj
     ''' <summary>
     ''' Rows come sorted by function order, then employee, so each function's employees are
     ''' contiguous. A function row is added once per group, followed by its employees with IdParent
-    ''' set to the function id.
+    ''' set to the function row's Id, the function id negated so that it never equals an employee's.
     ''' </summary>
     Private Sub FillGantNavigatoriNodes()
         ' This starts at 0, so a function whose id is 0 gets no header row.
@@ -236,13 +236,13 @@ Public Class frmPersonalPontaj
                 If IdFunctie <> functieCurenta Then
                     functieCurenta = IdFunctie
                     dra = dtGanttNavigatoriNoduri.NewRow
-                    dra("Id") = IdFunctie
+                    dra("Id") = -IdFunctie
                     dra("Denumire") = DenFunctie
                     dtGanttNavigatoriNoduri.Rows.Add(dra)
                 End If
                 dra = dtGanttNavigatoriNoduri.NewRow
                 dra("Id") = IdSalariat
-                dra("IdParent") = IdFunctie
+                dra("IdParent") = -IdFunctie
                 dra("Denumire") = DenSal
                 dtGanttNavigatoriNoduri.Rows.Add(dra)
 
@@ -433,7 +433,7 @@ Public Class frmPersonalPontaj
     End Sub
 
     Private Sub GridGantt_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridGantt.MouseDoubleClick
-        ' This gives the employee id, or the function id when a function row is double-clicked.
+        ' This gives the employee id, or the negated function id when a function row is double-clicked.
         ' The caller reads IdNavigator after Close.
         IdNavigator = GridGantt.FocusedCell.Node.ListItemWhenDataBound("Id")
         Me.Close()
