@@ -63,7 +63,7 @@ Public Class isInterog
         denInterogre = dt.Rows(0)("Denumire").ToString
         StringInterogare = dt.Rows(0)("Valoare").ToString
         PKName = dt.Rows(0)("PK").ToString
-        Dim IDServer As String = StringInterogare.Replace(".", " ").Split()(1)
+        Dim IDServer As String = StringInterogare.Replace(".", " ").Split().ElementAtOrDefault(1)
 
         If VerificareStringInterogare(StringInterogare) Then
             Return True

@@ -33,7 +33,7 @@ Public Class isSQLBuilder
             QueryBuilder1.InitializeDatabaseSchemaTree()
 
         Catch ex As Exception
-            QueryBuilder_SetupMetadata()
+            If MsgBox(ex.Message, MsgBoxStyle.RetryCancel) = MsgBoxResult.Retry Then QueryBuilder_SetupMetadata()
         End Try
     End Sub
     Private Sub QueryBuilder_SetupProperties()
@@ -149,9 +149,9 @@ Public Class isSQLBuilder
         For i As Integer = 0 To displayColList.Count - 1
             If displayColList(i).ExpressionString <> "" Then
                 Dim listCol() As String = displayColList(i).ExpressionString.Split(".")
-                ' Uses the third and fourth dot-separated parts, e.g. "db.dbo.Orders.Id" gives
-                ' "Orders_Id". Underscores are kept as they are.
-                displayColList(i).AliasString = listCol(2) & "_" & listCol(3)
+                ' Uses the last two dot-separated parts, e.g. "db.dbo.Orders.Id" or "dbo.Orders.Id"
+                ' gives "Orders_Id". Underscores are kept as they are.
+                If listCol.Length > 1 Then displayColList(i).AliasString = listCol(listCol.Length - 2) & "_" & listCol(listCol.Length - 1)
             End If
         Next
     End Sub

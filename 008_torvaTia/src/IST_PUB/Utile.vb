@@ -1275,7 +1275,7 @@ Public Class Utile
     ''' <param name="Id">Id-ul liniei in care se va Update-a imaginea</param>
     ''' <returns>Boolean: True - succes; False - exceptie</returns>
     ''' <remarks></remarks>
-    Public Function InsertImageSQL(ByVal imgByte() As Byte, ByVal tableName As String, ByVal Id As Integer) As Boolean
+    Public Function InsertImageSQL(ByVal imgByte() As Byte, ByVal tableName As String, ByVal Id As Integer, Optional ByVal camp As String = "icoimage") As Boolean
 
         Dim cnn As New SqlConnection(ISS.GetCnnStringCALLARO)
         Dim cmd As New SqlCommand("", cnn)
@@ -1286,7 +1286,7 @@ Public Class Utile
                                              ParameterDirection.Input, False, 0, 0, Nothing, DataRowVersion.Current, imgByte)
             cmd.Parameters.Add(picParam)
             ''Commandtext Property has the command text to insert image to MSSQLServer
-            cmd.CommandText = "UPDATE " & tableName & " SET  icoimage = @imgParam where Id=" & Id
+            cmd.CommandText = "UPDATE " & tableName & " SET  " & camp & " = @imgParam where Id=" & Id
             cnn.Open()
             cmd.ExecuteNonQuery()
             cnn.Close()
@@ -1567,7 +1567,7 @@ Public Class Utile
             memoryWriter.Flush()
             Dim cmdCpy As New SqlCommand("INSERT INTO " & tableName & "(" & camp & ") VALUES (@VarBinary) " & WHEREstr, cnn)
             cmdCpy.Parameters.Add("@VarBinary", SqlDbType.Binary, Integer.MaxValue)
-            cmdCpy.Parameters(0).Value = memoryStream.GetBuffer()
+            cmdCpy.Parameters(0).Value = memoryStream.ToArray()
             cnn.Open()
             cmdCpy.ExecuteNonQuery()
             cnn.Close()
@@ -2310,9 +2310,9 @@ Public Class Utile
 
         Try
             sqlCmd.ExecuteNonQuery()
-            If listColName.Count > 0 Then
-                InsertImageSQL(listColVal(0), tabel, ID)
-            End If
+            For i As Integer = 0 To listColName.Count - 1
+                InsertImageSQL(listColVal(i), tabel, ID, listColName(i))
+            Next
         Catch ex As Exception
             MsgBox(ex.Message)
             thisConnection.Close()
