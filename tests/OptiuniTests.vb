@@ -665,6 +665,36 @@ Public Class OptiuniTests
                     qb.GetType().GetMethod("SchemaTree_NodeMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).
                         Invoke(qb, {arbore, New TreeNodeMouseClickEventArgs(tabel.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = camp), MouseButtons.Left, 2, 0, 0)})
                 Next
+                ' Denumire's expression edited without the database (a double click on it in the columns'
+                ' grid, which the Advanced button shows, opens its editor), then the aliases reset.
+                editor.btnAdvanced.PerformClick()
+                Application.DoEvents()
+                Dim coloane = DirectCast(Membru(qb, "columnGrid"), DataGridView)
+                Dim zona = coloane.GetCellDisplayRectangle(0, 1, False)
+                Dim punct = coloane.PointToScreen(New Point(zona.X + zona.Width \ 2, zona.Y + zona.Height \ 2))
+                ' The form moved so that the cell lies on the tests' X screen (640x480).
+                f.Location = New Point(f.Left - Math.Max(0, punct.X - 500), f.Top - Math.Max(0, punct.Y - 400))
+                Application.DoEvents()
+                punct = coloane.PointToScreen(New Point(zona.X + zona.Width \ 2, zona.Y + zona.Height \ 2))
+                CuDialog(Of Form)(
+                    Sub()
+                        For Each pas In {"mousemove " & punct.X & " " & punct.Y, "click --repeat 2 1"}
+                            Process.Start("xdotool", pas).WaitForExit()
+                            Dim pana = Date.Now.AddSeconds(0.5)
+                            Do While Date.Now < pana
+                                Application.DoEvents()
+                            Loop
+                        Next
+                    End Sub,
+                    Sub(d)
+                        d.Controls.OfType(Of TextBox).Single().Text = "dbo.Departamente.Denumire"
+                        CType(d.AcceptButton, Button).PerformClick()
+                    End Sub)
+                Assert.Equal("dbo.Departamente.Denumire", qb.Query.FirstSelect().QueryColumnList(1).ExpressionString)
+                editor.btnResetAliases.PerformClick()
+                Assert.Equal({"Departamente_Id", "Departamente_Denumire"}, qb.Query.FirstSelect().QueryColumnList.Select(Function(c) c.AliasString))
+                ' Back on the tabs' strip, where the tab is closed.
+                f.tabSQLBuilder.Focus()
                 Dim mesaje = CuDialog(Of torvaTia.frmImputInterogare)(
                     Sub() Apasa(f, "btnSalvare_Click"),
                     Sub(d)
@@ -699,8 +729,23 @@ Public Class OptiuniTests
                 Assert.Contains(mesaje, Function(m) m.Contains("obligatorii"))
                 Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM _Interogari WHERE Denumire = ''")))
                 f.tabSQLBuilder.TabPages.Remove(f.tabSQLBuilder.SelectedTab)
-                ' Its text edited in the SQL editor (the list's edit button): one more column.
+                ' An empty query saved under a name, then opened again from the list (double click).
+                Apasa(f, "btnNew_Click")
+                CuDialog(Of torvaTia.frmImputInterogare)(
+                    Sub() Apasa(f, "btnSalvare_Click"),
+                    Sub(d)
+                        d.iciReden.btnEdit.PerformClick()
+                        d.iciReden.Controls.OfType(Of torvaTia.isTextPanel).Single(Function(p) p.Name = "_Interogari_Denumire").txt.Text = "Gol T15"
+                        d.btnOK.PerformClick()
+                    End Sub)
+                f.tabSQLBuilder.TabPages.Remove(f.tabSQLBuilder.SelectedTab)
                 Dim lista = f.icgSQLBuilder.Grid
+                lista.CurrentCell = lista.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("_Interogari_Denumire").Value) = "Gol T15").Cells("_Interogari_Denumire")
+                Assert.Empty(Dialoguri.Raspunde(Sub() f.GetType().GetMethod("GridSQLB_CellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+                    Invoke(f, {lista, New DataGridViewCellEventArgs(lista.CurrentCell.ColumnIndex, lista.CurrentCell.RowIndex)})))
+                Assert.Equal("Gol T15", f.tabSQLBuilder.SelectedTab.Text)
+                f.tabSQLBuilder.TabPages.Remove(f.tabSQLBuilder.SelectedTab)
+                ' Its text edited in the SQL editor (the list's edit button): one more column.
                 Dim rand = lista.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("_Interogari_Id").Value) = CInt(nou("Id")))
                 lista.CurrentCell = rand.Cells("_Interogari_Denumire")
                 lista.ClearSelection()
@@ -742,9 +787,9 @@ Public Class OptiuniTests
             End Using
             Using cnn As New SqlConnection(ISS.GetCnnStringCALLARO)
                 cnn.Open()
-                Call New SqlCommand("DELETE FROM _Interogari WHERE Denumire IN ('Departamente T15', 'NewSQL') OR Valoare = 'x'", cnn).ExecuteNonQuery()
+                Call New SqlCommand("DELETE FROM _Interogari WHERE Denumire IN ('Departamente T15', 'Gol T15', 'NewSQL') OR Valoare = 'x'", cnn).ExecuteNonQuery()
             End Using
-            For Each r In ISS.dtInterogari.Select("Denumire = 'Departamente T15'")
+            For Each r In ISS.dtInterogari.Select("Denumire IN ('Departamente T15', 'Gol T15')")
                 ISS.dtInterogari.Rows.Remove(r)
             Next
             Utilizator()
