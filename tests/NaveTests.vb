@@ -76,6 +76,65 @@ Public Class NaveTests
         Assert.Equal(manned.Rows.Count, posturi.Rows.Count)
     End Sub
 
+    ''' <summary>frmNavePontaj, the posts of a new state of vessel 1, with the mouse: two posts split
+    ''' on the same day and the split of one undone (the other keeps its two pieces); a double click on
+    ''' a free post opens the navigators' chart with the post's function and its crew.</summary>
+    <Fact>
+    Public Sub GanttNavePosturiSplitSiNavigatori()
+        Pornire.Porneste()
+        Using frm As New frmNavePontaj
+            frm.Show()
+            Application.DoEvents()
+            Dim nava = frm.GanttNave.Grid.RootNodes.First(Function(n) CInt(CType(n.ListItemWhenDataBound, DataRowView)("Id")) = 1)
+            nava.RowSelected = True
+            frm.AddTimeItem_StareNava()
+            Dim stare = ist.GetFilledTable("navGanttNaveTimeItems", "IdNod=1").Select("", "DataStop DESC")(0)
+            Dim ziua = CDate(stare("DataStart")).AddDays(5)
+            ' The chart scrolled to the state, the form moved onto the tests' X screen (640x480).
+            frm.GanttNave.DateScaler.StartTime = ziua.AddDays(-7)
+            frm.GanttNave.DateScaler.StopTime = ziua.AddDays(14)
+            frm.Location = New Point(0, 0)
+            Application.DoEvents()
+            Dim piese = Function(post As GridNode) GanttRow.FromGridNode(post).Layers(0).Cast(Of TimeItem).
+                Where(Function(t) CInt(t.UserReference("IdParentItem")) = CInt(stare("Id"))).OrderBy(Function(t) t.Start).ToList()
+            Dim posturi = nava.SubNodes.Where(Function(p) piese(p).Count = 1).Take(2).ToList()
+            Dim apasa = Sub(post As GridNode, zi As Date, pasi As String())
+                            Dim rand = GanttRow.FromGridNode(post).Rect
+                            Dim punct = frm.GanttNave.TimeItemArea.PointToScreen(New Point(CInt(frm.GanttNave.DateScaler.TimeToPixel_double(zi.AddHours(12))), rand.Y + rand.Height \ 2))
+                            For Each pas In {"mousemove " & punct.X & " " & punct.Y}.Concat(pasi)
+                                Process.Start("xdotool", pas).WaitForExit()
+                                Dim pana = Date.Now.AddSeconds(0.5)
+                                Do While Date.Now < pana
+                                    Application.DoEvents()
+                                Loop
+                            Next
+                        End Sub
+            Dim meniu = Sub(post As GridNode, zi As Date, comanda As String)
+                            ' The menu the right click shows.
+                            apasa(post, zi, {"click 3"})
+                            Assert.True(frm.cmnTItem.Visible)
+                            frm.cmnTItem.Items.OfType(Of ToolStripMenuItem).First(Function(m) m.Text = comanda).PerformClick()
+                        End Sub
+            meniu(posturi(1), ziua, "Split")
+            meniu(posturi(0), ziua, "Split")
+            Assert.Equal(2, piese(posturi(0)).Count)
+            meniu(posturi(0), ziua.AddDays(-2), "Anulare split")
+            Assert.Single(piese(posturi(0)))
+            Assert.Equal(2, piese(posturi(1)).Count)
+            Dim coloane = frm.GanttNave.Grid.Columns.Count
+            apasa(posturi(0), ziua, {"click --repeat 2 1"})
+            Assert.False(frm.spcNaveNavigatori.Panel2Collapsed)
+            ' Its columns are its own: the vessels' chart keeps those it had.
+            Assert.Equal(coloane, frm.GanttNave.Grid.Columns.Count)
+            Assert.NotEmpty(frm.GanttNavigatori.Grid.Columns)
+            ' The post's function (the captain's post) with its crew member.
+            Dim functie = frm.GanttNavigatori.Grid.RootNodes.Single()
+            Assert.Equal("Capitan", functie.CellValueAsString(0))
+            Assert.Equal("Ionescu Maria", functie.SubNodes.Single().CellValueAsString(0))
+            frm.Close()
+        End Using
+    End Sub
+
     ''' <summary>frmPersonalPontaj: the crew by function, each member with the vessels he serves on
     ''' (the functions' ids are the same numbers as their members').</summary>
     <Fact>
