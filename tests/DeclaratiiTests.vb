@@ -234,6 +234,25 @@ Public Class DeclaratiiTests
         End Try
     End Sub
 
+    ' A construction firm's statement (2021.03, its weight in the turnover 90%): the second employee,
+    ' on medical leave and not exempt, with no LSC income recorded and CAS on earlier LSC income; her
+    ' B4 totals split in B41, B4_30 following the new B4_8.
+    <Fact>
+    Public Sub D112_Constructii_B41FaraVenitLSC()
+        Pornire.Porneste()
+        ist.ExecuteNQ("UPDATE StatePlata SET PondereConstructii = 90 WHERE Id = 12003")
+        ist.ExecuteNQ("UPDATE CalculStatPlata SET VenitLSC = NULL, aCASlsc = 100 WHERE Id = 12008")
+        Try
+            Dim ns As XmlNamespaceManager = Nothing
+            Dim b4 = AnaDinD112(12003, ns).SelectSingleNode("d:asiguratB4", ns)
+            Assert.Equal("1228", b4.Attributes("B4_8").Value)
+            Assert.Equal("1228", b4.Attributes("B4_30").Value)
+        Finally
+            ist.ExecuteNQ("UPDATE StatePlata SET PondereConstructii = 0 WHERE Id = 12003")
+            ist.ExecuteNQ("UPDATE CalculStatPlata SET VenitLSC = 0, aCASlsc = 0 WHERE Id = 12008")
+        End Try
+    End Sub
+
     ' The comparison (toolbar "D112 comparativ"): two declarations picked in its file dialog and
     ' loaded, the second employee chosen on the left; her sections show one row per month.
     <Fact>
