@@ -379,7 +379,7 @@ Partial Public Class D112_2023_02
                     If linie Like "*<declaratieUnica luna_r=*" Then
                         sectiuneLunaRectif = linie.Trim.Replace(">", " xmlns=" & Chr(34) & "mfp:anaf:dgti:declaratie_unica:declaratie:v6" & Chr(34) & ">")
                     ElseIf linie Like "*asiguratD*" Then
-                        sirAsiguratD.Add(linie.Replace("D_4=" & Chr(34) & Chr(34), "").Replace("D_3=" & Chr(34) & Chr(34), ""))
+                        sirAsiguratD.Add(linie)
                     ElseIf linie Like "*asiguratE*" And sirAsiguratD.Count > 0 Then
                         For i As Integer = 0 To sirAsiguratD.Count - 1
                             sectiuneLunaRectif = sectiuneLunaRectif & sirAsiguratD.Item(i)

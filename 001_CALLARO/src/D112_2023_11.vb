@@ -376,7 +376,7 @@ Partial Public Class D112_2023_11
                         ' asiguratD lines are held back and written just before the next asiguratE
                         ' line, without line breaks between them. D lines not followed by an E
                         ' line are never written.
-                        listAsigD.Add(s.Replace("D_4=""""", "").Replace("D_3=""""", ""))
+                        listAsigD.Add(s)
                         Continue For
                     ElseIf s Like "*asiguratE*" And listAsigD.Count > 0 Then
                         For j As Integer = 0 To listAsigD.Count - 1
