@@ -49,6 +49,17 @@ Public Class NaveTests
         End Using
     End Sub
 
+    ''' <summary>frmNavePontaj shown, a new state added to vessel 1 (its row selected).</summary>
+    Private Shared Function GanttCuStareNoua(ByRef nava As GridNode) As frmNavePontaj
+        Dim frm As New frmNavePontaj
+        frm.Show()
+        Application.DoEvents()
+        nava = frm.GanttNave.Grid.RootNodes.First(Function(n) CInt(CType(n.ListItemWhenDataBound, DataRowView)("Id")) = 1)
+        nava.RowSelected = True
+        frm.AddTimeItem_StareNava()
+        Return frm
+    End Function
+
     ''' <summary>frmNavePontaj: a new state of vessel 1 follows its latest one, its manned posts get
     ''' intervals under it, and btnSalvare writes them.</summary>
     <Fact>
@@ -56,12 +67,7 @@ Public Class NaveTests
         Pornire.Porneste()
         Dim inainte = ist.GetFilledTable("navGanttNaveTimeItems", "IdNod=1").Select("", "DataStop DESC")
         Dim start As Date = If(inainte.Length > 0, CDate(inainte(0)("DataStop")), Today)
-        Using frm As New frmNavePontaj
-            frm.Show()
-            Application.DoEvents()
-            Dim nava = frm.GanttNave.Grid.RootNodes.First(Function(n) CInt(CType(n.ListItemWhenDataBound, DataRowView)("Id")) = 1)
-            nava.RowSelected = True
-            frm.AddTimeItem_StareNava()
+        Using frm = GanttCuStareNoua(Nothing)
             frm.btnSalvare.PerformClick()
             frm.Close()
         End Using
@@ -82,12 +88,8 @@ Public Class NaveTests
     <Fact>
     Public Sub GanttNavePosturiSplitSiNavigatori()
         Pornire.Porneste()
-        Using frm As New frmNavePontaj
-            frm.Show()
-            Application.DoEvents()
-            Dim nava = frm.GanttNave.Grid.RootNodes.First(Function(n) CInt(CType(n.ListItemWhenDataBound, DataRowView)("Id")) = 1)
-            nava.RowSelected = True
-            frm.AddTimeItem_StareNava()
+        Dim nava As GridNode = Nothing
+        Using frm = GanttCuStareNoua(nava)
             Dim stare = ist.GetFilledTable("navGanttNaveTimeItems", "IdNod=1").Select("", "DataStop DESC")(0)
             Dim ziua = CDate(stare("DataStart")).AddDays(5)
             ' The chart scrolled to the state, the form moved onto the tests' X screen (640x480).
@@ -101,13 +103,7 @@ Public Class NaveTests
             Dim apasa = Sub(post As GridNode, zi As Date, pasi As String())
                             Dim rand = GanttRow.FromGridNode(post).Rect
                             Dim punct = frm.GanttNave.TimeItemArea.PointToScreen(New Point(CInt(frm.GanttNave.DateScaler.TimeToPixel_double(zi.AddHours(12))), rand.Y + rand.Height \ 2))
-                            For Each pas In {"mousemove " & punct.X & " " & punct.Y}.Concat(pasi)
-                                Process.Start("xdotool", pas).WaitForExit()
-                                Dim pana = Date.Now.AddSeconds(0.5)
-                                Do While Date.Now < pana
-                                    Application.DoEvents()
-                                Loop
-                            Next
+                            EvenimenteX({"mousemove " & punct.X & " " & punct.Y}.Concat(pasi).ToArray())
                         End Sub
             Dim meniu = Sub(post As GridNode, zi As Date, comanda As String)
                             ' The menu the right click shows.

@@ -554,14 +554,7 @@ Public Class OptiuniTests
                             Dim celula = grila.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("UserRol_Denumire").Value) = rol).Cells("UserRol_Denumire")
                             Dim zona = grila.GetCellDisplayRectangle(celula.ColumnIndex, celula.RowIndex, False)
                             Dim punct = grila.PointToScreen(New Point(zona.X + zona.Width \ 2, zona.Y + zona.Height \ 2))
-                            ' The X server's events, each one taken by the program before the next.
-                            For Each pas In {"mousemove " & punct.X & " " & punct.Y, If(rol = "Admin", "", "keydown ctrl"), "click 1", "keyup ctrl"}
-                                If pas <> "" Then Process.Start("xdotool", pas).WaitForExit()
-                                Dim pana = Date.Now.AddSeconds(0.5)
-                                Do While Date.Now < pana
-                                    Application.DoEvents()
-                                Loop
-                            Next
+                            EvenimenteX("mousemove " & punct.X & " " & punct.Y, If(rol = "Admin", "", "keydown ctrl"), "click 1", "keyup ctrl")
                         Next
                         d.btnOK.PerformClick()
                     End Sub)
@@ -677,15 +670,7 @@ Public Class OptiuniTests
                 Application.DoEvents()
                 punct = coloane.PointToScreen(New Point(zona.X + zona.Width \ 2, zona.Y + zona.Height \ 2))
                 CuDialog(Of Form)(
-                    Sub()
-                        For Each pas In {"mousemove " & punct.X & " " & punct.Y, "click --repeat 2 1"}
-                            Process.Start("xdotool", pas).WaitForExit()
-                            Dim pana = Date.Now.AddSeconds(0.5)
-                            Do While Date.Now < pana
-                                Application.DoEvents()
-                            Loop
-                        Next
-                    End Sub,
+                    Sub() EvenimenteX("mousemove " & punct.X & " " & punct.Y, "click --repeat 2 1"),
                     Sub(d)
                         d.Controls.OfType(Of TextBox).Single().Text = "dbo.Departamente.Denumire"
                         CType(d.AcceptButton, Button).PerformClick()
