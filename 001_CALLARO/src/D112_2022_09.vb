@@ -114,7 +114,7 @@ Public Class D112_2022_09
         dtCalculStatAnt = ist.GetTableFromSelect(sql_id & NewOrderBy)
 
         Dim dtStatiiPlataAnt As DataTable = Nothing
-        ' drStatPlataAnt is set only when a previous payroll exists, sections A and B count
+        ' drStatPlataAnt is set only when a previous payroll exists; sections A and B count
         ' its amounts as 0 without one.
         If idStatPlataAnt > 0 Then
             sql_id = dtInterogari.Select("Id=3869")(0)("Valoare")
