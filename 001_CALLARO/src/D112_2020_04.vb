@@ -196,7 +196,7 @@ Public Class D112_2020_04
         End If
         ' STC amounts come from last month's statement and LSC amounts from this month's. Example:
         ' 1000 + 200 + 50 = 1250 owed; with 100 exempt, A_plata is 1150.
-        drD112New("A_datorat") = drStatPlata("StatePlata_IPV") + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_IPVstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_IPVlsc"))
+        drD112New("A_datorat") = drStatPlata("StatePlata_IPV") + ist.getIntegerValue(drStatPlataAnt("StatePlata_IPVstc")) + ist.getIntegerValue(drStatPlata("StatePlata_IPVlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_scutit") = drStatPlata("StatePlata_IPVscutit")
         drD112New("A_plata") = drD112New("A_datorat") - drD112New("A_deductibil") - drD112New("A_scutit")
@@ -213,7 +213,7 @@ Public Class D112_2020_04
         ElseIf DataStat <= ist.GetData(1, 6, 2018) Then
             drD112New("A_codBugetar") = "5502XXXXXX"
         End If
-        drD112New("A_datorat") = drStatPlata("StatePlata_aCAS") + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_aCASlsc"))
+        drD112New("A_datorat") = drStatPlata("StatePlata_aCAS") + ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASstc")) + ist.getIntegerValue(drStatPlata("StatePlata_aCASlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_plata") = drD112New("A_datorat") - drD112New("A_deductibil")
         totalPlata_A += drD112New("A_plata")
@@ -228,7 +228,7 @@ Public Class D112_2020_04
         ElseIf DataStat <= ist.GetData(1, 6, 2018) Then
             drD112New("A_codBugetar") = "5502XXXXXX"
         End If
-        drD112New("A_datorat") = drStatPlata("StatePlata_aCASS") + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASSstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_aCASSlsc"))
+        drD112New("A_datorat") = drStatPlata("StatePlata_aCASS") + ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASSstc")) + ist.getIntegerValue(drStatPlata("StatePlata_aCASSlsc"))
         drD112New("A_scutit") = drStatPlata("StatePlata_aCASSscutit")
         drD112New("A_plata") = drD112New("A_datorat") - drD112New("A_deductibil") - drD112New("A_scutit")
         totalPlata_A += drD112New("A_plata")
@@ -324,7 +324,7 @@ Public Class D112_2020_04
         drD112New("B_pensie") = B3
         ' Gross pay = this month's income + employer-paid sick leave + last month's STC income +
         ' this month's LSC income.
-        drD112New("B_brutSalarii") = drStatPlata("StatePlata_VenitTotalRealizat") + drStatPlata("StatePlata_IndS") + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_VenitSTC"))) + ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
+        drD112New("B_brutSalarii") = drStatPlata("StatePlata_VenitTotalRealizat") + drStatPlata("StatePlata_IndS") + ist.getIntegerValue(drStatPlataAnt("StatePlata_VenitSTC")) + ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
 
 
         drD112New("B_sal") = drStatPlata("StatePlata_NrSalariati")
@@ -1921,9 +1921,11 @@ noerr:
             strCom0 = appShared.ISS.dtInterogari.Select("Id=3869")(0)("Valoare")
             Dim str2 As String = " WHERE StatePlata.Id=" & idStatPlataAnt
             dtStatAnt = ist.GetTableFromSelect(strCom0 & str2)
-            ' drStatPlataAnt is set only when a previous-month pay statement exists.
-            ' With none, Secţiunea_Angajator_A and _B count its amounts as 0.
+            ' drStatPlataAnt is read by Secţiunea_Angajator_A and _B (the STC amounts).
             drStatPlataAnt = dtStatAnt.Select("")(0)
+        Else
+            ' No previous statement: an empty row of the same columns, whose amounts count as 0.
+            drStatPlataAnt = drStatPlata.Table.NewRow
         End If
 
 

@@ -125,15 +125,17 @@ Public Class D112_2020_10
         ' simply find no previous row.
         dtCalculStatAnt = ist.GetTableFromSelect(strSelect & strParam)
         Dim dtStatPlataAnt As DataTable = Nothing
-        ' drStatPlataAnt is set only here. Secţiunea_Angajator_A and Secţiunea_Angajator_B count
-        ' its amounts as 0 when there is no previous payroll. Select("")(0) throws if the
-        ' query returns no row.
+        ' drStatPlataAnt is set only here, for Secţiunea_Angajator_A and Secţiunea_Angajator_B.
+        ' Select("")(0) throws if the query returns no row.
         If idStatPlataAnt > 0 Then
             strSelect = dtInterogari.Select("Id=3869")(0)("Valoare")
             strParam = " WHERE StatePlata.Id=" & idStatPlataAnt
 
             dtStatPlataAnt = ist.GetTableFromSelect(strSelect & strParam)
             drStatPlataAnt = dtStatPlataAnt.Select("")(0)
+        Else
+            ' No previous statement: an empty row of the same columns, whose amounts count as 0.
+            drStatPlataAnt = drStatPlata.Table.NewRow
         End If
 
         dsD112.Clear() 'se goleste DataSet-ul pe care se va genera declaratia
@@ -458,7 +460,7 @@ Public Class D112_2020_10
         End Select
         ' The stock part comes from the previous payroll row; the LSC part comes from the current
         ' one.
-        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_IPV")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_IPVstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_IPVlsc"))
+        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_IPV")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_IPVstc")) + ist.getIntegerValue(drStatPlata("StatePlata_IPVlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_scutit") = CInt(drStatPlata("StatePlata_IPVscutit"))
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil")) - drD112New("A_scutit")
@@ -474,7 +476,7 @@ Public Class D112_2020_10
             Case DataStat <= ist.GetData(1, 6, 2018)
                 drD112New("A_codBugetar") = "5502XXXXXX"
         End Select
-        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCAS")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_aCASlsc"))
+        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCAS")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASstc")) + ist.getIntegerValue(drStatPlata("StatePlata_aCASlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil"))
         totalPlataA += CInt(drD112New("A_plata"))
@@ -489,7 +491,7 @@ Public Class D112_2020_10
             Case DataStat <= ist.GetData(1, 6, 2018)
                 drD112New("A_codBugetar") = "5502XXXXXX"
         End Select
-        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCASS")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASSstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_aCASSlsc"))
+        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCASS")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASSstc")) + ist.getIntegerValue(drStatPlata("StatePlata_aCASSlsc"))
         drD112New("A_scutit") = CInt(drStatPlata("StatePlata_aCASSscutit"))
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil")) - drD112New("A_scutit")
         totalPlataA += CInt(drD112New("A_plata"))
@@ -579,7 +581,7 @@ Public Class D112_2020_10
         Next
         drD112New("B_pensie") = nrPers
         ' Gross total = realized income + IndS + previous-month stock income + LSC income.
-        drD112New("B_brutSalarii") = CInt(drStatPlata("StatePlata_VenitTotalRealizat")) + CInt(drStatPlata("StatePlata_IndS")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_VenitSTC"))) + ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
+        drD112New("B_brutSalarii") = CInt(drStatPlata("StatePlata_VenitTotalRealizat")) + CInt(drStatPlata("StatePlata_IndS")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_VenitSTC")) + ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
         drD112New("B_sal") = CInt(drStatPlata("StatePlata_NrSalariati"))
 
         dsD112.Tables("angajatorB").Rows.Add(drD112New)

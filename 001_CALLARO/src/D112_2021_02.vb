@@ -104,9 +104,12 @@ Public Class D112_2021_02
             sqlSelect = appShared.ISS.dtInterogari.Select("Id=3869")(0)("Valoare")
             sqlWhere = " WHERE StatePlata.Id=" & idStatPlataAnt.ToString
             drTmp = ist.GetTableFromSelect(sqlSelect & sqlWhere)
-            ' drStatPlataAnt is a field set only here. Secţiunea_Angajator_A and
-            ' Secţiunea_Angajator_B count its amounts as 0 when it is Nothing.
+            ' drStatPlataAnt is a field set only here, for Secţiunea_Angajator_A and
+            ' Secţiunea_Angajator_B.
             drStatPlataAnt = drTmp.Select("")(0)
+        Else
+            ' No previous statement: an empty row of the same columns, whose amounts count as 0.
+            drStatPlataAnt = drStatPlata.Table.NewRow
         End If
 
         dsD112.Clear()
@@ -461,7 +464,7 @@ Public Class D112_2021_02
         ' STC amounts come from the previous month's payroll and LSC amounts from this one.
         ' For example, IPV 1000 + previous IPVstc 50 + IPVlsc 20 = 1070, and with IPVscutit
         ' 100 A_plata is 970. The CAS and CASS rows below follow the same pattern.
-        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_IPV")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_IPVstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_IPVlsc"))
+        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_IPV")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_IPVstc")) + ist.getIntegerValue(drStatPlata("StatePlata_IPVlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_scutit") = CInt(drStatPlata("StatePlata_IPVscutit"))
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil")) - drD112New("A_scutit")
@@ -478,7 +481,7 @@ Public Class D112_2021_02
         ElseIf DataStat <= ist.GetData(1, 6, 2018) Then
             drD112New("A_codBugetar") = "5502XXXXXX"
         End If
-        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCAS")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_aCASlsc"))
+        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCAS")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASstc")) + ist.getIntegerValue(drStatPlata("StatePlata_aCASlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil"))
         totalPlata_A += CInt(drD112New("A_plata"))
@@ -492,7 +495,7 @@ Public Class D112_2021_02
         ElseIf DataStat <= ist.GetData(1, 6, 2018) Then
             drD112New("A_codBugetar") = "5502XXXXXX"
         End If
-        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCASS")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASSstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_aCASSlsc"))
+        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCASS")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASSstc")) + ist.getIntegerValue(drStatPlata("StatePlata_aCASSlsc"))
         drD112New("A_scutit") = CInt(drStatPlata("StatePlata_aCASSscutit"))
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil")) - drD112New("A_scutit")
         totalPlata_A += CInt(drD112New("A_plata"))
@@ -584,7 +587,7 @@ Public Class D112_2021_02
         drD112New("B_pensie") = NrPensionari
         ' Gross salaries include STC income from the previous payroll and LSC income from this
         ' one.
-        drD112New("B_brutSalarii") = CInt(drStatPlata("StatePlata_VenitTotalRealizat")) + CInt(drStatPlata("StatePlata_IndS")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_VenitSTC"))) + ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
+        drD112New("B_brutSalarii") = CInt(drStatPlata("StatePlata_VenitTotalRealizat")) + CInt(drStatPlata("StatePlata_IndS")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_VenitSTC")) + ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
         drD112New("B_sal") = CInt(drStatPlata("StatePlata_NrSalariati"))
         dsD112.Tables("angajatorB").Rows.Add(drD112New)
     End Sub

@@ -128,13 +128,15 @@ Public Class D112_2022_07
         dtCalculStatAnt = ist.GetTableFromSelect(sqlCalculStatAnt & wCalcStParam)
         ' drStatPlataAnt
         Dim dtStatPlataAnt As DataTable = Nothing
-        ' drStatPlataAnt is assigned only when a previous statement was found.
-        ' Secţiunea_Angajator_A and B count its amounts as 0 without one.
+        ' drStatPlataAnt, read by Secţiunea_Angajator_A and B.
         If idStatPlataAnt > 0 Then
             Dim sqlStatPlataAnt As String = appShared.ISS.dtInterogari.Select("Id=3869")(0)("Valoare")
             Dim wStatPlataAnt As String = " WHERE StatePlata.Id=" & idStatPlataAnt
             dtStatPlataAnt = ist.GetTableFromSelect(sqlStatPlataAnt & wStatPlataAnt)
             drStatPlataAnt = dtStatPlataAnt.Select("")(0)
+        Else
+            ' No previous statement: an empty row of the same columns, whose amounts count as 0.
+            drStatPlataAnt = drStatPlata.Table.NewRow
         End If
 
         ' Clear removes data rows only. The tables loaded from the schema stay, and every section
@@ -526,7 +528,7 @@ Public Class D112_2022_07
 
         ' Last month's suspension tax comes from drStatPlataAnt; this month's childcare tax comes
         ' from drStatPlata.
-        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_IPV")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_IPVstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_IPVlsc"))
+        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_IPV")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_IPVstc")) + ist.getIntegerValue(drStatPlata("StatePlata_IPVlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_scutit") = CInt(drStatPlata("StatePlata_IPVscutit"))
         ' Example: IPV 1000, previous STC 50, LSC 0 and exempt 200 give datorat 1050 and plata
@@ -555,7 +557,7 @@ Public Class D112_2022_07
                 drD112New("A_codBugetar") = "5502XXXXXX"
         End Select
 
-        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCAS")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_aCASlsc"))
+        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCAS")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASstc")) + ist.getIntegerValue(drStatPlata("StatePlata_aCASlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil"))
 
@@ -579,7 +581,7 @@ Public Class D112_2022_07
                 drD112New("A_codBugetar") = "5502XXXXXX"
         End Select
 
-        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCASS")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASSstc"))) + ist.getIntegerValue(drStatPlata("StatePlata_aCASSlsc"))
+        drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCASS")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASSstc")) + ist.getIntegerValue(drStatPlata("StatePlata_aCASSlsc"))
         drD112New("A_scutit") = CInt(drStatPlata("StatePlata_aCASSscutit"))
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil")) - drD112New("A_scutit")
 
@@ -718,7 +720,7 @@ Public Class D112_2022_07
 
         ' Adds this month's realised income, employer-paid medical leave, last month's suspension
         ' income and this month's childcare income.
-        drD112New("B_brutSalarii") = CInt(drStatPlata("StatePlata_VenitTotalRealizat")) + CInt(drStatPlata("StatePlata_IndS")) + ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_VenitSTC"))) + ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
+        drD112New("B_brutSalarii") = CInt(drStatPlata("StatePlata_VenitTotalRealizat")) + CInt(drStatPlata("StatePlata_IndS")) + ist.getIntegerValue(drStatPlataAnt("StatePlata_VenitSTC")) + ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
 
         drD112New("B_sal") = CInt(drStatPlata("StatePlata_NrSalariati")) 'B16 - Nr de asigurati
 

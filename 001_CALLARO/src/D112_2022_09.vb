@@ -114,13 +114,15 @@ Public Class D112_2022_09
         dtCalculStatAnt = ist.GetTableFromSelect(sql_id & NewOrderBy)
 
         Dim dtStatiiPlataAnt As DataTable = Nothing
-        ' drStatPlataAnt is set only when a previous payroll exists; sections A and B count
-        ' its amounts as 0 without one.
+        ' drStatPlataAnt is read by sections A and B.
         If idStatPlataAnt > 0 Then
             sql_id = dtInterogari.Select("Id=3869")(0)("Valoare")
             NewOrderBy = " WHERE StatePlata.Id=" & idStatPlataAnt
             dtStatiiPlataAnt = ist.GetTableFromSelect(sql_id & NewOrderBy)
             drStatPlataAnt = dtStatiiPlataAnt.Select("")(0)
+        Else
+            ' No previous statement: an empty row of the same columns, whose amounts count as 0.
+            drStatPlataAnt = drStatPlata.Table.NewRow
         End If
 
         dsD112.Clear()
@@ -516,7 +518,7 @@ Public Class D112_2022_09
         ' Tax owed combines this month's tax, the tax on last month's STC and this month's LSC
         ' tax. Example: 1000 + 50 + 30 = 1080, and with 100 exempt, A_plata is 980.
         drD112New("A_datorat") = CInt(drStatPlata("StatePlata_IPV")) +
-                                ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_IPVstc"))) +
+                                ist.getIntegerValue(drStatPlataAnt("StatePlata_IPVstc")) +
                                 ist.getIntegerValue(drStatPlata("StatePlata_IPVlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_scutit") = CInt(drStatPlata("StatePlata_IPVscutit"))
@@ -533,7 +535,7 @@ Public Class D112_2022_09
             drD112New("A_codBugetar") = "5502XXXXXX"
         End If
         drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCAS")) +
-                                ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASstc"))) +
+                                ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASstc")) +
                                 ist.getIntegerValue(drStatPlata("StatePlata_aCASlsc"))
         drD112New("A_deductibil") = 0
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil"))
@@ -549,7 +551,7 @@ Public Class D112_2022_09
             drD112New("A_codBugetar") = "5502XXXXXX"
         End If
         drD112New("A_datorat") = CInt(drStatPlata("StatePlata_aCASS")) +
-                                ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_aCASSstc"))) +
+                                ist.getIntegerValue(drStatPlataAnt("StatePlata_aCASSstc")) +
                                 ist.getIntegerValue(drStatPlata("StatePlata_aCASSlsc"))
         drD112New("A_scutit") = CInt(drStatPlata("StatePlata_aCASSscutit"))
         drD112New("A_plata") = CInt(drD112New("A_datorat")) - CInt(drD112New("A_deductibil")) - drD112New("A_scutit")
@@ -665,7 +667,7 @@ Public Class D112_2022_09
         ' Gross pay includes last month's STC income, which is declared in this month.
         drD112New("B_brutSalarii") = CInt(drStatPlata("StatePlata_VenitTotalRealizat")) +
                                      CInt(drStatPlata("StatePlata_IndS")) +
-                                    ist.getIntegerValue(If(drStatPlataAnt Is Nothing, 0, drStatPlataAnt("StatePlata_VenitSTC"))) +
+                                    ist.getIntegerValue(drStatPlataAnt("StatePlata_VenitSTC")) +
                                     ist.getIntegerValue(drStatPlata("StatePlata_VenitLSC"))
         drD112New("B_sal") = CInt(drStatPlata("StatePlata_NrSalariati"))
 
