@@ -66,7 +66,6 @@ Public Module Dialoguri
         End Try
     End Sub
 
-    ' The box's text: the string fields of its form (Mono's message box keeps it in a field).
     ''' <summary>Sends the X server's events (xdotool's commands; an empty one is skipped), each one
     ''' taken by the program before the next.</summary>
     Public Sub EvenimenteX(ParamArray pasi As String())
@@ -79,6 +78,7 @@ Public Module Dialoguri
         Next
     End Sub
 
+    ' The box's text: the string fields of its form (Mono's message box keeps it in a field).
     Private Function TextMesaj(f As Form) As String
         Return String.Join(" | ", f.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).
             Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) CStr(c.GetValue(f))).Where(Function(s) Not String.IsNullOrEmpty(s)))

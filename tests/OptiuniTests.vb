@@ -664,11 +664,12 @@ Public Class OptiuniTests
                 Application.DoEvents()
                 Dim coloane = DirectCast(Membru(qb, "columnGrid"), DataGridView)
                 Dim zona = coloane.GetCellDisplayRectangle(0, 1, False)
-                Dim punct = coloane.PointToScreen(New Point(zona.X + zona.Width \ 2, zona.Y + zona.Height \ 2))
+                Dim mijloc As New Point(zona.X + zona.Width \ 2, zona.Y + zona.Height \ 2)
+                Dim punct = coloane.PointToScreen(mijloc)
                 ' The form moved so that the cell lies on the tests' X screen (640x480).
                 f.Location = New Point(f.Left - Math.Max(0, punct.X - 500), f.Top - Math.Max(0, punct.Y - 400))
                 Application.DoEvents()
-                punct = coloane.PointToScreen(New Point(zona.X + zona.Width \ 2, zona.Y + zona.Height \ 2))
+                punct = coloane.PointToScreen(mijloc)
                 CuDialog(Of Form)(
                     Sub() EvenimenteX("mousemove " & punct.X & " " & punct.Y, "click --repeat 2 1"),
                     Sub(d)
