@@ -234,6 +234,30 @@ Public Class DeclaratiiTests
         End Try
     End Sub
 
+    ' In the older periods' classes, the third employee with his income but no hours that month, and
+    ' two days of unpaid leave (LSC): his code 33 row, and his CAS base B4_7 his income once.
+    <Theory>
+    <InlineData(12001, 12003)>
+    <InlineData(12002, 12006)>
+    <InlineData(12003, 12009)>
+    Public Sub D112_VenitFaraOre_RandB1CuCodul33(idStat As Integer, idLinie As Integer)
+        Pornire.Porneste()
+        ist.ExecuteNQ("UPDATE CalculStatPlata SET OreRealizate = 0, NrZileLSC = 2, VenitLSC = 0 WHERE Id = " & idLinie)
+        Try
+            Dim mesaje As List(Of String) = Nothing
+            Dim fisier = D112DinStat(idStat, "", DialogResult.No, mesaje)
+            Assert.True(fisier IsNot Nothing, "no file; messages: " & String.Join(" / ", mesaje))
+            Dim doc = Citeste(fisier)
+            Dim ns As New XmlNamespaceManager(doc.NameTable)
+            ns.AddNamespace("d", "mfp:anaf:dgti:declaratie_unica:declaratie:v6")
+            Dim dan = doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='1950909400063']", ns)
+            Assert.Contains("33", dan.SelectNodes("d:asiguratB1", ns).Cast(Of XmlNode).Select(Function(n) n.Attributes("B1_1").Value))
+            Assert.Equal("4050", dan.SelectSingleNode("d:asiguratB4", ns).Attributes("B4_7").Value)
+        Finally
+            ist.ExecuteNQ("UPDATE CalculStatPlata SET OreRealizate = 84, NrZileLSC = 0, VenitLSC = NULL WHERE Id = " & idLinie)
+        End Try
+    End Sub
+
     ' A construction firm's statement (2021.03, its weight in the turnover 90%): the second employee,
     ' on medical leave and not exempt, with no LSC income recorded and CAS on earlier LSC income; her
     ' B4 totals split in B41, B4_30 following the new B4_8.

@@ -127,6 +127,19 @@ Public Class NaveTests
             Dim functie = frm.GanttNavigatori.Grid.RootNodes.Single()
             Assert.Equal("Capitan", functie.CellValueAsString(0))
             Assert.Equal("Ionescu Maria", functie.SubNodes.Single().CellValueAsString(0))
+            ' The other post's second piece gets a navigator (its placeholder dragged onto the crew
+            ' member's row, then a double click); its split undone, the piece goes and so does the
+            ' navigator's interval.
+            Dim piesa = CInt(piese(posturi(1))(1).UserReference("Id"))
+            apasa(posturi(1), ziua.AddDays(2), {"click --repeat 2 1"})
+            Dim nav = frm.GanttNavigatori
+            Dim mijloc = Function(n As GridNode) nav.TimeItemArea.PointToScreen(New Point(CInt(nav.DateScaler.TimeToPixel_double(ziua.AddDays(2).AddHours(12))), GanttRow.FromGridNode(n).Rect.Y + GanttRow.FromGridNode(n).Rect.Height \ 2))
+            Dim de = mijloc(nav.Grid.RootNodes.Single()), la = mijloc(nav.Grid.RootNodes.Single().SubNodes.Single())
+            EvenimenteX("mousemove " & de.X & " " & de.Y, "mousedown 1", "mousemove " & la.X & " " & la.Y - 5, "mousemove " & la.X & " " & la.Y, "mouseup 1", "click --repeat 2 1")
+            Assert.Single(ist.GetFilledTable("navGanttNavigatoriTimeItems", "Id=" & piesa).Rows)
+            meniu(posturi(1), ziua.AddDays(-2), "Anulare split")
+            frm.btnSalvare.PerformClick()
+            Assert.Empty(ist.GetFilledTable("navGanttNavigatoriTimeItems", "Id=" & piesa).Rows)
             frm.Close()
         End Using
     End Sub

@@ -908,7 +908,6 @@ Public Class D112_2020_04
             End If
             drD112New("B1_15") = 0
             drD112New("B1_16") = drCSP("CalculStatPlata_VenitTotalRealizat")
-            bazaCasB4_7 += drD112New("B1_16")
             drD112New("B1_17") = drCSP("CalculStatPlata_VenitTotalRealizat")
             bazaCassB4_5 += drD112New("B1_17")
             drD112New("asigurat_Id") = nrcrt

@@ -1200,8 +1200,8 @@ Public Class D112_2020_10
 
         bss = False
 
-        ' In the code 33 row, B1_16 adds to bases B4_7 and B4_21 and the CAS adds to B4_25. B1_17
-        ' adds to base B4_5, and the stock days add to B4_2.
+        ' In the code 33 row, B1_16 adds to base B4_21 (B4_7 has the income already) and the CAS
+        ' adds to B4_25. B1_17 adds to base B4_5, and the stock days add to B4_2.
         If CInt(drCSP("CalculStatPlata_ZileCM")) = 0 AndAlso nrOreNorm = 0 AndAlso CInt(drCSP("CalculStatPlata_VenitTotalRealizat")) > 0 Then
             drD112New = dsD112.Tables("asiguratB1").NewRow
             ist.setDataRowNonNull(drD112New)
@@ -1242,7 +1242,6 @@ Public Class D112_2020_10
 
             drD112New("B1_15") = 0
             drD112New("B1_16") = CInt(drCSP("CalculStatPlata_VenitTotalRealizat"))
-            bazaCasB4_7 += drD112New("B1_16")
             bazaCASB4_21 += drD112New("B1_16")
             CASB4_25 += ist.getIntegerValue(drCSP("CalculStatPlata_aCAS"))
             drD112New("B1_17") = CInt(drCSP("CalculStatPlata_VenitTotalRealizat"))

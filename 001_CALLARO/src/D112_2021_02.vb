@@ -1222,7 +1222,7 @@ Public Class D112_2021_02
         End If
 
         ' Code 33 row. Income goes to the unemployment base for non-pensioners, to the CAS
-        ' bases B4_7 and B4_21, and to the CASS base. Its aCAS goes to CASB4_25.
+        ' base B4_21 (B4_7 has it already), and to the CASS base. Its aCAS goes to CASB4_25.
         zileSomaj = False
         If CInt(drCSP("CalculStatPlata_ZileCM")) = 0 AndAlso
             NrZileCM = 0 AndAlso
@@ -1265,7 +1265,6 @@ Public Class D112_2021_02
             drD112New("B1_15") = 0
 
             drD112New("B1_16") = CInt(drCSP("CalculStatPlata_VenitTotalRealizat"))
-            bazaCasB4_7 += drD112New("B1_16")
             bazaCASB4_21 += drD112New("B1_16")
             CASB4_25 += ist.getIntegerValue(drCSP("CalculStatPlata_aCAS"))
             drD112New("B1_17") = CInt(drCSP("CalculStatPlata_VenitTotalRealizat"))

@@ -569,8 +569,7 @@ Partial Public Class frmFisaStatPlata
 
                             Ded7Pct = Venit2 - CAS2018 - CAS3
                             DiferentaCASS = RestCASS - Ded7Pct
-                            ' On this path aCASS_Realizat is not assigned, so it keeps the value
-                            ' the caller passed in.
+                            aCASS_Realizat = RestCASS
                             aCASS_SupSoc = Ded7Pct
                         Else
                             aCASS_Realizat = ist.RotRON(VenitTotalRealizat * iscom.paCASS / 100)

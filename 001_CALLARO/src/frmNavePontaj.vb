@@ -991,10 +991,10 @@ cellLayoutPosturi, cellLayoutNaveSelected, TiTxtLy_Nave})
     ''' Mirrors post intervals that have a crew member into the navigator table, under the same Id.
     ''' A change that sets IdSalariat creates or updates the mirror with the member as its node, and
     ''' clearing it deletes the mirror. Rows that are only added, or changed while the flag is set,
-    ''' are not mirrored here.
+    ''' are not mirrored here; a deleted interval takes its mirror with it.
     ''' </summary>
-    Private Sub dtGanttTimeItems_RowChanged(sender As Object, e As DataRowChangeEventArgs) Handles dtGanttNaveTimeItems.RowChanged
-        If suspendOnTimeItem_StartChange OrElse e.Row.RowState = DataRowState.Detached Then Exit Sub
+    Private Sub dtGanttTimeItems_RowChanged(sender As Object, e As DataRowChangeEventArgs) Handles dtGanttNaveTimeItems.RowChanged, dtGanttNaveTimeItems.RowDeleting
+        If (suspendOnTimeItem_StartChange AndAlso e.Action <> DataRowAction.Delete) OrElse e.Row.RowState = DataRowState.Detached Then Exit Sub
 
         Dim id As Integer = e.Row("Id")
         Dim dr As DataRow = dtGanttNavigatoriTimeItems.Rows.Find(id)

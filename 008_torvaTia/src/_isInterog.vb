@@ -171,7 +171,7 @@ Public Class isInterog
 
             For Each col As String In columnNames
                 col = col.Replace(" As ", "<As>").Replace(" ", "")
-                col = col.Substring(col.IndexOf("<As>") + 4)
+                col = col.Substring(If(col.Contains("<As>"), col.IndexOf("<As>") + 4, col.LastIndexOf(".") + 1))
                 columnList.Add(col)
             Next
 
@@ -457,6 +457,7 @@ Public Class isSetConcept
             Case "isForm"
 
                 thisForm = CType(sender.ControlParinte, isForm).ParentForm
+                thisGrid = CType(sender.ControlParinte, isForm).icgParinte
         End Select
 
         Dim CancaelStare As Boolean
@@ -484,7 +485,7 @@ Public Class isSetConcept
                 Dim stringArgums As String = MName.Substring(parentesisI + 1, MName.Length - parentesisI - 2)
 
                 Dim iArgums As Integer = 0
-                For Each argum As String In stringArgums.Split(",")
+                For Each argum As String In stringArgums.Split(New Char() {","c}, StringSplitOptions.RemoveEmptyEntries)
                     argum = argum.Trim
                     ReDim Preserve argums(iArgums)
 

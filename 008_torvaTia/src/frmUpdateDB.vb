@@ -150,13 +150,12 @@ Public Class frmUpdateDB
                     Me.Refresh()
 
 
-                    ' A batch starting with PRINT is only shown, never executed. A batch under
-                    ' seven characters, such as an empty one between two GO lines, makes Substring
-                    ' throw and fails the version.
-                    If sqlCmd.Substring(2, 5) = "PRINT" Then
+                    ' A batch starting with PRINT is only shown, never executed; an empty one, such as
+                    ' the one between two GO lines, is skipped.
+                    If sqlCmd.Trim = "" OrElse Mid(sqlCmd, 3, 5) = "PRINT" Then
                         sqlCmd = ""
 
-                    ElseIf sqlCmd.Trim.Substring(0, 4) = "Call" Then
+                    ElseIf Mid(sqlCmd.Trim, 1, 4) = "Call" Then
 
 
                         ' "Call Update120" in a script runs the method of this form with that

@@ -1183,7 +1183,7 @@ Public Class Utile
 
 
     Public Function GetAssemblyName(Ass As Assembly) As AssemblyName
-        Return Assembly.GetExecutingAssembly.GetName
+        Return Ass.GetName
     End Function
 
     Private Function GetClassInstance(Assembly As Assembly, ByVal NumeClasa As String) As Object
@@ -1621,7 +1621,7 @@ Public Class Utile
         If DBName = "" Then DBName = ISS.DataBaseName
 
         Try
-            Dim daDest As New SqlDataAdapter("Select * FROM " & TableName, New SqlConnection(ISS.GetCnnString(ISS.ServerName, DBName)))
+            Dim daDest As New SqlDataAdapter("Select * FROM " & TableName & If(strWHERE <> "", " WHERE " & strWHERE, ""), New SqlConnection(ISS.GetCnnString(ISS.ServerName, DBName)))
             Dim ComandaUpdate As SqlCommandBuilder = New SqlCommandBuilder(daDest)
             daDest.Fill(dtDest)
             dtDest.PrimaryKey = New DataColumn() {dtDest.Columns("Id")}
@@ -2275,7 +2275,7 @@ Public Class Utile
                 Dim colName As String = ColumnsName(k).ToString
                 strTemp = GetStringForSQL(ColumnsValue(k))
                 'LOAD IMAGINE
-                If strTemp.GetType.Name = GetType(Byte()).Name Then
+                If TypeOf strTemp Is Byte() Then
                     listColName.Add(colName)
                     listColVal.Add(strTemp)
                     Continue For
@@ -3184,6 +3184,7 @@ Public Class Utile
                              "' " & _
                              " WHERE Id = '" & idSerieSir & "'"
         sqlCmd.ExecuteNonQuery()
+        thisConnection.Close()
 
     End Sub
 
@@ -3237,6 +3238,7 @@ Public Class Utile
                              "' " & _
                              " WHERE Id = '" & idSerieSir & "'"
         sqlCmd.ExecuteNonQuery()
+        thisConnection.Close()
 
 
         Dim lungime As Integer = dtSerie("Lungime")
