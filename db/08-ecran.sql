@@ -14,11 +14,12 @@ INSERT INTO UserRolKey (Id, IdRol, IdScop, UserView, UserAdd, UserUp, UserDel) V
 -- The task grid's search box looks in the task's title and description.
 UPDATE _FieldProp SET cmFind = true WHERE Id IN ('icgMain.503127.Taskuri_Task', 'icgMain.503127.Taskuri_Descriere');
 -- The documents' states (concept 1): closing an open document, and reopening it, which only the
--- admin role may do. A document is closed only with its due date filled in (its column is
--- mandatory from state position 2; this row comes before 13-import.sql's rows of the same grid).
+-- admin role may do and which refreshes the window (a method of the grid's form, no arguments).
+-- A document is closed only with its due date filled in (its column is mandatory from state
+-- position 2; this row comes before 13-import.sql's rows of the same grid).
 INSERT INTO _Procese (Id, Denumire, IdConcept, IdStareIni, IdStareFinal, MethodName, ico) VALUES
  (8000, 'Inchidere', 1, 1, 5, '', 'Folder'),
- (8001, 'Redeschidere', 1, 5, 1, '', 'Folder');
+ (8001, 'Redeschidere', 1, 5, 1, '#Refresh()', 'Folder');
 INSERT INTO UserRolKeyProces (Id, IdRol, IdProces) VALUES (8000, 1, 8001);
 INSERT INTO _FieldProp (Id, ParentName, IdInterogare, colName, asLabelText, asLabelBorder, asLabelWidth,
     asFormatare, asAliniere, asFont, asFontColor, asBackColor, asVizibil, asPozitie, asSort, cmFind, cmFiltru,

@@ -67,10 +67,18 @@ Public Class OptiuniTests
         Assert.True(ist.ExecuteNQ("UPDATE _OpApp SET Valoare = '99' WHERE Id = 0", Nothing))
         Dim folder = ISS.FolderGarneTo_Date & "\SQL_CALLARO\Backup"
         Dim inainte = Directory.GetFiles(folder, "*.bak").Length
-        Using f As New torvaTia.frmUpdateDB(99, ISS.VersBuild)
-            Apasa(f, "btnOK_Click")
-            Assert.Contains("succes", f.txtMesaj.Text)
-        End Using
+        ' The script with an empty batch: two GO lines in a row.
+        Dim script = Path.Combine(Windows.Forms.Application.StartupPath, "Referinte", "Versions", "100.isvrs")
+        Dim text = File.ReadAllText(script)
+        File.WriteAllText(script, text & "GO" & vbCrLf)
+        Try
+            Using f As New torvaTia.frmUpdateDB(99, ISS.VersBuild)
+                Apasa(f, "btnOK_Click")
+                Assert.Contains("succes", f.txtMesaj.Text)
+            End Using
+        Finally
+            File.WriteAllText(script, text)
+        End Try
         Assert.Equal(inainte + 1, Directory.GetFiles(folder, "*.bak").Length)
         Assert.Equal(ISS.VersBuild.ToString, Scalar("SELECT Valoare FROM _OpApp WHERE Id = 0"))
         Assert.Equal(0, Scalar("SELECT COUNT(TipCompanie) FROM _Interogari"))
