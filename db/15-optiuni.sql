@@ -17,7 +17,9 @@ INSERT INTO _Interogari (Id, Denumire, Valoare, PK, IdTip) VALUES
  (501251, 'ListaAcces', 'Select dbo.UserRol.Id As UserRol_Id, dbo.UserRol.Denumire As UserRol_Denumire FROM dbo.UserRol', 'UserRol.Id', NULL),
  -- Annex lists (IdTip 32) shown in the options window's "Liste" page.
  (15000, 'Tipuri', 'Select dbo._Tipuri.Id As _Tipuri_Id, dbo._Tipuri.Obiect As _Tipuri_Obiect, dbo._Tipuri.Tip As _Tipuri_Tip, dbo._Tipuri.Denumire As _Tipuri_Denumire, dbo._Tipuri.Pozitie As _Tipuri_Pozitie FROM dbo._Tipuri', '_Tipuri.Id', 32),
- (15001, 'Departamente', 'Select dbo.Departamente.Id As Departamente_Id, dbo.Departamente.Denumire As Departamente_Denumire, dbo.Departamente.Grup As Departamente_Grup FROM dbo.Departamente', 'Departamente.Id', 32)
+ (15001, 'Departamente', 'Select dbo.Departamente.Id As Departamente_Id, dbo.Departamente.Denumire As Departamente_Denumire, dbo.Departamente.Grup As Departamente_Grup FROM dbo.Departamente', 'Departamente.Id', 32),
+ -- A list of types written by hand, its name column without an alias.
+ (15002, 'Tipuri pe scurt', 'Select dbo._Tipuri.Id As _Tipuri_Id, dbo._Tipuri.Denumire FROM dbo._Tipuri', '_Tipuri.Id', NULL)
 ON CONFLICT (Id) DO NOTHING;
 
 INSERT INTO _Tipuri (Id, Obiect, Tip, Denumire, Pozitie) VALUES (15000, 'Interogari', 'Liste', 'Liste anexe', 32);

@@ -601,16 +601,17 @@ Public Class OptiuniTests
                 Assert.True(grila.GridOnImplementare)
                 col.ispLabelText = "Departament"
                 col.ispVizibil = True
-                ' The group column is picked from the types list: its source query, then the
-                ' mapping ticked in the mapping dialog (update the group from the type's name).
+                ' The group column is picked from a list of types: its source query (its name column
+                ' without an alias), then the mapping ticked in the mapping dialog (update the group
+                ' from the type's name).
                 Dim grup = DirectCast(grila.Grid.Columns("Departamente_Grup"), torvaTia.isColumn)
-                grup.ispCodImput = "15000"
+                grup.ispCodImput = "15002"
                 CuDialog(Of torvaTia.frmOnImp)(
                     Sub() grup.ispStrImput = "*",
                     Sub(d)
                         Dim panouri = d.Controls.OfType(Of Panel)().ToList()
                         panouri.First(Function(p) p.Name = "Departamente_Grup").Controls.OfType(Of RadioButton)().First(Function(r) r.Text = "u").Checked = True
-                        panouri.First(Function(p) p.Name = "_Tipuri_Denumire").Controls.OfType(Of CheckBox)().First().Checked = True
+                        panouri.First(Function(p) p.Name = "Denumire").Controls.OfType(Of CheckBox)().First().Checked = True
                         d.DialogResult = DialogResult.OK
                     End Sub)
                 Apasa(grila, "btnSalvareOnImp_Click")
@@ -620,8 +621,8 @@ Public Class OptiuniTests
             Assert.Equal("Departament", fp("asLabelText"))
             Assert.True(CBool(fp("asVizibil")))
             Dim fpGrup = ist.GetDataRow("SELECT * FROM _FieldProp WHERE Id = 'icgTest15.15001.Departamente_Grup'")
-            Assert.Equal("15000", fpGrup("cmCodImput"))
-            Assert.Equal("uDepartamente_Grup=_Tipuri_Denumire;", fpGrup("cmStrImput"))
+            Assert.Equal("15002", fpGrup("cmCodImput"))
+            Assert.Equal("uDepartamente_Grup=Denumire;", fpGrup("cmStrImput"))
         Finally
             Using cnn As New SqlConnection(ISS.GetCnnStringCALLARO)
                 cnn.Open()
