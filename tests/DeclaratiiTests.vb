@@ -191,17 +191,17 @@ Public Class DeclaratiiTests
     End Sub
 
     ''' <summary>
-    ''' The initial declaration of statement idStat, written as D112DinStat does: Georgescu Ana's
-    ''' section, with ns its namespaces.
+    ''' The initial declaration of statement idStat, written as D112DinStat does: the section of the
+    ''' insured with that CNP, with ns its namespaces.
     ''' </summary>
-    Private Shared Function AnaDinD112(idStat As Integer, ByRef ns As XmlNamespaceManager) As XmlNode
+    Private Shared Function AsiguratDinD112(idStat As Integer, cnp As String, ByRef ns As XmlNamespaceManager) As XmlNode
         Dim mesaje As List(Of String) = Nothing
         Dim fisier = D112DinStat(idStat, "", DialogResult.No, mesaje)
         Assert.True(fisier IsNot Nothing, "no file; messages: " & String.Join(" / ", mesaje))
         Dim doc = Citeste(fisier)
         ns = New XmlNamespaceManager(doc.NameTable)
         ns.AddNamespace("d", "mfp:anaf:dgti:declaratie_unica:declaratie:v6")
-        Return doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='2870505400052']", ns)
+        Return doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='" & cnp & "']", ns)
     End Function
 
     ' An employee on medical leave with no hours worked that month but with untaxed income: the
@@ -212,7 +212,7 @@ Public Class DeclaratiiTests
         ist.ExecuteNQ("UPDATE CalculStatPlata SET OreRealizate = 0, VenitFaraTaxe = 300 WHERE Id = 12029")
         Try
             Dim ns As XmlNamespaceManager = Nothing
-            Dim ana = AnaDinD112(12010, ns)
+            Dim ana = AsiguratDinD112(12010, "2870505400052", ns)
             Assert.Equal("300", ana.SelectSingleNode("d:asiguratB2", ns).Attributes("B2_5C").Value)
         Finally
             ist.ExecuteNQ("UPDATE CalculStatPlata SET OreRealizate = 128, VenitFaraTaxe = 0 WHERE Id = 12029")
@@ -227,7 +227,7 @@ Public Class DeclaratiiTests
         ist.ExecuteNQ("UPDATE CalculStatPlata SET NrZileLSC = 2, VenitLSC = 500 WHERE Id = 12023")
         Try
             Dim ns As XmlNamespaceManager = Nothing
-            Dim ana = AnaDinD112(12008, ns)
+            Dim ana = AsiguratDinD112(12008, "2870505400052", ns)
             Assert.Contains("39", ana.SelectNodes("d:asiguratB1", ns).Cast(Of XmlNode).Select(Function(n) n.Attributes("B1_1").Value))
         Finally
             ist.ExecuteNQ("UPDATE CalculStatPlata SET NrZileLSC = 0, VenitLSC = 0 WHERE Id = 12023")
@@ -244,13 +244,8 @@ Public Class DeclaratiiTests
         Pornire.Porneste()
         ist.ExecuteNQ("UPDATE CalculStatPlata SET OreRealizate = 0, NrZileLSC = 2, VenitLSC = 0 WHERE Id = " & idLinie)
         Try
-            Dim mesaje As List(Of String) = Nothing
-            Dim fisier = D112DinStat(idStat, "", DialogResult.No, mesaje)
-            Assert.True(fisier IsNot Nothing, "no file; messages: " & String.Join(" / ", mesaje))
-            Dim doc = Citeste(fisier)
-            Dim ns As New XmlNamespaceManager(doc.NameTable)
-            ns.AddNamespace("d", "mfp:anaf:dgti:declaratie_unica:declaratie:v6")
-            Dim dan = doc.SelectSingleNode("/d:declaratieUnica/d:asigurat[@cnpAsig='1950909400063']", ns)
+            Dim ns As XmlNamespaceManager = Nothing
+            Dim dan = AsiguratDinD112(idStat, "1950909400063", ns)
             Assert.Contains("33", dan.SelectNodes("d:asiguratB1", ns).Cast(Of XmlNode).Select(Function(n) n.Attributes("B1_1").Value))
             Assert.Equal("4050", dan.SelectSingleNode("d:asiguratB4", ns).Attributes("B4_7").Value)
         Finally
@@ -268,7 +263,7 @@ Public Class DeclaratiiTests
         ist.ExecuteNQ("UPDATE CalculStatPlata SET VenitLSC = NULL, aCASlsc = 100 WHERE Id = 12008")
         Try
             Dim ns As XmlNamespaceManager = Nothing
-            Dim b4 = AnaDinD112(12003, ns).SelectSingleNode("d:asiguratB4", ns)
+            Dim b4 = AsiguratDinD112(12003, "2870505400052", ns).SelectSingleNode("d:asiguratB4", ns)
             Assert.Equal("1228", b4.Attributes("B4_8").Value)
             Assert.Equal("1228", b4.Attributes("B4_30").Value)
         Finally

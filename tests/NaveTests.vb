@@ -100,9 +100,13 @@ Public Class NaveTests
             Dim piese = Function(post As GridNode) GanttRow.FromGridNode(post).Layers(0).Cast(Of TimeItem).
                 Where(Function(t) CInt(t.UserReference("IdParentItem")) = CInt(stare("Id"))).OrderBy(Function(t) t.Start).ToList()
             Dim posturi = nava.SubNodes.Where(Function(p) piese(p).Count = 1).Take(2).ToList()
+            ' The middle of a chart's row at noon of a day, on the screen.
+            Dim mijloc = Function(g As Gantt, nod As GridNode, zi As Date)
+                             Dim rand = GanttRow.FromGridNode(nod).Rect
+                             Return g.TimeItemArea.PointToScreen(New Point(CInt(g.DateScaler.TimeToPixel_double(zi.AddHours(12))), rand.Y + rand.Height \ 2))
+                         End Function
             Dim apasa = Sub(post As GridNode, zi As Date, pasi As String())
-                            Dim rand = GanttRow.FromGridNode(post).Rect
-                            Dim punct = frm.GanttNave.TimeItemArea.PointToScreen(New Point(CInt(frm.GanttNave.DateScaler.TimeToPixel_double(zi.AddHours(12))), rand.Y + rand.Height \ 2))
+                            Dim punct = mijloc(frm.GanttNave, post, zi)
                             EvenimenteX({"mousemove " & punct.X & " " & punct.Y}.Concat(pasi).ToArray())
                         End Sub
             Dim meniu = Sub(post As GridNode, zi As Date, comanda As String)
@@ -133,8 +137,7 @@ Public Class NaveTests
             Dim piesa = CInt(piese(posturi(1))(1).UserReference("Id"))
             apasa(posturi(1), ziua.AddDays(2), {"click --repeat 2 1"})
             Dim nav = frm.GanttNavigatori
-            Dim mijloc = Function(n As GridNode) nav.TimeItemArea.PointToScreen(New Point(CInt(nav.DateScaler.TimeToPixel_double(ziua.AddDays(2).AddHours(12))), GanttRow.FromGridNode(n).Rect.Y + GanttRow.FromGridNode(n).Rect.Height \ 2))
-            Dim de = mijloc(nav.Grid.RootNodes.Single()), la = mijloc(nav.Grid.RootNodes.Single().SubNodes.Single())
+            Dim de = mijloc(nav, nav.Grid.RootNodes.Single(), ziua.AddDays(2)), la = mijloc(nav, nav.Grid.RootNodes.Single().SubNodes.Single(), ziua.AddDays(2))
             EvenimenteX("mousemove " & de.X & " " & de.Y, "mousedown 1", "mousemove " & la.X & " " & la.Y - 5, "mousemove " & la.X & " " & la.Y, "mouseup 1", "click --repeat 2 1")
             Assert.Single(ist.GetFilledTable("navGanttNavigatoriTimeItems", "Id=" & piesa).Rows)
             meniu(posturi(1), ziua.AddDays(-2), "Anulare split")
