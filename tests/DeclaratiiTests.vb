@@ -68,11 +68,7 @@ Public Class DeclaratiiTests
                     icg.ispIdInterogare = 3869
                     ' The statement's row is in the list (it loads in the background), as when the
                     ' user double-clicks it.
-                    Dim asteapta = Date.Now.AddSeconds(20)
-                    Do While icg.Grid.Rows.Count = 0 AndAlso Date.Now < asteapta
-                        Application.DoEvents()
-                        Threading.Thread.Sleep(50)
-                    Loop
+                    Asteapta(Function() icg.Grid.Rows.Count > 0)
                     Dim frm As New frmFisaStatPlata(idStat, icg)
                     Try
                         frm.Show()
@@ -292,11 +288,7 @@ Public Class DeclaratiiTests
             frm.icViewer.btnLoad.PerformClick()
             Dim angajati = frm.icViewer.icgAsigurat.Grid
             ' The employees' grid fills in the background.
-            Dim asteapta = Date.Now.AddSeconds(20)
-            Do While angajati.Rows.Count = 0 AndAlso Date.Now < asteapta
-                Application.DoEvents()
-                Threading.Thread.Sleep(50)
-            Loop
+            Asteapta(Function() angajati.Rows.Count > 0)
             angajati.CurrentCell = angajati.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Salariat_CNP").Value) = "2870505400052").Cells("Salariat_Denumire")
             Dim grid = Function(nume As String) frm.icViewer.pan2.Controls.OfType(Of DataGridView).First(Function(g) g.Name = nume)
             Dim certificate = grid("asiguratD")

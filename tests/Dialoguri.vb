@@ -78,6 +78,15 @@ Public Module Dialoguri
         Next
     End Sub
 
+    ''' <summary>Lets the windows' timers and messages run until cat is true or the time is up.</summary>
+    Public Sub Asteapta(cat As Func(Of Boolean), Optional secunde As Integer = 20)
+        Dim pana = Date.Now.AddSeconds(secunde)
+        Do Until cat() OrElse Date.Now > pana
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
     ' The box's text: the string fields of its form (Mono's message box keeps it in a field).
     Private Function TextMesaj(f As Form) As String
         Return String.Join(" | ", f.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).

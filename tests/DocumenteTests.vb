@@ -30,11 +30,7 @@ Public Class DocumenteTests
             Using f As New CALLARO.frmDocument(13001, registru)
                 f.Show()
                 ' The attachments tab is set up by the form's timer once it is shown.
-                Dim limita = Date.Now.AddSeconds(10)
-                While f.icgDoc.ispIdInterogare <> 649984 AndAlso Date.Now < limita
-                    Application.DoEvents()
-                    Threading.Thread.Sleep(20)
-                End While
+                Asteapta(Function() f.icgDoc.ispIdInterogare = 649984, 10)
                 Assert.Equal(1, f.icgDoc.Tabel.Select("DocAtasate_Id = " & id).Length)
                 f.icgDoc.Grid.CurrentCell = f.icgDoc.Grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells("DocAtasate_Id").Value) = id).Cells("DocAtasate_FileName")
                 ImportExportTests.AlegeFisier(Sub() f.btnAddDoc.PerformClick(), fisier)
@@ -48,10 +44,7 @@ Public Class DocumenteTests
                 Try
                     Dim mesaje = Dialoguri.Raspunde(Sub() f.icgDoc.Grid.GetType().GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.icgDoc.Grid, {EventArgs.Empty}))
                     Assert.Empty(mesaje)
-                    limita = Date.Now.AddSeconds(10)
-                    While New FileInfo(jurnal).Length = 0 AndAlso Date.Now < limita
-                        Threading.Thread.Sleep(100)
-                    End While
+                    Asteapta(Function() New FileInfo(jurnal).Length > 0, 10)
                 Finally
                     Environment.SetEnvironmentVariable("PATH", cale)
                 End Try

@@ -62,15 +62,6 @@ Public Class EcranTests
         End Sub
     End Class
 
-    ''' <summary>Lets the windows' timers and messages run until cat is true or the time is up.</summary>
-    Private Shared Sub Asteapta(cat As Func(Of Boolean), Optional secunde As Integer = 20)
-        Dim pana = Date.Now.AddSeconds(secunde)
-        Do Until cat() OrElse Date.Now > pana
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-    End Sub
-
     ''' <summary>
     ''' Runs job on the main window as the program's start opens it: the splash (it closes itself),
     ''' IniAppShared, the login of a user of the admin role (answered by r), the window shown. The

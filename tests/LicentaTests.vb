@@ -128,10 +128,7 @@ Public Class LicentaTests
             .UseShellExecute = False, .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory})).ToList()
         Try
             ' Until its exec, a copy's command line is still this process's.
-            Dim termen = DateTime.Now.AddSeconds(10)
-            While DateTime.Now < termen AndAlso Not copii.All(Function(c) File.ReadAllText("/proc/" & c.Id & "/cmdline").Contains("CALLARO.exe"))
-                Threading.Thread.Sleep(50)
-            End While
+            Asteapta(Function() copii.All(Function(c) File.ReadAllText("/proc/" & c.Id & "/cmdline").Contains("CALLARO.exe")), 10)
             Dim info = Porneste(New seldaza.RagnarChild)
             Assert.False(info.LicCapacitate)
             Assert.False(Permis(info))

@@ -564,10 +564,7 @@ Public Class OptiuniTests
                             Dim punct = grila.PointToScreen(New Point(zona.X + zona.Width \ 2, zona.Y + zona.Height \ 2))
                             EvenimenteX("mousemove " & punct.X & " " & punct.Y, If(rol = "Admin", "", "keydown ctrl"), "click 1", "keyup ctrl")
                             ' On a busy machine the click may be taken later: OK waits for it.
-                            Dim pana = Date.Now.AddSeconds(4)
-                            Do Until celula.OwningRow.Selected OrElse Date.Now > pana
-                                Application.DoEvents()
-                            Loop
+                            Asteapta(Function() celula.OwningRow.Selected, 4)
                         Next
                         d.btnOK.PerformClick()
                     End Sub)
